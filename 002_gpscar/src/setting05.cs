@@ -41,8 +41,8 @@ namespace gpscar
 		}
 
 		/// <summary>
-		/// Moves the selected light one place down. The last item fails the check. With nothing
-		/// selected the index is -1, which passes, and RemoveAt(-1) throws.
+		/// Moves the selected light one place down. The last item and -1 (nothing selected) both
+		/// fail the check, so nothing happens.
 		/// </summary>
 		public void Button21_Click(System.Object sender, System.EventArgs e)
 		{
@@ -50,7 +50,7 @@ namespace gpscar
 
 			D = (short)ListBox2.SelectedIndex;
 
-			if (D < ListBox2.Items.Count - 1)
+			if (D > -1 && D < ListBox2.Items.Count - 1)
 			{
 				object LS16 = null;
 				LS16 = ListBox2.SelectedItem;
@@ -156,6 +156,7 @@ namespace gpscar
 			{
 
 				Label15.Text = F5.Label1.Text;
+				ListBox2.Items.Clear();
 				fill_lh(0);
 			}
 

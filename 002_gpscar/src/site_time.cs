@@ -207,9 +207,9 @@ namespace gpscar
                     ProjectData.ClearProjectError();
                 }
 
-                // The night light screen may run with no group selected; it then falls back to
-                // group 0 below.
-                if (listBox2.SelectedIndex == -1 & Text != "夜间灯光设置")
+                // The timed screen shows no groups and runs with none selected; it then falls back
+                // to group 0 below.
+                if (listBox2.SelectedIndex == -1 & Text != "按时播报设置")
                 {
                     Module1.zmsg("分组未选中！");
                     return;
@@ -315,6 +315,10 @@ namespace gpscar
                 if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(num) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
                     Module1.zmsg("失败" + c_gpssite.sitename);
+                }
+                else if (c_gpssite.sitesx > -1)
+                {
+                    c_gpssite.sitesx = num;
                 }
 
                 num = (short)unchecked(num + 1);
