@@ -17,6 +17,8 @@ namespace gpscar
         private delegate void myDelegate(string myString, string myString2);
         public judge()
         {
+            apppath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location);
+            newth = new Thread(playallwav);
             InitializeComponent();
         }
 
@@ -464,9 +466,9 @@ namespace gpscar
 
         private string apppath;
 
-        private Sound newsound;
+        private Sound newsound = new Sound();
 
-        private Font newfont;
+        private Font newfont = new Font("", 13f, FontStyle.Bold);
 
         private bool allload;
 

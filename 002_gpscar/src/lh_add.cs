@@ -47,7 +47,7 @@ namespace gpscar
         public lh_add()
 		{
 			carname = My.Resources.Resources.carname;
-			apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase.ToString()));
+			apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
 			InitializeComponent();
 		}
 

@@ -128,7 +128,7 @@ namespace gpscar {
         private decimal yxkm = new decimal(0);
 
         public setting() {
-            this.apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase));
+            this.apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
             
             //This call is required by the Windows Form Designer.
             this.InitializeComponent();

@@ -42,7 +42,7 @@ namespace gpscar
         public site_chang() : base()
         {
             carname = My.Resources.Resources.carname;
-            apppath = Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase.ToString()));
+            apppath = Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
             InitializeComponent();
         }
 

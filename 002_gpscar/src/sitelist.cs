@@ -114,7 +114,7 @@ namespace gpscar
         public sitelist()
             : base()
         {
-            this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase.ToString()));
+            this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
             //此调用是 Windows 窗体设计器所必需的。
             InitializeComponent();
         }

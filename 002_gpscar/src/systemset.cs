@@ -183,7 +183,7 @@ namespace gpscar
 		public systemset()
 			: base()
 		{
-			this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase.ToString()));
+			this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
 			//此调用是 Windows 窗体设计器所必需的。
 			InitializeComponent();
 		}
