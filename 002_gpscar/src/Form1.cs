@@ -132,6 +132,8 @@ namespace gpscar
             this.SerialPort1.Size = new Size(36, 27);
             this.SerialPort1.TabIndex = 38;
             this.SerialPort1.Text = "serialPort1";
+            this.SerialPort1.DataReceived += this.SerialPort1_DataReceived;
+            this.SerialPort1.ErrorReceived += this.SerialPort1_ErrorReceived;
             base.AutoScaleDimensions = new SizeF(96f, 96f);
             base.AutoScaleMode = AutoScaleMode.Dpi;
             this.AutoScroll = true;
