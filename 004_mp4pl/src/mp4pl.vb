@@ -4,10 +4,10 @@ Imports System.IO
 Public Class mp4pl
 
     ''' <summary>
-    ''' GetDirectoryName returns no trailing separator, so each handler adds "\" before the file
-    ''' name.
+    ''' GetDirectoryName returns no trailing separator, so each handler joins the file name with
+    ''' Path.Combine.
     ''' </summary>
-    Dim apppath As String = Convert.ToString(Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase.ToString()))
+    Dim apppath As String = Convert.ToString(Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location))
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
@@ -28,10 +28,10 @@ Public Class mp4pl
         Try
             ' Any exception from the first player falls through to the second, and only a second
             ' failure is shown. A missing AVI is not checked here.
-            System.Diagnostics.Process.Start("\residentflash2\YFAPP\Player\mp4.exe", apppath + "\4.avi")
+            System.Diagnostics.Process.Start("\residentflash2\YFAPP\Player\mp4.exe", Path.Combine(apppath, "4.avi"))
         Catch
             Try
-                System.Diagnostics.Process.Start("\residentflash2\VPlay.exe", apppath + "\4.avi")
+                System.Diagnostics.Process.Start("\residentflash2\VPlay.exe", Path.Combine(apppath, "4.avi"))
             Catch ex As Exception
                 MessageBox.Show("打开视频失败！" + ex.Message)
             End Try
@@ -41,10 +41,10 @@ Public Class mp4pl
 
     Sub Button12_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            System.Diagnostics.Process.Start("\residentflash2\YFAPP\Player\mp4.exe", apppath + "\3.avi")
+            System.Diagnostics.Process.Start("\residentflash2\YFAPP\Player\mp4.exe", Path.Combine(apppath, "3.avi"))
         Catch
             Try
-                System.Diagnostics.Process.Start("\residentflash2\VPlay.exe", apppath + "\3.avi")
+                System.Diagnostics.Process.Start("\residentflash2\VPlay.exe", Path.Combine(apppath, "3.avi"))
             Catch ex As Exception
                 MessageBox.Show("打开视频失败！" + ex.Message)
             End Try
@@ -53,10 +53,10 @@ Public Class mp4pl
 
     Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            System.Diagnostics.Process.Start("\residentflash2\YFAPP\Player\mp4.exe", apppath + "\2.avi")
+            System.Diagnostics.Process.Start("\residentflash2\YFAPP\Player\mp4.exe", Path.Combine(apppath, "2.avi"))
         Catch
             Try
-                System.Diagnostics.Process.Start("\residentflash2\VPlay.exe", apppath + "\2.avi")
+                System.Diagnostics.Process.Start("\residentflash2\VPlay.exe", Path.Combine(apppath, "2.avi"))
             Catch ex As Exception
                 MessageBox.Show("打开视频失败！" + ex.Message)
             End Try
@@ -69,10 +69,10 @@ Public Class mp4pl
     ''' </summary>
     Sub Button6_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            System.Diagnostics.Process.Start("\residentflash2\YFAPP\Player\mp4.exe", apppath + "\1.avi")
+            System.Diagnostics.Process.Start("\residentflash2\YFAPP\Player\mp4.exe", Path.Combine(apppath, "1.avi"))
         Catch
             Try
-                System.Diagnostics.Process.Start("\residentflash2\VPlay.exe", apppath + "\1.avi")
+                System.Diagnostics.Process.Start("\residentflash2\VPlay.exe", Path.Combine(apppath, "1.avi"))
             Catch ex As Exception
                 MessageBox.Show("打开视频失败！" + ex.Message)
             End Try
@@ -87,7 +87,7 @@ Public Class mp4pl
     End Sub
 
     <MTAThread()> _
-    Private Shared Sub Main()
+    Shared Sub Main()
         Application.Run(New mp4pl)
     End Sub
 
