@@ -134,7 +134,7 @@ namespace gpscar
 
 		public line()
 		{
-			apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase.ToString()));
+			apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
 			InitializeComponent();
 		}
 
@@ -556,6 +556,7 @@ namespace gpscar
 		private void SetWindowText()
 		{
 			Panel1.Enabled = true;
+			Button2.Enabled = true;
 		}
 		public void playsitetimetb()
 		{

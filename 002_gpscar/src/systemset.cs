@@ -183,7 +183,7 @@ namespace gpscar
 		public systemset()
 			: base()
 		{
-			this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase.ToString()));
+			this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
 			//此调用是 Windows 窗体设计器所必需的。
 			InitializeComponent();
 		}
@@ -309,7 +309,7 @@ namespace gpscar
 		{
 			// Deleting the journal makes SQLite treat the database as having no pending rollback.
 			// The message asks for a restart so the database is reopened without it.
-			if ((System.IO.File.Exists(this.apppath + "\\Appdata.db-journal") == false))
+			if ((System.IO.File.Exists(this.apppath + "\\appdata.db-journal") == false))
 			{
 				Module1.zmsg("错误不存在，无法修复", "", 0);
 				return;
@@ -318,7 +318,7 @@ namespace gpscar
 			{
 				try
 				{
-					System.IO.File.Delete(this.apppath + "\\Appdata.db-journal");
+					System.IO.File.Delete(this.apppath + "\\appdata.db-journal");
 					Module1.zmsg("修复完成，请关机再开机。", "", 0);
 				}
 				catch (System.Exception ex)
@@ -384,9 +384,7 @@ namespace gpscar
                     for (int i = 0; i <= files.Length - 1; i++)
                     {
                         ff = files[i].Split('\\');
-                        // ff[4] is the file name only because the path splits into exactly five
-                        // parts, so apppath must be two folders deep, e.g. \A\B\sound\x.wav.
-                        zcpfile(files[i], "\\SDMMC\\kbss3bak\\sound\\" + ff[4]);
+                        zcpfile(files[i], "\\SDMMC\\kbss3bak\\sound\\" + Path.GetFileName(files[i]));
                     }
                     Module1.zmsg("复制SOUND完成！", "", 0);
                 }
@@ -442,9 +440,7 @@ namespace gpscar
                     for (int i = 0; i <= files.Length - 1; i++)
                     {
                         ff = files[i].Split('\\');
-                        // The SD path \SDMMC\kbss3bak\sound\x.wav always splits so that index 4 is
-                        // the file name.
-                        zcpfile(files[i], this.apppath + "\\sound\\" + ff[4]);
+                        zcpfile(files[i], this.apppath + "\\sound\\" + Path.GetFileName(files[i]));
                     }
                     Module1.zmsg("复制SOUND完成！", "", 0);
                 }
