@@ -202,6 +202,15 @@ public class Form2 : Form
         }
     }
 
+    /// <summary>Closes the connection so that appdata.db can be replaced; the next query reopens it.</summary>
+    public void closedb()
+    {
+        lock (conn)
+        {
+            conn.Close();
+        }
+    }
+
     /// <summary>Runs a statement: the number of rows it changed, or -1 on an error.</summary>
     public int runsql(string str)
     {

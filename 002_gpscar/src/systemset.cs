@@ -467,6 +467,7 @@ namespace gpscar
             {
                 try
                 {
+                    Form2.Default.closedb();
                     zcpfile("\\SDMMC\\kbss3bak\\appdata.db", this.apppath + "\\appdata.db");
                     Module1.zmsg("还原APPDATA完成！", "", 0);
                 }
