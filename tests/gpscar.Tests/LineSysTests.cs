@@ -16,14 +16,16 @@ public class LineSysTests
 
     private static string[] Spoken() => File.ReadAllLines(TestEnv.SpeechLog);
 
-    private static string Sound(string name) => Path.Combine(TestEnv.Dir, "sound", name);
+    private static readonly string SoundDir = Path.Combine(TestEnv.Dir, "sound");
+
+    private static string Sound(string name) => Path.Combine(SoundDir, name);
 
     [Fact]
     public void LightExamPlaysGroupInOrderThenRandomGroupsUntilClosed()
     {
         Form2 main = TestEnv.FreshMain();
         using var closer = new TestEnv.ModalCloser();
-        Directory.CreateDirectory(Path.GetDirectoryName(Sound("")));
+        Directory.CreateDirectory(SoundDir);
         File.WriteAllText(Sound("l1.wav"), "RIFF");
         File.WriteAllText(Sound("l3.wav"), "RIFF");
         // a group whose order (l_index) differs from the lights' numbers: l3, then l1 with a
@@ -97,7 +99,7 @@ public class LineSysTests
         string bak = "/SDMMC/kbss3bak", journal = Path.Combine(TestEnv.Dir, "appdata.db-journal");
         Directory.CreateDirectory("/SDMMC");
         if (Directory.Exists(bak)) Directory.Delete(bak, true);
-        Directory.CreateDirectory(Path.GetDirectoryName(Sound("")));
+        Directory.CreateDirectory(SoundDir);
         File.WriteAllText(Sound("a.wav"), "RIFF a");
         var form = new systemset();
         try
