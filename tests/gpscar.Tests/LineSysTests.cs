@@ -36,29 +36,37 @@ public class LineSysTests
         main.runsql("insert into n_light_mx2(bh,a02,l_index) values (1,3,0),(1,1,1),(1,2,2)");
 
         var form = new line { Text = main.Button2.Text };
-        form.Show();
-        Button group = form.Panel1.Controls.OfType<Button>().Single();
-        Assert.Equal("考试组", group.Text);
-        var sw = Stopwatch.StartNew();
-        group.PerformClick();
-        Assert.False(form.Panel1.Enabled);
-        Assert.True(TestEnv.Pump(() => form.Panel1.Enabled, 10000), "the group did not finish");
-        Assert.True(sw.ElapsedMilliseconds >= 1000, "no pause after l1");
-        Assert.Equal(new[] { "l3.wav", "l1.wav" }, Played());
-        Assert.Equal(new[] { "开前照灯" }, Spoken());
+        try
+        {
+            form.Show();
+            Button group = form.Panel1.Controls.OfType<Button>().Single();
+            Assert.Equal("考试组", group.Text);
+            var sw = Stopwatch.StartNew();
+            group.PerformClick();
+            Assert.False(form.Panel1.Enabled);
+            Assert.True(TestEnv.Pump(() => form.Panel1.Enabled, 10000), "the group did not finish");
+            Assert.True(sw.ElapsedMilliseconds >= 1000, "no pause after l1");
+            Assert.Equal(new[] { "l3.wav", "l1.wav" }, Played());
+            Assert.Equal(new[] { "开前照灯" }, Spoken());
 
-        // 循环随机播放 is offered again once the group has played, and plays groups one after another
-        Assert.True(form.Button2.Enabled);
-        form.Button2.PerformClick();
-        Assert.Equal("停止", form.Button2.Text);
-        Assert.True(TestEnv.Pump(() => Played().Length == 4, 10000), "random play played nothing");
-        // closing during l1's pause stops it: the spoken light after the pause never comes
-        form.Button1.PerformClick();
-        Assert.True(form.IsDisposed);
-        Thread.Sleep(1500);
-        Assert.Single(Spoken());
-        Assert.Equal(4, Played().Length);
-        Assert.Empty(closer.Seen);
+            // 循环随机播放 is offered again once the group has played, and plays groups one after another
+            Assert.True(form.Button2.Enabled);
+            form.Button2.PerformClick();
+            Assert.Equal("停止", form.Button2.Text);
+            Assert.True(TestEnv.Pump(() => Played().Length == 4, 10000), "random play played nothing");
+            // closing during l1's pause stops it: the spoken light after the pause never comes
+            form.Button1.PerformClick();
+            Assert.True(form.IsDisposed);
+            Thread.Sleep(1500);
+            Assert.Single(Spoken());
+            Assert.Equal(4, Played().Length);
+            Assert.Empty(closer.Seen);
+        }
+        finally
+        {
+            // a player left running would keep the test process alive
+            if (!form.IsDisposed) form.Close();
+        }
     }
 
     [Fact]
