@@ -26,7 +26,14 @@ public static class TestEnv
     {
         Environment.SetEnvironmentVariable("COREDLL_SOUND_LOG", SoundLog);
         Environment.SetEnvironmentVariable("TTS_LOG", SpeechLog);
-        File.Copy(Path.Combine(Dir, "appdata.db"), Pristine, true);
+        // made from the build's SQL: the appdata.db beside gpscar.exe keeps what earlier runs wrote
+        File.Delete(Pristine);
+        using (var db = new System.Data.SQLite.SQLiteConnection("Data Source=" + Pristine))
+        {
+            db.Open();
+            using var cmd = new System.Data.SQLite.SQLiteCommand(File.ReadAllText(Path.Combine(Dir, "appdata.sql")), db);
+            cmd.ExecuteNonQuery();
+        }
     }
 
     /// <summary>A new main screen (not shown) on a fresh copy of the shipped appdata.db, with the
