@@ -7,7 +7,7 @@ Imports System.Reflection
 Imports System.Runtime.InteropServices
 Imports System.ComponentModel
 Public Class Form1
-    Dim apppath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase.ToString())
+    Dim apppath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
     ''' <summary>
     ''' The question bank file tk sits in the program's own directory.
     ''' </summary>
@@ -41,7 +41,7 @@ Public Class Form1
             ' Going back stops at question 1; errors from the move are swallowed.
             If t_dangqan.Text > 1 And Panel3.Controls.Count > 0 Then
                 t_dangqan.Text = CInt(t_dangqan.Text - 1)
-                st_click(CType(Panel3.Controls(t_dangqan.Text - 1), Button), e)
+                st_click(CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button), e)
             End If
 
         Catch ex As Exception
@@ -347,7 +347,7 @@ ByVal FunctionName As String) As Object
                 ' t_dangqan.Text is converted to a number implicitly.
                 If t_dangqan.Text < 100 And Panel3.Controls.Count > 0 Then
                     t_dangqan.Text = CInt(t_dangqan.Text + 1)
-                    st_click(CType(Panel3.Controls(t_dangqan.Text - 1), Button), e)
+                    st_click(CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button), e)
                 End If
             Catch ex As Exception
 
@@ -356,7 +356,7 @@ ByVal FunctionName As String) As Object
             Try
                 If t_dangqan.Text < 50 And Panel3.Controls.Count > 0 Then
                     t_dangqan.Text = CInt(t_dangqan.Text + 1)
-                    st_click(CType(Panel3.Controls(t_dangqan.Text - 1), Button), e)
+                    st_click(CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button), e)
                 End If
             Catch ex As Exception
 
@@ -430,7 +430,7 @@ ByVal FunctionName As String) As Object
                         If t_dangqan.Text < 100 And Panel3.Controls.Count > 0 Then
                             t_dangqan.Text = CInt(t_dangqan.Text)
 
-                            st_click(CType(Panel3.Controls(t_dangqan.Text - 1), Button), e)
+                            st_click(CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button), e)
                         End If
                     Catch ex As Exception
                     End Try
@@ -469,7 +469,7 @@ ByVal FunctionName As String) As Object
                     Try
                         If t_dangqan.Text < 50 And Panel3.Controls.Count > 0 Then
                             t_dangqan.Text = CInt(t_dangqan.Text)
-                            st_click(CType(Panel3.Controls(t_dangqan.Text - 1), Button), e)
+                            st_click(CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button), e)
                         End If
                     Catch ex As Exception
                     End Try
@@ -1005,7 +1005,7 @@ ByVal FunctionName As String) As Object
                         Try
                             If t_dangqan.Text < 100 And Panel3.Controls.Count > 0 Then
                                 t_dangqan.Text = CInt(t_dangqan.Text + 1)
-                                st_click(CType(Panel3.Controls(t_dangqan.Text - 1), Button), e)
+                                st_click(CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button), e)
                             End If
                         Catch ex As Exception
 
@@ -1050,7 +1050,7 @@ ByVal FunctionName As String) As Object
                         Try
                             If t_dangqan.Text < 100 And Panel3.Controls.Count > 0 Then
                                 t_dangqan.Text = CInt(t_dangqan.Text + 1)
-                                st_click(CType(Panel3.Controls(t_dangqan.Text - 1), Button), e)
+                                st_click(CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button), e)
                             End If
                         Catch ex As Exception
 
@@ -1065,13 +1065,13 @@ ByVal FunctionName As String) As Object
                 ' and t_dangqan - 1 is marked as well.
                 If ismn = False Then
                     If Panel3.Controls.Count = t_dangqan.Text Then
-                        CType(Panel3.Controls(t_dangqan.Text - 1), Button).BackColor = Color.Red
-                        CType(Panel3.Controls(t_dangqan.Text - 2), Button).BackColor = Color.Red
+                        CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button).BackColor = Color.Red
+                        CType(Panel3.Controls(CInt(t_dangqan.Text - 2)), Button).BackColor = Color.Red
                     Else
-                        CType(Panel3.Controls(t_dangqan.Text - 2), Button).BackColor = Color.Red
+                        CType(Panel3.Controls(CInt(t_dangqan.Text - 2)), Button).BackColor = Color.Red
                     End If
                 Else
-                    CType(Panel3.Controls(t_dangqan.Text - 1), Button).BackColor = Color.Red
+                    CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button).BackColor = Color.Red
                 End If
 
             End If

@@ -6,7 +6,7 @@ Imports System.Drawing.Imaging
 Imports System.Text
 Imports System.Security.Cryptography
 Public Class Form2
-    Dim apppath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase.ToString())
+    Dim apppath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
     Dim conn As New SQLite.SQLiteConnection("Data Source=" & apppath & "\tk;Version=3;Password=YOUR_DB_PASSWORD")
     Dim tklist As New List(Of k1)
     Dim testms As Int16 = 0 '0是正常测试，2c测试，4课四
