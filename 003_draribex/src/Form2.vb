@@ -789,7 +789,7 @@ Public Class Form2
             Panel4.Visible = True
             Panel5.Visible = False
             PictureBox1.Visible = True
-            PictureBox1.Image = New Bitmap(src)
+            PictureBox1.Image = New Bitmap(src.Replace("\", Path.DirectorySeparatorChar))
         End If
     End Sub
     Private Sub newtime_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles newtime.Tick
