@@ -59,9 +59,11 @@ Public Class Form2Tests
         p.UseShellExecute = False
         p.RedirectStandardOutput = True
         Using pr As Process = Process.Start(p)
-            Dim output As String = pr.StandardOutput.ReadToEnd()
-            Assert.True(pr.WaitForExit(60000))
-            Assert.Contains("IOCTL_HAL_GET_DEVICEID is not supported on this device", output)
+            Dim output As Threading.Tasks.Task(Of String) = pr.StandardOutput.ReadToEndAsync()
+            Dim ended As Boolean = pr.WaitForExit(60000)
+            If Not ended Then pr.Kill()
+            Assert.True(ended)
+            Assert.Contains("IOCTL_HAL_GET_DEVICEID is not supported on this device", output.Result)
         End Using
     End Sub
 
@@ -72,6 +74,7 @@ Public Class Form2Tests
             Dim tk As List(Of k1) = Paper(f)
             Assert.Equal(100, tk.Count)
             Assert.Equal(100, Ctl(Of Panel)(f, "Panel3").Controls.Count)
+            Assert.Equal("100", Question(f, 99).Text)
             Assert.Equal(100, tk.Select(Function(q) q.bh).Distinct().Count())
             Assert.True(tk.Take(60).All(Function(q) q.t_class = 1 And q.bz = "km1"))
             Assert.True(tk.Skip(60).All(Function(q) q.t_class = 3 And q.bz = "km1"))
@@ -118,18 +121,23 @@ Public Class Form2Tests
     Public Sub PracticeModeShowsTheKeyAndPlaysTheSound()
         Dim log As String = Path.GetTempFileName()
         Environment.SetEnvironmentVariable("COREDLL_SOUND_LOG", log)
-        Using f As New Form2
-            Press(f, "Button7")
-            Assert.Equal("模拟模式", Text(f, "Button7"))
-            Press(f, "Button8")
-            Dim key As String = Paper(f)(0).answer
-            Answer(f, key)
-            Assert.Equal("1", Text(f, "t_dangqan"))
-            Assert.Equal(key, Text(f, "t_daan"))
-            Answer(f, Wrong(key))
-            Assert.Equal(Wrong(key), Text(f, "t_yida"))
-        End Using
+        Try
+            Using f As New Form2
+                Press(f, "Button7")
+                Assert.Equal("模拟模式", Text(f, "Button7"))
+                Press(f, "Button8")
+                Dim key As String = Paper(f)(0).answer
+                Answer(f, key)
+                Assert.Equal("1", Text(f, "t_dangqan"))
+                Assert.Equal(key, Text(f, "t_daan"))
+                Answer(f, Wrong(key))
+                Assert.Equal(Wrong(key), Text(f, "t_yida"))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("COREDLL_SOUND_LOG", Nothing)
+        End Try
         Dim played As String() = File.ReadAllLines(log)
+        File.Delete(log)
         Assert.Equal(New String() {Path.Combine(dir, "ok.wav"), Path.Combine(dir, "Error.wav")}, played)
     End Sub
 
