@@ -556,6 +556,7 @@ namespace gpscar
 		private void SetWindowText()
 		{
 			Panel1.Enabled = true;
+			Button2.Enabled = true;
 		}
 		public void playsitetimetb()
 		{
