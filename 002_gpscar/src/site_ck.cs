@@ -196,9 +196,8 @@ namespace gpscar
 				Module1.zmsg("未选中！");
 				return;
 			}
-			// Codes 2 and 3 are refused here; the first test trims the text, the second compares
-			// it untrimmed.
-			if (TextBox1.Text.Trim() == "2" || TextBox1.Text == "3")
+			// Codes 2 and 3 are refused here, compared trimmed as the delete below takes them.
+			if (TextBox1.Text.Trim() == "2" || TextBox1.Text.Trim() == "3")
 			{
 				Module1.zmsg("默认不可删！");
 				return;

@@ -1,0 +1,337 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Xunit;
+
+namespace gpscar.Tests;
+
+/// <summary>The lights (灯光设置) and sites (站点设置) jobs of the quick-settings screen, driven
+/// through setting's own handlers and the dialogs they open.</summary>
+public class LightsSitesTests
+{
+    /// <summary>While in use, answers the modal boxes the screens open: a MessageBox gets Answer
+    /// and its text goes to Messages; any other dialog gets the next queued step, then is closed
+    /// unless the step closed it.</summary>
+    private sealed class Dialogs : IDisposable
+    {
+        public readonly List<string> Messages = new List<string>();
+        public DialogResult Answer = DialogResult.OK;
+        private readonly Queue<Action<Form>> steps = new Queue<Action<Form>>();
+        private readonly HashSet<Form> seen = new HashSet<Form>();
+        private readonly Timer timer = new Timer { Interval = 30 };
+        private Exception error;
+
+        public Dialogs()
+        {
+            timer.Tick += Tick;
+            timer.Start();
+        }
+
+        public Dialogs Then<T>(Action<T> step) where T : Form
+        {
+            steps.Enqueue(f => step((T)f));
+            return this;
+        }
+
+        private void Tick(object sender, EventArgs e)
+        {
+            Form f = TestEnv.OpenForms().LastOrDefault(x => x.Modal && !seen.Contains(x));
+            if (f == null || !seen.Add(f)) return;
+            object text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(f);
+            if (text != null)
+            {
+                Messages.Add((string)text);
+                f.DialogResult = Answer;
+                return;
+            }
+            Action<Form> step = steps.Count > 0 ? steps.Dequeue() : null;
+            // Run outside the tick: the timer does not tick again until its handler returns,
+            // and a step may open boxes of its own.
+            f.BeginInvoke((Action)(() =>
+            {
+                try
+                {
+                    Assert.True(step != null, "no step for " + f.GetType().Name);
+                    step(f);
+                }
+                catch (Exception ex)
+                {
+                    error ??= ex;
+                }
+                if (!f.IsDisposed && f.DialogResult == DialogResult.None) f.Close();
+            }));
+        }
+
+        public void Dispose()
+        {
+            timer.Dispose();
+            if (error != null) throw new Exception("dialog step failed", error);
+            Assert.Empty(steps);
+        }
+    }
+
+    private static DataTable Sql(string query) => Form2.Default.runsqltb(query);
+
+    private static string Column(string query) =>
+        string.Join(",", Sql(query).Rows.Cast<DataRow>().Select(r => Convert.ToString(r[0])));
+
+    /// <summary>Makes sound\name.wav beside the program (the sound stand-in checks it exists).</summary>
+    private static string SoundFile(string name)
+    {
+        string dir = Path.Combine(TestEnv.Dir, "sound");
+        Directory.CreateDirectory(dir);
+        File.WriteAllBytes(Path.Combine(dir, name + ".wav"), new byte[44]);
+        return Path.Combine(dir, name + ".wav");
+    }
+
+    private static Button ButtonOf(Panel panel, string text) =>
+        panel.Controls.OfType<Button>().Single(b => b.Text == text);
+
+    // Job 5: lights are added (lh_add), gathered into a new group (f_text), moved, saved in
+    // their new order, one taken out, and the group deleted; the play mode goes to b23.
+    [Fact]
+    public void LightGroupIsMadeOrderedAndDeleted()
+    {
+        TestEnv.FreshMain();
+        var s = new setting();
+        using var d = new Dialogs();
+        s.Button18_Click(null, EventArgs.Empty);
+        d.Then<lh_add>(f =>
+        {
+            foreach (var (name, wav) in new[] { ("左转", "zz"), ("右转", "yz"), ("远光", "yg") })
+            {
+                f.TextBox6.Text = name;
+                f.TextBox4.Text = wav;
+                f.Button2_Click(null, EventArgs.Empty);
+            }
+            f.Button3_Click_1(null, EventArgs.Empty);
+        });
+        s.Button27_Click(null, EventArgs.Empty);
+        Assert.Equal("左转,右转,远光", string.Join(",", s.Panel8.Controls.OfType<Button>().Select(b => b.Text)));
+
+        d.Then<f_text>(f => f.Button1_Click(null, EventArgs.Empty));
+        s.Button19_Click(null, EventArgs.Empty);
+        Assert.Equal("灯光组1|1", s.Label15.Text);
+        Assert.Equal("灯光组1", Column("select lh_name from n_light where bh=1"));
+
+        foreach (Button b in s.Panel8.Controls.OfType<Button>().ToList()) s.lh_click(b, EventArgs.Empty);
+        s.ListBox2.SelectedIndex = 2;
+        s.Button22_Click(null, EventArgs.Empty);
+        s.Button20_Click(null, EventArgs.Empty);
+        const string group = "select l_name from n_light_mx2 g join n_light_mx m on g.a02=m.a02 where g.bh=1 order by g.l_index";
+        Assert.Equal("左转,远光,右转", Column(group));
+
+        s.ListBox2.SelectedIndex = 0;
+        s.Button24_Click(null, EventArgs.Empty);
+        Assert.Equal("远光,右转", Column(group));
+        s.ListBox2.SelectedIndex = -1;
+        s.Button21_Click(null, EventArgs.Empty);
+        Assert.Equal(2, s.ListBox2.Items.Count);
+
+        d.Then<f_text>(f => f.Button1_Click(null, EventArgs.Empty));
+        s.Button19_Click(null, EventArgs.Empty);
+        Assert.Equal("灯光组2|2", s.Label15.Text);
+        Assert.Empty(s.ListBox2.Items);
+
+        s.ComboBox1.SelectedIndex = 1;
+        Assert.Equal("1", Column("select set_vlues from system_set where set_name='b23'"));
+        Assert.Equal(1, Module1.lh_playmood);
+
+        s.lh_z_click(ButtonOf(s.Panel7, "灯光组1"), EventArgs.Empty);
+        s.Button25_Click(null, EventArgs.Empty);
+        Assert.Equal("灯光组2", Column("select lh_name from n_light"));
+        Assert.Equal("0", Column("select count(*) from n_light_mx2"));
+        Assert.Equal("第一组", s.Label15.Text);
+    }
+
+    // Job 5: with no group chosen a light's button plays it; 修改灯光 (site_chang in light mode)
+    // saves name, pause and announce type, which the next play follows; 删除灯光 deletes it.
+    [Fact]
+    public void LightIsPlayedChangedAndDeleted()
+    {
+        TestEnv.FreshMain();
+        string wav = SoundFile("yz");
+        var s = new setting();
+        using var d = new Dialogs();
+        d.Then<lh_add>(f =>
+        {
+            f.TextBox6.Text = "右转";
+            f.TextBox4.Text = "yz";
+            f.Button19_Click_1(null, EventArgs.Empty);
+            f.Button2_Click(null, EventArgs.Empty);
+            f.Button3_Click_1(null, EventArgs.Empty);
+        });
+        s.Button27_Click(null, EventArgs.Empty);
+        Button light = ButtonOf(s.Panel8, "右转");
+        s.lh_click(light, EventArgs.Empty);
+        Assert.True(TestEnv.Pump(() => File.ReadAllText(TestEnv.SoundLog).Contains(wav)));
+        Assert.Equal("1|yz|停顿6秒", s.Label17.Text);
+
+        d.Then<site_chang>(f =>
+        {
+            Assert.Equal("右转|6", f.TextBox6.Text + "|" + f.TextBox1.Text);
+            f.TextBox6.Text = "右转灯";
+            f.Button8_Click(null, EventArgs.Empty);
+            f.Button1_Click_1(null, EventArgs.Empty);
+            f.Button2_Click(null, EventArgs.Empty);
+        });
+        s.Button37_Click(null, EventArgs.Empty);
+        Assert.Equal("右转灯|7|1", Column("select l_name||'|'||mm||'|'||lhtype from n_light_mx"));
+        s.lh_click(light, EventArgs.Empty);
+        Assert.True(TestEnv.Pump(() => File.ReadAllText(TestEnv.SpeechLog) == "yz" + Environment.NewLine));
+
+        s.Button26_Click(null, EventArgs.Empty);
+        Assert.Equal("0", Column("select count(*) from n_light_mx"));
+        Assert.Empty(s.Panel8.Controls);
+    }
+
+    // Job 6: 新增 (lh_add in site mode) takes its sound from the list (sitelist, played there),
+    // the site's button announces it, the announce type goes to b2, 修改 (site_chang) saves it.
+    [Fact]
+    public void SiteIsAddedAnnouncedAndChanged()
+    {
+        TestEnv.FreshMain();
+        string wav = SoundFile("qd");
+        var s = new setting();
+        using var d = new Dialogs();
+        s.Button28_Click(null, EventArgs.Empty);
+        Assert.Equal("2|语音库2", s.ComboBox3.Text);
+        d.Then<lh_add>(f =>
+        {
+            f.ComboBox3.SelectedIndex = 0;
+            f.Button1_Click(null, EventArgs.Empty);
+            f.Button2_Click(null, EventArgs.Empty);
+            f.Button3_Click_1(null, EventArgs.Empty);
+        }).Then<sitelist>(f =>
+        {
+            f.ListBox1.SelectedItem = "qd.wav";
+            f.Button3_Click(null, EventArgs.Empty);
+            f.Button1_Click(null, EventArgs.Empty);
+        });
+        s.Button31_Click(null, EventArgs.Empty);
+        Assert.Equal("qd|qd|2|0", Column("select sitename||'|'||sitewav||'|'||b1||'|'||sitewavtype from site where a0188=1"));
+        Assert.Equal(wav, File.ReadAllText(TestEnv.SoundLog).Trim());
+
+        s.site_click(ButtonOf(s.Panel9, "qd"), EventArgs.Empty);
+        Assert.Equal("qd|1", s.Label19.Text);
+        Assert.True(TestEnv.Pump(() => File.ReadAllLines(TestEnv.SoundLog).Length == 2));
+        s.ComboBox2.SelectedIndex = 4;
+        Assert.Equal("4", Column("select b2 from site"));
+        Assert.Equal(System.Drawing.Color.LightCoral, ButtonOf(s.Panel9, "qd").BackColor);
+
+        d.Then<site_chang>(f =>
+        {
+            Assert.Equal("qd|2|语音库2", f.TextBox6.Text + "|" + f.ComboBox3.Text);
+            f.TextBox6.Text = "起点";
+            f.Button1_Click_1(null, EventArgs.Empty);
+            f.Button2_Click(null, EventArgs.Empty);
+        });
+        s.Button36_Click(null, EventArgs.Empty);
+        Assert.Equal("起点|2|1", Column("select sitename||'|'||b1||'|'||sitewavtype from site"));
+    }
+
+    // Job 6: 设置 opens the list of the announce type: the timed list (site_time) takes sites from
+    // the picker, moves one and saves the order, after which its rows are still found; the night
+    // list keeps them in a group; 自动结束 opens site_zdwc; 删除 deletes a site with its rules.
+    [Fact]
+    public void SiteListsAreKeptAndGoWithTheSite()
+    {
+        TestEnv.FreshMain();
+        Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,sitewavtype) values (1,'起点','qd','2',0),(2,'左转','zz','2',1)");
+        Form2.Default.runsql("insert into judge_auto(judge_id,a0188) values (1,1)");
+        Form2.Default.runsql("insert into site_judge(a03,site_bh,judge_id) values (1,1,1)");
+        var s = new setting();
+        using var d = new Dialogs();
+        s.Button28_Click(null, EventArgs.Empty);
+        s.site_click(ButtonOf(s.Panel9, "起点"), EventArgs.Empty);
+        s.ComboBox2.SelectedIndex = 1;
+        Assert.True(s.Button35.Enabled);
+        d.Then<site_time>(f =>
+        {
+            Assert.Equal("按时播报设置", f.Text);
+            f.Button1_Click_1(null, EventArgs.Empty);
+            f.Button1_Click_1(null, EventArgs.Empty);
+            f.ListBox1.SelectedIndex = 1;
+            f.Button8_Click_1(null, EventArgs.Empty);
+            f.Button10_Click_1(null, EventArgs.Empty);
+            f.ListBox1.SelectedIndex = 1;
+            f.Button13_Click_1(null, EventArgs.Empty);
+        }).Then<site>(p => ButtonOf(p.Panel1, "左转").PerformClick())
+          .Then<site>(p => ButtonOf(p.Panel1, "起点").PerformClick());
+        s.Button35_Click(null, EventArgs.Empty);
+        Assert.Equal("1,0,0,4", Column("select a02||','||l_index||','||b1||','||mm from site_time"));
+        Assert.DoesNotContain(d.Messages, m => m.Contains("失败"));
+
+        s.ComboBox2.SelectedIndex = 3;
+        d.Then<site_zdwc>(f => Assert.Equal("起点|1", f.label4.Text));
+        s.Button35_Click(null, EventArgs.Empty);
+
+        s.site_click(ButtonOf(s.Panel9, "左转"), EventArgs.Empty);
+        s.ComboBox2.SelectedIndex = 2;
+        d.Then<site_time>(f =>
+        {
+            Assert.True(f.Panel1.Visible);
+            f.Button1_Click_1(null, EventArgs.Empty);
+        }).Then<site>(p => ButtonOf(p.Panel1, "起点").PerformClick());
+        s.Button35_Click(null, EventArgs.Empty);
+        Assert.Equal("2,1,1", Column("select a0188||','||a02||','||b1 from site_time where a0188=2"));
+
+        s.site_click(ButtonOf(s.Panel9, "起点"), EventArgs.Empty);
+        s.Button30_Click(null, EventArgs.Empty);
+        Assert.Equal("左转", Column("select sitename from site"));
+        Assert.Equal("0,0,0", Column("select (select count(*) from judge_auto)||','||(select count(*) from site_judge)||','||(select count(*) from site_time where a0188=1)"));
+    }
+
+    // Job 6: 语音库 (site_ck): a library is added, renamed, made the default and deleted.
+    [Fact]
+    public void VoiceLibraryIsAddedRenamedMadeDefaultAndDeleted()
+    {
+        TestEnv.FreshMain();
+        var s = new setting();
+        using var d = new Dialogs();
+        const string lib = "select c_name||','||isend||','||ismen from site_class where a21=5";
+        d.Then<site_ck>(f =>
+        {
+            f.TextBox1.Text = "5";
+            f.TextBox2.Text = "夜间库";
+            f.ComboBox1.Text = "启用";
+            f.Button1_Click(null, EventArgs.Empty);
+            Assert.Equal("夜间库,1,0", Column(lib));
+            ButtonOf(f.Panel1, "夜间库").PerformClick();
+            Assert.Equal("5|启用", f.TextBox1.Text + "|" + f.ComboBox1.Text);
+            f.TextBox2.Text = "夜库";
+            f.Button2_Click(null, EventArgs.Empty);
+            ButtonOf(f.Panel1, "夜库").PerformClick();
+            f.Button4_Click_1(null, EventArgs.Empty);
+            Assert.Equal("夜库,1,1", Column(lib));
+            Assert.Equal("5", Column("select a21 from site_class where ismen"));
+            f.Button3_Click(null, EventArgs.Empty);
+            Assert.Equal("", Column(lib));
+        });
+        s.Button41_Click(null, EventArgs.Empty);
+        Assert.Equal("2|语音库2,3|语音库3", string.Join(",", s.ComboBox3.Items.Cast<string>()));
+    }
+
+    // The libraries 2 and 3 and a library that still holds sites can't be deleted.
+    [Fact]
+    public void KeptVoiceLibrariesAreNotDeleted()
+    {
+        TestEnv.FreshMain();
+        Form2.Default.runsql("insert into site_class(a21,c_name,isend,ismen) values (5,'夜间库',1,0)");
+        Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1) values (1,'起点','qd','5')");
+        using var d = new Dialogs();
+        var ck = new site_ck();
+        foreach (var (code, name) in new[] { ("2", "语音库2"), ("3 ", "语音库3"), ("5", "夜间库") })
+        {
+            ck.TextBox1.Text = code;
+            ck.TextBox2.Text = name;
+            ck.Button3_Click(null, EventArgs.Empty);
+        }
+        Assert.Equal(new[] { "默认不可删！", "默认不可删！", "此类下有站点，不能删除" }, d.Messages);
+        Assert.Equal("3", Column("select count(*) from site_class"));
+    }
+}
