@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.Data;
+using System.Linq;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using Microsoft.WindowsCE.Forms;
@@ -499,9 +500,9 @@ namespace gpscar
                     Module1.zmsg("未定位或车速小于0！更新完成后《更新》界面中更新GPS坐标！！");
                 }
 
-                // The new stop takes l_index equal to the current item count, which puts it last.
-                // bz2 and bz5 are stored as 0 and bz4 as 1.
-                if ((Form2.Default.runsql("insert into line_mx(a01,a0188,gps1,gps2,mood,type,l_index,gps3,bz1,bz2,bz5,bz4)values('" + sqlq(linestr2.Trim()) + "','" + sqlq(site2.Label1.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g1)) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g2)) + "',1,'正常','" + this.ListBox1.Items.Count+ "','" + Module1.newgps.g3 + "','" + sqlq(Label28.Text.Trim()) + "',0,0,1) ") >= 1) == false)
+                // The new stop takes the l_index after the highest one listed, which puts it last
+                // even when a deleted stop left a gap. bz2 and bz5 are stored as 0 and bz4 as 1.
+                if ((Form2.Default.runsql("insert into line_mx(a01,a0188,gps1,gps2,mood,type,l_index,gps3,bz1,bz2,bz5,bz4)values('" + sqlq(linestr2.Trim()) + "','" + sqlq(site2.Label1.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g1)) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g2)) + "',1,'正常','" + this.ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max() + "','" + Module1.newgps.g3 + "','" + sqlq(Label28.Text.Trim()) + "',0,0,1) ") >= 1) == false)
                 {
                     Module1.zmsg("失败" + ((Button)sender).Text);
                     return;
