@@ -187,6 +187,9 @@ namespace gpscar {
         }
         
         public void qh_tb(System.Windows.Forms.TabPage tb) {
+            // The focus leaves the clicked button first: under Mono, clearing the page that holds it
+            // moves the focus into the emptied TabControl, which throws.
+            this.ActiveControl = this.TabControl1;
             this.TabControl1.TabPages.Clear();
             this.TabControl1.TabPages.Add(this.TabPage1);
             this.TabControl1.TabPages.Add(tb);

@@ -84,6 +84,13 @@ public class RoutesTests
     private static Module1.c_gps Fix(string status, decimal course) =>
         new Module1.c_gps { gA = status, g1 = 11322.5678m, g2 = 2233.1234m, g3 = course, speed = 36m };
 
+    /// <summary>Clicks as a user does: the button takes the focus first.</summary>
+    private static void Click(Button b)
+    {
+        b.Focus();
+        b.PerformClick();
+    }
+
     private static Button Find(Control panel, string text) => panel.Controls.OfType<Button>().First(b => b.Text == text);
 
     /// <summary>The stops of route a01 in order, as "a0188@l_index".</summary>
@@ -100,7 +107,7 @@ public class RoutesTests
             Assert.True(f.CheckBox1.Visible && f.CheckBox1.Checked);
             f.Button1.PerformClick();
         });
-        s.Button1.PerformClick();
+        Click(s.Button1);
         Assert.Equal("线路2", s.Label2.Text);
         Assert.Same(s.TabPage2, s.TabControl1.SelectedTab);
         Assert.True(s.Timer2.Enabled);
@@ -132,7 +139,7 @@ public class RoutesTests
     {
         setting s = Open((1, "线路A", new[] { 1, 2 }), (2, "线路B", new[] { 2 }));
         using var answers = new Answers();
-        s.Button2.PerformClick();
+        Click(s.Button2);
         Assert.Equal(new[] { "线路A", "线路B" }, s.Panel3.Controls.OfType<Button>().Select(b => b.Text));
         Find(s.Panel3, "线路A").PerformClick();
         Assert.Equal(new[] { "确实要删除！线路A" }, answers.Said);
@@ -150,7 +157,7 @@ public class RoutesTests
         using var answers = new Answers()
             .On<site>(p => Find(p.Panel1, pick).PerformClick())
             .On<f_text>(f => { f.TextBox1.Text = "线路Z"; f.Button1.PerformClick(); });
-        s.Button4.PerformClick();
+        Click(s.Button4);
         Find(s.Panel5, "线路A").PerformClick();
         Assert.Equal("1|线路A", s.Label14.Text);
         Assert.Equal(new[] { "起步", "直行", "掉头" }, s.ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitename));
@@ -211,7 +218,7 @@ public class RoutesTests
     {
         setting s = Open((1, "线路A", new[] { 1, 2 }));
         using var answers = new Answers();
-        s.Button3.PerformClick();
+        Click(s.Button3);
         Find(s.Panel4, "线路A").PerformClick();
         Assert.Equal(new[] { "起步", "直行" }, s.Panel6.Controls.OfType<Button>().Select(b => b.Text));
         Find(s.Panel6, "直行").PerformClick();
@@ -233,7 +240,7 @@ public class RoutesTests
             f.TextBox9.Text = "1.5";
             f.Button1.PerformClick();
         });
-        s.Button47.PerformClick();
+        Click(s.Button47);
         Assert.Equal(new[] { 0.0012m, -0.0005m, 1.5m }, new[] { Module1.gps1, Module1.gps2, Module1.gps3 });
         Assert.Equal("0.0012|-0.0005|1.5", string.Join("|", Rows("select gps1,gps2,gps3 from gpswc").Rows[0].ItemArray));
         Assert.Empty(answers.Said);
@@ -244,10 +251,10 @@ public class RoutesTests
     {
         setting s = Open((1, "线路A", new[] { 1 }));
         using var answers = new Answers();
-        s.Button3.PerformClick();
+        Click(s.Button3);
         Find(s.Panel4, "线路A").PerformClick();
         s.Button12.PerformClick();
-        s.Button4.PerformClick();
+        Click(s.Button4);
         Find(s.Panel5, "线路A").PerformClick();
         s.ListBox1.SelectedIndex = 0;
         foreach (Module1.c_gps fix in new[] { Fix("V", 90m), Fix("A", 0m) })
@@ -266,7 +273,7 @@ public class RoutesTests
     {
         setting s = Open((1, "线路A", new[] { 1, 2, 3 }));
         using var answers = new Answers();
-        s.Button4.PerformClick();
+        Click(s.Button4);
         Find(s.Panel5, "线路A").PerformClick();
         s.ListBox1.SelectedIndex = 0;
         s.Button9.PerformClick();
