@@ -134,6 +134,9 @@ namespace gpscar {
             this.InitializeComponent();
             
             //Add any initialization after the InitializeComponent() call
+            // As on the device, where a control does not take its parent's font, only the tab
+            // captions are in the TabControl's large font; the pages keep the form's.
+            foreach (TabPage page in this.TabControl1.TabPages) { page.Font = this.Font; }
             if ((defaultInstance == null)) {
                 defaultInstance = this;
             }
