@@ -101,13 +101,14 @@ public class RoutesTests
     public void AddRouteThenAppendStopsWithMileage()
     {
         setting s = Open((1, "线路A", new[] { 1 }));
+        string proposed = null;
         using var answers = new Answers().On<f_text>(f =>
         {
-            Assert.Equal("线路2", f.TextBox1.Text);
-            Assert.True(f.CheckBox1.Visible && f.CheckBox1.Checked);
+            proposed = f.TextBox1.Text + "|" + (f.CheckBox1.Visible && f.CheckBox1.Checked);
             f.Button1.PerformClick();
         });
         Click(s.Button1);
+        Assert.Equal("线路2|True", proposed);
         Assert.Equal("线路2", s.Label2.Text);
         Assert.Same(s.TabPage2, s.TabControl1.SelectedTab);
         Assert.True(s.Timer2.Enabled);
@@ -232,15 +233,17 @@ public class RoutesTests
     public void AdvancedSettingsSaveGpsCorrections()
     {
         setting s = Open();
+        string shown = null;
         using var answers = new Answers().On<Form3>(f =>
         {
-            Assert.Equal("0", f.TextBox1.Text);
+            shown = f.TextBox1.Text + "|" + f.TextBox2.Text + "|" + f.TextBox9.Text;
             f.TextBox1.Text = "0.0012";
             f.TextBox2.Text = "-0.0005";
             f.TextBox9.Text = "1.5";
             f.Button1.PerformClick();
         });
         Click(s.Button47);
+        Assert.Equal("0|0|0", shown);
         Assert.Equal(new[] { 0.0012m, -0.0005m, 1.5m }, new[] { Module1.gps1, Module1.gps2, Module1.gps3 });
         Assert.Equal("0.0012|-0.0005|1.5", string.Join("|", Rows("select gps1,gps2,gps3 from gpswc").Rows[0].ItemArray));
         Assert.Empty(answers.Said);
