@@ -74,10 +74,18 @@ public class LightsSitesTests
         }
     }
 
-    private static DataTable Sql(string query) => Form2.Default.runsqltb(query);
+    /// <summary>快速设置 opened from a fresh main screen.</summary>
+    private static setting Settings()
+    {
+        Form2 main = TestEnv.FreshMain();
+        main.Show();
+        main.Button1.PerformClick();
+        return TestEnv.OpenForms().OfType<setting>().Single();
+    }
 
+    /// <summary>The first column of the query's rows, joined with commas.</summary>
     private static string Column(string query) =>
-        string.Join(",", Sql(query).Rows.Cast<DataRow>().Select(r => Convert.ToString(r[0])));
+        string.Join(",", Form2.Default.runsqltb(query).Rows.Cast<DataRow>().Select(r => Convert.ToString(r[0])));
 
     /// <summary>Makes sound\name.wav beside the program (the sound stand-in checks it exists).</summary>
     private static string SoundFile(string name)
@@ -96,8 +104,7 @@ public class LightsSitesTests
     [Fact]
     public void LightGroupIsMadeOrderedAndDeleted()
     {
-        TestEnv.FreshMain();
-        var s = new setting();
+        var s = Settings();
         using var d = new Dialogs();
         s.Button18_Click(null, EventArgs.Empty);
         d.Then<lh_add>(f =>
@@ -153,9 +160,8 @@ public class LightsSitesTests
     [Fact]
     public void LightIsPlayedChangedAndDeleted()
     {
-        TestEnv.FreshMain();
+        var s = Settings();
         string wav = SoundFile("yz");
-        var s = new setting();
         using var d = new Dialogs();
         d.Then<lh_add>(f =>
         {
@@ -194,9 +200,8 @@ public class LightsSitesTests
     [Fact]
     public void SiteIsAddedAnnouncedAndChanged()
     {
-        TestEnv.FreshMain();
+        var s = Settings();
         string wav = SoundFile("qd");
-        var s = new setting();
         using var d = new Dialogs();
         s.Button28_Click(null, EventArgs.Empty);
         Assert.Equal("2|语音库2", s.ComboBox3.Text);
@@ -240,11 +245,10 @@ public class LightsSitesTests
     [Fact]
     public void SiteListsAreKeptAndGoWithTheSite()
     {
-        TestEnv.FreshMain();
+        var s = Settings();
         Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,sitewavtype) values (1,'起点','qd','2',0),(2,'左转','zz','2',1)");
         Form2.Default.runsql("insert into judge_auto(judge_id,a0188) values (1,1)");
         Form2.Default.runsql("insert into site_judge(a03,site_bh,judge_id) values (1,1,1)");
-        var s = new setting();
         using var d = new Dialogs();
         s.Button28_Click(null, EventArgs.Empty);
         s.site_click(ButtonOf(s.Panel9, "起点"), EventArgs.Empty);
@@ -290,8 +294,7 @@ public class LightsSitesTests
     [Fact]
     public void VoiceLibraryIsAddedRenamedMadeDefaultAndDeleted()
     {
-        TestEnv.FreshMain();
-        var s = new setting();
+        var s = Settings();
         using var d = new Dialogs();
         const string lib = "select c_name||','||isend||','||ismen from site_class where a21=5";
         d.Then<site_ck>(f =>
