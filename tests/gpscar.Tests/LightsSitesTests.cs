@@ -290,7 +290,8 @@ public class LightsSitesTests
         Assert.Equal("0,0,0", Column("select (select count(*) from judge_auto)||','||(select count(*) from site_judge)||','||(select count(*) from site_time where a0188=1)"));
     }
 
-    // Job 6: 语音库 (site_ck): a library is added, renamed, made the default and deleted.
+    // Job 6: 语音库 (site_ck): a library is added disabled, renamed and enabled, made the default
+    // and deleted.
     [Fact]
     public void VoiceLibraryIsAddedRenamedMadeDefaultAndDeleted()
     {
@@ -301,12 +302,13 @@ public class LightsSitesTests
         {
             f.TextBox1.Text = "5";
             f.TextBox2.Text = "夜间库";
-            f.ComboBox1.Text = "启用";
+            f.ComboBox1.Text = "禁用";
             f.Button1_Click(null, EventArgs.Empty);
-            Assert.Equal("夜间库,1,0", Column(lib));
+            Assert.Equal("夜间库,0,0", Column(lib));
             ButtonOf(f.Panel1, "夜间库").PerformClick();
-            Assert.Equal("5|启用", f.TextBox1.Text + "|" + f.ComboBox1.Text);
+            Assert.Equal("5|禁用", f.TextBox1.Text + "|" + f.ComboBox1.Text);
             f.TextBox2.Text = "夜库";
+            f.ComboBox1.Text = "启用";
             f.Button2_Click(null, EventArgs.Empty);
             ButtonOf(f.Panel1, "夜库").PerformClick();
             f.Button4_Click_1(null, EventArgs.Empty);
