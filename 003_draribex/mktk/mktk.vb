@@ -1,9 +1,6 @@
 ' Build tool of draribex (not part of the program): runs a SQL script into a new SQLite
 ' database encrypted with the given password.
 ' Usage: mktk <script.sql> <database> <password>
-Imports System.Data.SQLite
-Imports System.IO
-
 Module mktk
     Function Main(ByVal args As String()) As Integer
         If args.Length <> 3 Then

@@ -1,5 +1,3 @@
-Imports System.IO
-
 Namespace Global.ImageCtrl
     ''' <summary>
     ''' A picture of ImageCtrl: the file it shows.

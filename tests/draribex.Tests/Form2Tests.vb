@@ -1,9 +1,3 @@
-Imports System.Data.SQLite
-Imports System.Diagnostics
-Imports System.IO
-Imports System.Reflection
-Imports draribex
-
 ''' <summary>
 ''' Drives Form2 as the program joins it, without its Load (the licence check), on the tk that
 ''' the build makes in the program folder.
