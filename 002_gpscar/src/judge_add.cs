@@ -267,7 +267,7 @@ namespace gpscar
         {
             carname = My.Resources.Resources.carname;
             // The folder holding the running assembly, used to locate psounds.
-            apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase.ToString()));
+            apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
 
             // This call is required by the Windows Form Designer.
             InitializeComponent();
