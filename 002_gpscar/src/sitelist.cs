@@ -134,9 +134,9 @@ namespace gpscar
             // A short index limits the listing to 32767 files before the counter overflows.
             for (short i = 0; i <= ff.Length - 1; i++)
             {
-                // Only the last path segment is listed, so Button3_Click rebuilds the full path
-                // from the same folder.
-                ListBox1.Items.Add((ff[i]).Split('\\')[ff[i].Split('\\').Length - 1]);
+                // Only the last path segment (after a backslash or a '/') is listed, so Button3_Click
+                // rebuilds the full path from the same folder.
+                ListBox1.Items.Add((ff[i]).Split('\\', '/')[ff[i].Split('\\', '/').Length - 1]);
             }
         }
         public void ListBox1_SelectedIndexChanged(System.Object sender, System.EventArgs e)
