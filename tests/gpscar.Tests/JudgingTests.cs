@@ -1,0 +1,219 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Xunit;
+
+namespace gpscar.Tests;
+
+/// <summary>Issue 4, jobs 7 and 8: judging items (judge) and auxiliary judging (jude_auto).</summary>
+public class JudgingTests
+{
+    /// <summary>Answers the modal boxes that open while in use, in the order they open, each with
+    /// the next action (OK when none is left), and keeps each box's caption|text. A box still open
+    /// 3 s after its answer is cancelled, so a failing job cannot hang the test.</summary>
+    private sealed class Answers : IDisposable
+    {
+        public readonly List<string> Seen = new List<string>();
+        private readonly Queue<Action<Form>> todo;
+        private readonly Dictionary<Form, DateTime> met = new Dictionary<Form, DateTime>();
+        private readonly Timer timer = new Timer { Interval = 50 };
+
+        public Answers(params Action<Form>[] actions)
+        {
+            todo = new Queue<Action<Form>>(actions);
+            timer.Tick += (s, e) =>
+            {
+                foreach (Form f in TestEnv.OpenForms().ToList())
+                {
+                    if (!f.Modal || !f.Visible) continue;
+                    if (met.TryGetValue(f, out DateTime at))
+                    {
+                        if (DateTime.Now - at > TimeSpan.FromSeconds(3)) f.DialogResult = DialogResult.Cancel;
+                        continue;
+                    }
+                    met[f] = DateTime.Now;
+                    Seen.Add(f.Text + "|" + f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(f));
+                    Action<Form> act = todo.Count > 0 ? todo.Dequeue() : Ok;
+                    f.BeginInvoke((Action)(() => act(f)));
+                }
+            };
+            timer.Start();
+        }
+
+        public void Dispose() => timer.Dispose();
+    }
+
+    private static void Ok(Form f) => f.DialogResult = DialogResult.OK;
+
+    private static void Wavs(params string[] names)
+    {
+        Directory.CreateDirectory(Path.Combine(TestEnv.Dir, "psounds"));
+        foreach (string n in names) File.WriteAllText(Path.Combine(TestEnv.Dir, "psounds", n + ".wav"), "");
+    }
+
+    private static string[] Played() => File.ReadAllLines(TestEnv.SoundLog).Select(Path.GetFileName).ToArray();
+
+    private static void Click(Panel panel, string text) => panel.Controls.OfType<Button>().First(b => b.Text == text).PerformClick();
+
+    private static string One(string sql) => Convert.ToString(Form2.Default.runsql2(sql));
+
+    [Fact]
+    public void Job7_JudgeGroupsItemsPlayAndSites()
+    {
+        Form2 main = TestEnv.FreshMain();
+        Wavs("yx", "c100", "c105");
+        main.runsql("insert into site(a0188,sitename) values(5,'路口')");
+        var j = new judge();
+        j.Show();
+        using var a = new Answers(
+            Ok, // 还没有分组！
+            f => { ((f_text)f).TextBox1.Text = "灯光"; ((f_text)f).Button1.PerformClick(); },
+            Ok, // 没有评判项目
+            f =>
+            {
+                var d = (judge_add)f;
+                d.Button1.PerformClick();
+                d.TextBox2.Text = "车轮压线";
+                d.TextBox5.Text = "100";
+                d.Button2.PerformClick();
+                d.Button3.PerformClick();
+            },
+            f => { var s = (sitelist)f; s.ListBox1.SelectedIndex = s.ListBox1.FindStringExact("yx.wav"); s.Button1.PerformClick(); },
+            Ok, // 成功
+            f => { var c = (judge_chang)f; c.Button1.PerformClick(); c.Button3.PerformClick(); });
+        j.TabControl1.SelectedIndex = 1;
+        j.Button2_Click(null, null);
+        Assert.Equal("1", One("select xh from judge_group where name='灯光'"));
+        Click(j.Panel2, "灯光");
+        Assert.Equal("1|灯光", j.Label4.Text);
+        j.Button4_Click(null, null);
+        Assert.Equal("1|yx|车轮压线|100|0|1", One("select bh||'|'||wav||'|'||text2||'|'||coufen2||'|'||j_default||'|'||j_group from judge_wav where name='yx'"));
+
+        Click(j.Panel3, "yx");
+        Assert.Equal(new[] { "yx.wav", "c100.wav" }, Played());
+        j.Button11_Click(null, null);
+        Assert.Equal("105", One("select coufen2 from judge_wav where bh=1"));
+        j.Button10_Click(null, null);
+        Assert.True(TestEnv.Pump(() => Played().Length == 4));
+        Assert.Equal(new[] { "yx.wav", "c105.wav" }, Played().Skip(2));
+        Assert.Equal("车轮压线|105", j.TextBox4.Text + "|" + j.TextBox3.Text);
+        j.Button10_Click(null, null);
+        Assert.Equal("播放一组", j.Button10.Text);
+
+        j.TabControl1.SelectedIndex = 2;
+        Click(j.Panel4, "路口");
+        Click(j.Panel5, "灯光");
+        j.ListView1.Items[0].Checked = true;
+        j.Button8_Click(null, null);
+        Assert.Equal("yx", j.ListView2.Items.Cast<ListViewItem>().Single().Text);
+        Assert.Equal("1", One("select isend from site_judge where site_bh=5 and judge_id=1"));
+        j.ListView2.Items[0].Checked = true;
+        j.Button9_Click(null, null);
+        Assert.Empty(j.ListView2.Items);
+        Assert.Equal("0", One("select count(*) from site_judge"));
+
+        j.Button5_Click(null, null);
+        j.Button3_Click(null, null);
+        Assert.Equal("0|0", One("select (select count(*) from judge_wav)||'|'||count(*) from judge_group"));
+        Assert.Equal(new[] { "还没有分组！", "没有评判项目", "成功", "确实要删除评判吗？，确保未在站点中添加过", "没有评判项目", "确实要删除分组吗？", "还没有分组！" },
+            a.Seen.Where(s => !s.EndsWith("|")).Select(s => s.Split('|')[1]));
+        j.Close();
+    }
+
+    [Fact]
+    public void Job7_Rules_GroupWithItemsStays_PlayingWaitsForTheExam()
+    {
+        Form2 main = TestEnv.FreshMain();
+        Wavs("yx", "c100");
+        main.runsql("insert into judge_group values(1,'组',1)");
+        main.runsql("insert into judge_wav(bh,name,wav,text2,coufen2,j_default,j_order,j_group,sien) values(1,'yx','yx','车轮压线','100',0,1,1,1)");
+        var j = new judge();
+        j.Show();
+        using var a = new Answers();
+        j.TabControl1.SelectedIndex = 1;
+        Click(j.Panel2, "组");
+        main.Timer1.Enabled = true;
+        j.Button10_Click(null, null);
+        j.Button7_Click(null, null);
+        main.Timer1.Enabled = false;
+        Assert.Empty(Played());
+        Assert.Equal("播放一组|全部播放", j.Button10.Text + "|" + j.Button7.Text);
+        j.Button3_Click(null, null);
+        Assert.Equal("1", One("select count(*) from judge_group"));
+        Assert.Equal(new[] { "|先停止考试", "|先停止考试", "|此分组里有评判，暂时不能删除" }, a.Seen);
+        j.Button7_Click(null, null);
+        Assert.True(TestEnv.Pump(() => Played().Length == 2));
+        Assert.Equal(new[] { "yx.wav", "c100.wav" }, Played());
+        j.Button7_Click(null, null);
+        j.Close();
+    }
+
+    [Fact]
+    public void Job8_AuxiliaryJudgingRulesVoiceParametersAndSwitch()
+    {
+        Form2 main = TestEnv.FreshMain();
+        main.runsql("insert into site(a0188,sitename,b1) values(5,'路口','2')");
+        main.runsql("insert into site(a0188,sitename,b1) values(6,'坡道','3')");
+        main.runsql("insert into judge_wav(bh,name,wav) values(7,'压线','yx')");
+        main.runsql("insert into judge_auto_cs values('1','限速','30,5','1','速度上限,秒')");
+        Action<Form> voice = f => { var w = (jude_wavlist)f; w.ListBox1.SelectedIndex = 0; w.Button1.PerformClick(); };
+        var u = new jude_auto();
+        using var a = new Answers(
+            voice,
+            f => { var c = (judge_cs)f; c.ListBox1.SelectedIndex = 0; c.Button1.PerformClick(); },
+            voice,
+            voice,
+            Ok, // 评判重复！
+            f => { var c = (judge_cs)f; c.TextBox1.Text = "40"; c.Button1.PerformClick(); },
+            Ok, Ok, Ok); // 修改, 停用, 删除
+        u.Show();
+        Assert.Equal("2|语音库2", u.ComboBox3.Text);
+        Assert.Equal(new[] { "全局评判", "路口" }, u.Panel1.Controls.OfType<Button>().Select(b => b.Text));
+
+        Click(u.Panel1, "全局评判");
+        u.Button6_Click(null, null);
+        Assert.Equal("7|压线", u.Label6.Text);
+        u.Button1_Click(null, null);
+        Assert.Equal("1\\30,5|限速", u.TextBox2.Text + "|" + u.TextBox4.Text);
+        u.Button9_Click(null, null);
+        Assert.Equal("1|限速|1\\30,5|7|1", One("select judge_id||'|'||j_gs||'|'||j_sql2||'|'||j_wav||'|'||j_isend from judge_auto where a0188=-1"));
+
+        Click(u.Panel1, "路口");
+        u.Button6_Click(null, null);
+        u.TextBox4.Text = "压线";
+        u.Button9_Click(null, null);
+        Click(u.Panel1, "路口");
+        u.Button6_Click(null, null);
+        u.TextBox4.Text = "压线";
+        u.Button9_Click(null, null);
+        Assert.Equal("1", One("select count(*) from judge_auto where a0188=5"));
+
+        Click(u.Panel3, "压线");
+        Assert.Equal("2|7|压线|停用评判", u.Label12.Text + "|" + u.Label6.Text + "|" + u.Button12.Text);
+        u.TextBox2.Text = "1\\30,5";
+        u.Button1_Click(null, null);
+        Assert.Equal("1\\40,5", u.TextBox2.Text);
+        u.Button10_Click(null, null);
+        Assert.Equal("1\\40,5", One("select j_sql2 from judge_auto where judge_id=2"));
+        Click(u.Panel1, "路口");
+        Click(u.Panel3, "限速");
+        u.Button12_Click(null, null);
+        Assert.Equal("0|启用评判", One("select j_isend+0 from judge_auto where judge_id=2") + "|" + u.Button12.Text);
+        u.Button11_Click(null, null);
+        Assert.Equal("0", One("select count(*) from judge_auto where a0188=5"));
+        Assert.Contains("|评判重复！", a.Seen);
+
+        u.Button5_Click(null, null);
+        Assert.Equal("1|1|禁用辅助评判功能", One("select set_vlues from system_set where set_name='b4'") + "|" + Module1.judeauto + "|" + u.Button5.Text);
+        u.Button5_Click(null, null);
+        Assert.Equal("0|0", One("select set_vlues from system_set where set_name='b4'") + "|" + Module1.judeauto);
+
+        u.ComboBox3.SelectedIndex = 1;
+        Assert.Equal(new[] { "全局评判", "坡道" }, u.Panel1.Controls.OfType<Button>().Select(b => b.Text));
+        Assert.Equal("3", One("select a21 from site_class where ismen=1"));
+        u.Close();
+    }
+}
