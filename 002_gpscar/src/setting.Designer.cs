@@ -134,6 +134,9 @@ namespace gpscar {
             this.InitializeComponent();
             
             //Add any initialization after the InitializeComponent() call
+            // As on the device, where a control does not take its parent's font, only the tab
+            // captions are in the TabControl's large font; the pages keep the form's.
+            foreach (TabPage page in this.TabControl1.TabPages) { page.Font = this.Font; }
             if ((defaultInstance == null)) {
                 defaultInstance = this;
             }
@@ -187,6 +190,9 @@ namespace gpscar {
         }
         
         public void qh_tb(System.Windows.Forms.TabPage tb) {
+            // The focus leaves the clicked button first: under Mono, clearing the page that holds it
+            // moves the focus into the emptied TabControl, which throws.
+            this.ActiveControl = this.TabControl1;
             this.TabControl1.TabPages.Clear();
             this.TabControl1.TabPages.Add(this.TabPage1);
             this.TabControl1.TabPages.Add(tb);
