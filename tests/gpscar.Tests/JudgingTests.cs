@@ -60,12 +60,25 @@ public class JudgingTests
 
     private static string One(string sql) => Convert.ToString(Form2.Default.runsql2(sql));
 
+    /// <summary>Opens 快速设置 from the main screen and clicks one of its buttons; returns the
+    /// captions of the boxes that opened (each closed with OK).</summary>
+    private static List<string> FromSetting(Form2 main, Action<setting> click)
+    {
+        main.Show();
+        Assert.True(TestEnv.Pump(() => main.Visible));
+        main.Button1.PerformClick();
+        using var a = new Answers();
+        click(TestEnv.OpenForms().OfType<setting>().Single());
+        return a.Seen;
+    }
+
     [Fact]
     public void Job7_JudgeGroupsItemsPlayAndSites()
     {
         Form2 main = TestEnv.FreshMain();
         Wavs("yx", "c100", "c105");
         main.runsql("insert into site(a0188,sitename) values(5,'路口')");
+        Assert.Equal(new[] { "评判|" }, FromSetting(main, s => s.Button34_Click(null, null)));
         var j = new judge();
         j.Show();
         using var a = new Answers(
@@ -159,6 +172,7 @@ public class JudgingTests
         main.runsql("insert into site(a0188,sitename,b1) values(6,'坡道','3')");
         main.runsql("insert into judge_wav(bh,name,wav) values(7,'压线','yx')");
         main.runsql("insert into judge_auto_cs values('1','限速','30,5','1','速度上限,秒')");
+        Assert.Equal(new[] { "辅助评判|" }, FromSetting(main, s => s.Button38_Click(null, null)));
         Action<Form> voice = f => { var w = (jude_wavlist)f; w.ListBox1.SelectedIndex = 0; w.Button1.PerformClick(); };
         var u = new jude_auto();
         using var a = new Answers(
