@@ -137,14 +137,21 @@ public class JudgingTests
     }
 
     [Fact]
-    public void Job7_Rules_GroupWithItemsStays_PlayingWaitsForTheExam()
+    public void Job7_CommonItemsSpeak_GroupWithItemsStays_PlayingWaitsForTheExam()
     {
         Form2 main = TestEnv.FreshMain();
         Wavs("yx", "c100");
         main.runsql("insert into judge_group values(1,'组',1)");
         main.runsql("insert into judge_wav(bh,name,wav,text2,coufen2,j_default,j_order,j_group,sien) values(1,'yx','yx','车轮压线','100',0,1,1,1)");
+        main.runsql("insert into judge_wav(bh,name,wav,text2,coufen2,j_default,j_order,j_group,sien) values(2,'安全带','未系安全带','不系安全带','100',1,2,1,1)");
         var j = new judge();
         j.Show();
+        Assert.Equal(new[] { "安全带" }, j.Panel1.Controls.OfType<Button>().Select(b => b.Text));
+        Click(j.Panel1, "安全带");
+        Assert.Equal(new[] { "未系安全带" }, File.ReadAllLines(TestEnv.SpeechLog));
+        Assert.Equal(new[] { "c100.wav" }, Played());
+        Assert.Equal("不系安全带|100", j.TextBox1.Text + "|" + j.TextBox2.Text);
+
         using var a = new Answers();
         j.TabControl1.SelectedIndex = 1;
         Click(j.Panel2, "组");
@@ -152,14 +159,14 @@ public class JudgingTests
         j.Button10_Click(null, null);
         j.Button7_Click(null, null);
         main.Timer1.Enabled = false;
-        Assert.Empty(Played());
+        Assert.Single(Played());
         Assert.Equal("播放一组|全部播放", j.Button10.Text + "|" + j.Button7.Text);
         j.Button3_Click(null, null);
         Assert.Equal("1", One("select count(*) from judge_group"));
         Assert.Equal(new[] { "|先停止考试", "|先停止考试", "|此分组里有评判，暂时不能删除" }, a.Seen);
         j.Button7_Click(null, null);
-        Assert.True(TestEnv.Pump(() => Played().Length == 2));
-        Assert.Equal(new[] { "yx.wav", "c100.wav" }, Played());
+        Assert.True(TestEnv.Pump(() => Played().Length == 3));
+        Assert.Equal(new[] { "yx.wav", "c100.wav" }, Played().Skip(1));
         j.Button7_Click(null, null);
         j.Close();
     }
