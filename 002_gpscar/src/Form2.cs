@@ -211,27 +211,8 @@ public class Form2 : Form
         }
     }
 
-    /// <summary>Runs a statement: the number of rows it changed, or -1 on an error.</summary>
-    public int runsql(string str)
-    {
-        lock (conn)
-        {
-            try
-            {
-                OpenConnection();
-                using (SQLiteCommand cmd = new SQLiteCommand(str, conn))
-                {
-                    return cmd.ExecuteNonQuery();
-                }
-            }
-            catch (Exception)
-            {
-                return -1;
-            }
-        }
-    }
-
-    /// <summary>Runs a statement with its values as parameters (?, in order).</summary>
+    /// <summary>Runs a statement, with its values as parameters (?, in order) where it has any:
+    /// the number of rows it changed, or -1 on an error.</summary>
     public int runsql(string str, params object[] values)
     {
         lock (conn)
