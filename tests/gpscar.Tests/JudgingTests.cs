@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
 using Xunit;
 
@@ -11,43 +10,6 @@ namespace gpscar.Tests;
 /// <summary>Issue 4, jobs 7 and 8: judging items (judge) and auxiliary judging (jude_auto).</summary>
 public class JudgingTests
 {
-    /// <summary>Answers the modal boxes that open while in use, in the order they open, each with
-    /// the next action (OK when none is left), and keeps each box's caption|text. A box still open
-    /// 3 s after its answer is cancelled, so a failing job cannot hang the test.</summary>
-    private sealed class Answers : IDisposable
-    {
-        public readonly List<string> Seen = new List<string>();
-        private readonly Queue<Action<Form>> todo;
-        private readonly Dictionary<Form, DateTime> met = new Dictionary<Form, DateTime>();
-        private readonly Timer timer = new Timer { Interval = 50 };
-
-        public Answers(params Action<Form>[] actions)
-        {
-            todo = new Queue<Action<Form>>(actions);
-            timer.Tick += (s, e) =>
-            {
-                foreach (Form f in TestEnv.OpenForms().ToList())
-                {
-                    if (!f.Modal || !f.Visible) continue;
-                    if (met.TryGetValue(f, out DateTime at))
-                    {
-                        if (DateTime.Now - at > TimeSpan.FromSeconds(3)) f.DialogResult = DialogResult.Cancel;
-                        continue;
-                    }
-                    met[f] = DateTime.Now;
-                    Seen.Add(f.Text + "|" + f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(f));
-                    Action<Form> act = todo.Count > 0 ? todo.Dequeue() : Ok;
-                    f.BeginInvoke((Action)(() => act(f)));
-                }
-            };
-            timer.Start();
-        }
-
-        public void Dispose() => timer.Dispose();
-    }
-
-    private static void Ok(Form f) => f.DialogResult = DialogResult.OK;
-
     private static void Wavs(params string[] names)
     {
         Directory.CreateDirectory(Path.Combine(TestEnv.Dir, "psounds"));
@@ -67,7 +29,7 @@ public class JudgingTests
         main.Show();
         Assert.True(TestEnv.Pump(() => main.Visible));
         main.Button1.PerformClick();
-        using var a = new Answers();
+        using var a = new TestEnv.Modals().On<Form>(f => f.DialogResult = DialogResult.OK);
         click(TestEnv.OpenForms().OfType<setting>().Single());
         return a.Seen;
     }
@@ -81,22 +43,19 @@ public class JudgingTests
         Assert.Equal(new[] { "评判|" }, FromSetting(main, s => s.Button34_Click(null, null)));
         var j = new judge();
         j.Show();
-        using var a = new Answers(
-            Ok, // 还没有分组！
-            f => { ((f_text)f).TextBox1.Text = "灯光"; ((f_text)f).Button1.PerformClick(); },
-            Ok, // 没有评判项目
-            f =>
+        // the message boxes (还没有分组！, 没有评判项目, 成功, ...) are answered OK
+        using var a = new TestEnv.Modals()
+            .Then<f_text>(f => { f.TextBox1.Text = "灯光"; f.Button1.PerformClick(); })
+            .Then<judge_add>(d =>
             {
-                var d = (judge_add)f;
                 d.Button1.PerformClick();
                 d.TextBox2.Text = "车轮压线";
                 d.TextBox5.Text = "100";
                 d.Button2.PerformClick();
                 d.Button3.PerformClick();
-            },
-            f => { var s = (sitelist)f; s.ListBox1.SelectedIndex = s.ListBox1.FindStringExact("yx.wav"); s.Button1.PerformClick(); },
-            Ok, // 成功
-            f => { var c = (judge_chang)f; c.Button1.PerformClick(); c.Button3.PerformClick(); });
+            })
+            .Then<sitelist>(s => { s.ListBox1.SelectedIndex = s.ListBox1.FindStringExact("yx.wav"); s.Button1.PerformClick(); })
+            .Then<judge_chang>(c => { c.Button1.PerformClick(); c.Button3.PerformClick(); });
         j.TabControl1.SelectedIndex = 1;
         j.Button2_Click(null, null);
         Assert.Equal("1", One("select xh from judge_group where name='灯光'"));
@@ -152,7 +111,7 @@ public class JudgingTests
         Assert.Equal(new[] { "c100.wav" }, Played());
         Assert.Equal("不系安全带|100", j.TextBox1.Text + "|" + j.TextBox2.Text);
 
-        using var a = new Answers();
+        using var a = new TestEnv.Modals();
         j.TabControl1.SelectedIndex = 1;
         Click(j.Panel2, "组");
         main.Timer1.Enabled = true;
@@ -180,16 +139,15 @@ public class JudgingTests
         main.runsql("insert into judge_wav(bh,name,wav) values(7,'压线','yx')");
         main.runsql("insert into judge_auto_cs values('1','限速','30,5','1','速度上限,秒')");
         Assert.Equal(new[] { "辅助评判|" }, FromSetting(main, s => s.Button38_Click(null, null)));
-        Action<Form> voice = f => { var w = (jude_wavlist)f; w.ListBox1.SelectedIndex = 0; w.Button1.PerformClick(); };
+        Action<jude_wavlist> voice = w => { w.ListBox1.SelectedIndex = 0; w.Button1.PerformClick(); };
         var u = new jude_auto();
-        using var a = new Answers(
-            voice,
-            f => { var c = (judge_cs)f; c.ListBox1.SelectedIndex = 0; c.Button1.PerformClick(); },
-            voice,
-            voice,
-            Ok, // 评判重复！
-            f => { var c = (judge_cs)f; c.TextBox1.Text = "40"; c.Button1.PerformClick(); },
-            Ok, Ok, Ok); // 修改, 停用, 删除
+        // the message boxes (评判重复！, 修改, 停用, 删除) are answered OK
+        using var a = new TestEnv.Modals()
+            .Then(voice)
+            .Then<judge_cs>(c => { c.ListBox1.SelectedIndex = 0; c.Button1.PerformClick(); })
+            .Then(voice)
+            .Then(voice)
+            .Then<judge_cs>(c => { c.TextBox1.Text = "40"; c.Button1.PerformClick(); });
         u.Show();
         Assert.Equal("2|语音库2", u.ComboBox3.Text);
         Assert.Equal(new[] { "全局评判", "路口" }, u.Panel1.Controls.OfType<Button>().Select(b => b.Text));

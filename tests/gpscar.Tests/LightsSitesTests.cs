@@ -1,9 +1,7 @@
 using System;
-using System.Collections.Generic;
 using System.Data;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
 using Xunit;
 
@@ -13,66 +11,10 @@ namespace gpscar.Tests;
 /// through setting's own handlers and the dialogs they open.</summary>
 public class LightsSitesTests
 {
-    /// <summary>While in use, answers the modal boxes the screens open: a MessageBox gets Answer
-    /// and its text goes to Messages; any other dialog gets the next queued step, then is closed
-    /// unless the step closed it.</summary>
-    private sealed class Dialogs : IDisposable
-    {
-        public readonly List<string> Messages = new List<string>();
-        public DialogResult Answer = DialogResult.OK;
-        private readonly Queue<Action<Form>> steps = new Queue<Action<Form>>();
-        private readonly HashSet<Form> seen = new HashSet<Form>();
-        private readonly Timer timer = new Timer { Interval = 30 };
-        private Exception error;
-
-        public Dialogs()
-        {
-            timer.Tick += Tick;
-            timer.Start();
-        }
-
-        public Dialogs Then<T>(Action<T> step) where T : Form
-        {
-            steps.Enqueue(f => step((T)f));
-            return this;
-        }
-
-        private void Tick(object sender, EventArgs e)
-        {
-            Form f = TestEnv.OpenForms().LastOrDefault(x => x.Modal && !seen.Contains(x));
-            if (f == null || !seen.Add(f)) return;
-            object text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(f);
-            if (text != null)
-            {
-                Messages.Add((string)text);
-                f.DialogResult = Answer;
-                return;
-            }
-            Action<Form> step = steps.Count > 0 ? steps.Dequeue() : null;
-            // Run outside the tick: the timer does not tick again until its handler returns,
-            // and a step may open boxes of its own.
-            f.BeginInvoke((Action)(() =>
-            {
-                try
-                {
-                    Assert.True(step != null, "no step for " + f.GetType().Name);
-                    step(f);
-                }
-                catch (Exception ex)
-                {
-                    error ??= ex;
-                }
-                if (!f.IsDisposed && f.DialogResult == DialogResult.None) f.Close();
-            }));
-        }
-
-        public void Dispose()
-        {
-            timer.Dispose();
-            if (error != null) throw new Exception("dialog step failed", error);
-            Assert.Empty(steps);
-        }
-    }
+    /// <summary>Answers the boxes the screens open: a MessageBox with OK (its text in Messages),
+    /// any other dialog by the next queued step; a dialog with no step fails the test.</summary>
+    private static TestEnv.Modals Dialogs() =>
+        new TestEnv.Modals().On<Form>(f => Assert.Fail("no step for " + f.GetType().Name));
 
     /// <summary>快速设置 opened from a fresh main screen.</summary>
     private static setting Settings()
@@ -105,7 +47,7 @@ public class LightsSitesTests
     public void LightGroupIsMadeOrderedAndDeleted()
     {
         var s = Settings();
-        using var d = new Dialogs();
+        using var d = Dialogs();
         s.Button18_Click(null, EventArgs.Empty);
         d.Then<lh_add>(f =>
         {
@@ -162,7 +104,7 @@ public class LightsSitesTests
     {
         var s = Settings();
         string wav = SoundFile("yz");
-        using var d = new Dialogs();
+        using var d = Dialogs();
         d.Then<lh_add>(f =>
         {
             f.TextBox6.Text = "右转";
@@ -202,7 +144,7 @@ public class LightsSitesTests
     {
         var s = Settings();
         string wav = SoundFile("qd");
-        using var d = new Dialogs();
+        using var d = Dialogs();
         s.Button28_Click(null, EventArgs.Empty);
         Assert.Equal("2|语音库2", s.ComboBox3.Text);
         d.Then<lh_add>(f =>
@@ -249,7 +191,7 @@ public class LightsSitesTests
         Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,sitewavtype) values (1,'起点','qd','2',0),(2,'左转','zz','2',1)");
         Form2.Default.runsql("insert into judge_auto(judge_id,a0188) values (1,1)");
         Form2.Default.runsql("insert into site_judge(a03,site_bh,judge_id) values (1,1,1)");
-        using var d = new Dialogs();
+        using var d = Dialogs();
         s.Button28_Click(null, EventArgs.Empty);
         s.site_click(ButtonOf(s.Panel9, "起点"), EventArgs.Empty);
         s.ComboBox2.SelectedIndex = 1;
@@ -296,7 +238,7 @@ public class LightsSitesTests
     public void VoiceLibraryIsAddedRenamedMadeDefaultAndDeleted()
     {
         var s = Settings();
-        using var d = new Dialogs();
+        using var d = Dialogs();
         const string lib = "select c_name||','||isend||','||ismen from site_class where a21=5";
         d.Then<site_ck>(f =>
         {
@@ -328,7 +270,7 @@ public class LightsSitesTests
         TestEnv.FreshMain();
         Form2.Default.runsql("insert into site_class(a21,c_name,isend,ismen) values (5,'夜间库',1,0)");
         Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1) values (1,'起点','qd','5')");
-        using var d = new Dialogs();
+        using var d = Dialogs();
         var ck = new site_ck();
         foreach (var (code, name) in new[] { ("2", "语音库2"), ("3 ", "语音库3"), ("5", "夜间库") })
         {

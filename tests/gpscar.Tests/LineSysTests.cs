@@ -24,7 +24,7 @@ public class LineSysTests
     public void LightExamPlaysGroupInOrderThenRandomGroupsUntilClosed()
     {
         Form2 main = TestEnv.FreshMain();
-        using var closer = new TestEnv.ModalCloser();
+        using var closer = new TestEnv.Modals();
         Directory.CreateDirectory(SoundDir);
         File.WriteAllText(Sound("l1.wav"), "RIFF");
         File.WriteAllText(Sound("l3.wav"), "RIFF");
@@ -73,7 +73,7 @@ public class LineSysTests
     public void SystemSetRegistrationCheckStaysInForce()
     {
         TestEnv.FreshMain();
-        using var closer = new TestEnv.ModalCloser();
+        using var closer = new TestEnv.Modals();
         Registry.ClassesRoot.DeleteSubKeyTree("MSSOAP.SoapServer", false);
         try
         {
@@ -101,7 +101,7 @@ public class LineSysTests
     public void SystemSetBacksUpAndRestoresDatabaseAndSoundsAndDeletesJournal()
     {
         Form2 main = TestEnv.FreshMain();
-        using var closer = new TestEnv.ModalCloser();
+        using var closer = new TestEnv.Modals();
         // the storage card \SDMMC is the folder /SDMMC
         bool made = !Directory.Exists("/SDMMC");
         string bak = "/SDMMC/kbss3bak", journal = Path.Combine(TestEnv.Dir, "appdata.db-journal");

@@ -1,8 +1,6 @@
 using System;
-using System.Collections.Generic;
 using System.Data;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
 using Xunit;
 
@@ -12,47 +10,6 @@ namespace gpscar.Tests;
 /// through the main screen's 快速设置 button and the screens' own buttons.</summary>
 public class RoutesTests
 {
-    /// <summary>While in use, answers each modal box as it opens: a MessageBox with OK (its text
-    /// kept in Said), another dialog by the handler given for its type, else by closing it.</summary>
-    private sealed class Answers : IDisposable
-    {
-        public readonly List<string> Said = new List<string>();
-        private readonly Dictionary<Type, Action<Form>> handlers = new Dictionary<Type, Action<Form>>();
-        private readonly HashSet<Form> busy = new HashSet<Form>();
-        private readonly Timer timer = new Timer { Interval = 50 };
-
-        public Answers()
-        {
-            timer.Tick += (s, e) =>
-            {
-                Form f = TestEnv.OpenForms().LastOrDefault(x => x.Modal && x.Visible && !busy.Contains(x));
-                if (f == null) return;
-                busy.Add(f);
-                try
-                {
-                    object text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(f);
-                    if (text != null)
-                    {
-                        Said.Add((string)text);
-                        f.DialogResult = DialogResult.OK;
-                    }
-                    else if (handlers.TryGetValue(f.GetType(), out Action<Form> handle)) handle(f);
-                    else f.Close();
-                }
-                finally { busy.Remove(f); }
-            };
-            timer.Start();
-        }
-
-        public Answers On<T>(Action<T> handle) where T : Form
-        {
-            handlers[typeof(T)] = f => handle((T)f);
-            return this;
-        }
-
-        public void Dispose() => timer.Dispose();
-    }
-
     private static int Sql(string sql, params object[] values) => Form2.Default.runsql(sql, values);
 
     private static DataTable Rows(string sql) => Form2.Default.runsqltb(sql);
@@ -102,7 +59,7 @@ public class RoutesTests
     {
         setting s = Open((1, "线路A", new[] { 1 }));
         string proposed = null;
-        using var answers = new Answers().On<f_text>(f =>
+        using var answers = new TestEnv.Modals().On<f_text>(f =>
         {
             proposed = f.TextBox1.Text + "|" + (f.CheckBox1.Visible && f.CheckBox1.Checked);
             f.Button1.PerformClick();
@@ -128,7 +85,7 @@ public class RoutesTests
         Assert.Equal(new object[] { "11322.5678", "2233.1234", "90" }, first.ItemArray.Take(3));
         Assert.Equal(0.005m, Convert.ToDecimal(first[3]));
         Assert.Equal(new[] { "直行", "起步" }, s.Panel2.Controls.OfType<Button>().Select(b => b.Text));
-        Assert.Empty(answers.Said);
+        Assert.Empty(answers.Messages);
 
         s.Button5.PerformClick();
         Assert.False(s.Timer2.Enabled);
@@ -139,11 +96,11 @@ public class RoutesTests
     public void DeleteRouteWithItsStops()
     {
         setting s = Open((1, "线路A", new[] { 1, 2 }), (2, "线路B", new[] { 2 }));
-        using var answers = new Answers();
+        using var answers = new TestEnv.Modals();
         Click(s.Button2);
         Assert.Equal(new[] { "线路A", "线路B" }, s.Panel3.Controls.OfType<Button>().Select(b => b.Text));
         Find(s.Panel3, "线路A").PerformClick();
-        Assert.Equal(new[] { "确实要删除！线路A" }, answers.Said);
+        Assert.Equal(new[] { "确实要删除！线路A" }, answers.Messages);
         Assert.Equal(0, Rows("select * from line where a01=1").Rows.Count);
         Assert.Equal("", Stops(1));
         Assert.Equal("2@0", Stops(2));
@@ -155,7 +112,7 @@ public class RoutesTests
     {
         setting s = Open((1, "线路A", new[] { 1, 2, 3 }));
         string pick = "直行";
-        using var answers = new Answers()
+        using var answers = new TestEnv.Modals()
             .On<site>(p => Find(p.Panel1, pick).PerformClick())
             .On<f_text>(f => { f.TextBox1.Text = "线路Z"; f.Button1.PerformClick(); });
         Click(s.Button4);
@@ -168,7 +125,7 @@ public class RoutesTests
         s.Button8.PerformClick();
         s.Button10.PerformClick();
         Assert.Equal("1@0,3@1,2@2", Stops(1));
-        Assert.Equal(new[] { "更新将覆盖原有数据！是否继续", "完成！" }, answers.Said);
+        Assert.Equal(new[] { "更新将覆盖原有数据！是否继续", "完成！" }, answers.Messages);
 
         // the stop's own values: position, start and end fixes, S2, mileage, mode and direction
         s.ListBox1.SelectedIndex = 1;
@@ -218,7 +175,7 @@ public class RoutesTests
     public void UpdateStopGpsFromTheFix()
     {
         setting s = Open((1, "线路A", new[] { 1, 2 }));
-        using var answers = new Answers();
+        using var answers = new TestEnv.Modals();
         Click(s.Button3);
         Find(s.Panel4, "线路A").PerformClick();
         Assert.Equal(new[] { "起步", "直行" }, s.Panel6.Controls.OfType<Button>().Select(b => b.Text));
@@ -226,7 +183,7 @@ public class RoutesTests
         Assert.Equal("直行更新成功！", s.Label13.Text);
         Assert.Equal("0|0|0;11322.5678|2233.1234|90", string.Join(";",
             Rows("select gps1,gps2,gps3 from line_mx where a01=1 order by l_index").Rows.Cast<DataRow>().Select(x => string.Join("|", x.ItemArray))));
-        Assert.Empty(answers.Said);
+        Assert.Empty(answers.Messages);
     }
 
     [Fact]
@@ -234,7 +191,7 @@ public class RoutesTests
     {
         setting s = Open();
         string shown = null;
-        using var answers = new Answers().On<Form3>(f =>
+        using var answers = new TestEnv.Modals().On<Form3>(f =>
         {
             shown = f.TextBox1.Text + "|" + f.TextBox2.Text + "|" + f.TextBox9.Text;
             f.TextBox1.Text = "0.0012";
@@ -246,14 +203,14 @@ public class RoutesTests
         Assert.Equal("0|0|0", shown);
         Assert.Equal(new[] { 0.0012m, -0.0005m, 1.5m }, new[] { Module1.gps1, Module1.gps2, Module1.gps3 });
         Assert.Equal("0.0012|-0.0005|1.5", string.Join("|", Rows("select gps1,gps2,gps3 from gpswc").Rows[0].ItemArray));
-        Assert.Empty(answers.Said);
+        Assert.Empty(answers.Messages);
     }
 
     [Fact]
     public void NoValidFixLeavesStopGpsAsItWas()
     {
         setting s = Open((1, "线路A", new[] { 1 }));
-        using var answers = new Answers();
+        using var answers = new TestEnv.Modals();
         Click(s.Button3);
         Find(s.Panel4, "线路A").PerformClick();
         s.Button12.PerformClick();
@@ -267,7 +224,7 @@ public class RoutesTests
             s.Button39.PerformClick();
             s.Button40.PerformClick();
         }
-        Assert.Equal(6, answers.Said.Count(m => m.StartsWith("未定位")));
+        Assert.Equal(6, answers.Messages.Count(m => m.StartsWith("未定位")));
         Assert.Equal("0|0|0||", string.Join("|", Rows("select gps1,gps2,gps3,stgps,endgps from line_mx").Rows[0].ItemArray));
     }
 
@@ -275,7 +232,7 @@ public class RoutesTests
     public void StopOrderAfterMoves()
     {
         setting s = Open((1, "线路A", new[] { 1, 2, 3 }));
-        using var answers = new Answers();
+        using var answers = new TestEnv.Modals();
         Click(s.Button4);
         Find(s.Panel5, "线路A").PerformClick();
         s.ListBox1.SelectedIndex = 0;
@@ -297,11 +254,11 @@ public class RoutesTests
     public void RouteNameMustBeFree()
     {
         Open((4, "线路A", new int[0]));
-        using var answers = new Answers();
+        using var answers = new TestEnv.Modals();
         var f = new f_text { Text = "请输入路线名称" };
         f.TextBox1.Text = "线路A";
         f.Button1_Click(f.Button1, EventArgs.Empty);
-        Assert.Equal(new[] { "名称重复" }, answers.Said);
+        Assert.Equal(new[] { "名称重复" }, answers.Messages);
         Assert.NotEqual(DialogResult.OK, f.DialogResult);
         Assert.Equal("路线5", f.TextBox1.Text);
         f.Button1_Click(f.Button1, EventArgs.Empty);

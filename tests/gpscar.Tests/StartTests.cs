@@ -11,7 +11,7 @@ public class StartTests
     public void MainScreenOpensEachScreen()
     {
         Form2 main = TestEnv.FreshMain();
-        using var closer = new TestEnv.ModalCloser();
+        using var closer = new TestEnv.Modals();
         main.Show();
         Assert.True(TestEnv.Pump(() => main.Visible));
         var buttons = new (Button button, Type screen)[]

@@ -14,7 +14,7 @@ using Xunit;
 namespace gpscar.Tests;
 
 /// <summary>Shared set-up for gpscar tests: logs of the sound and speech stand-ins, a fresh
-/// appdata.db, message pumping, closing of modal boxes, and a pty pair standing in for a COM port.</summary>
+/// appdata.db, message pumping, answering of modal boxes, and a pty pair standing in for a COM port.</summary>
 public static class TestEnv
 {
     public static readonly string Dir = Path.GetDirectoryName(typeof(Form2).Assembly.Location);
@@ -71,30 +71,78 @@ public static class TestEnv
         return true;
     }
 
-    /// <summary>While in use, answers every modal box (MessageBox, ShowDialog) by closing it and
-    /// records its caption and, for a MessageBox, its text.</summary>
-    public sealed class ModalCloser : IDisposable
+    /// <summary>While in use, answers the modal boxes that open, from a timer, and keeps each
+    /// box's caption|text in Seen: a MessageBox gets Answer and its text goes to Messages; another
+    /// dialog gets the next queued step (Then), else the step given for its type or a base type
+    /// (On), and is closed after it if still open. Steps run outside the tick (they may open boxes
+    /// of their own); an error in one is rethrown at Dispose. A box still open 3 s after its answer
+    /// is cancelled, so nothing hangs.</summary>
+    public sealed class Modals : IDisposable
     {
-        public readonly List<string> Seen = new List<string>();
-        private readonly System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 100 };
+        public readonly List<string> Seen = new List<string>(), Messages = new List<string>();
+        public DialogResult Answer = DialogResult.OK;
+        private readonly Queue<Action<Form>> steps = new Queue<Action<Form>>();
+        private readonly Dictionary<Type, Action<Form>> byType = new Dictionary<Type, Action<Form>>();
+        private readonly Dictionary<Form, DateTime> answered = new Dictionary<Form, DateTime>();
+        private readonly System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
+        private Exception error;
 
-        public ModalCloser()
+        public Modals()
         {
-            timer.Tick += (s, e) =>
-            {
-                foreach (Form f in new List<Form>(OpenForms()))
-                {
-                    if (!f.Modal) continue;
-                    var text = f.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)?.GetValue(f);
-                    Seen.Add(f.Text + "|" + text);
-                    f.DialogResult = DialogResult.Cancel;
-                    f.Close();
-                }
-            };
+            timer.Tick += Tick;
             timer.Start();
         }
 
-        public void Dispose() => timer.Dispose();
+        public Modals Then<T>(Action<T> step) where T : Form
+        {
+            steps.Enqueue(f => step((T)f));
+            return this;
+        }
+
+        public Modals On<T>(Action<T> step) where T : Form
+        {
+            byType[typeof(T)] = f => step((T)f);
+            return this;
+        }
+
+        private void Tick(object sender, EventArgs e)
+        {
+            foreach (Form f in new List<Form>(OpenForms()))
+            {
+                if (!f.Modal || !f.Visible) continue;
+                if (answered.TryGetValue(f, out DateTime at))
+                {
+                    if (DateTime.Now - at > TimeSpan.FromSeconds(3)) f.DialogResult = DialogResult.Cancel;
+                    continue;
+                }
+                var text = (string)f.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)?.GetValue(f);
+                Seen.Add(f.Text + "|" + text);
+                if (text != null)
+                {
+                    Messages.Add(text);
+                    f.DialogResult = Answer;
+                    answered[f] = DateTime.Now;
+                    continue;
+                }
+                answered[f] = DateTime.MaxValue;
+                Action<Form> step = steps.Count > 0 ? steps.Dequeue() : null;
+                for (Type t = f.GetType(); step == null && t != null; t = t.BaseType) byType.TryGetValue(t, out step);
+                f.BeginInvoke((Action)(() =>
+                {
+                    try { step?.Invoke(f); }
+                    catch (Exception ex) { error ??= ex; }
+                    if (!f.IsDisposed && f.DialogResult == DialogResult.None) f.Close();
+                    answered[f] = DateTime.Now;
+                }));
+            }
+        }
+
+        public void Dispose()
+        {
+            timer.Dispose();
+            if (error != null) throw new Exception("dialog step failed", error);
+            Assert.Empty(steps);
+        }
     }
 
     /// <summary>Two linked ptys made by socat: the program opens Device, the test talks on Peer.</summary>
