@@ -51,7 +51,7 @@ public static class Module1
         }
         else
         {
-            ThreadPool.QueueUserWorkItem(_ => Tts.TtsEngine.Speak(text));
+            new Thread(() => Tts.TtsEngine.Speak(text)) { IsBackground = true }.Start();
         }
     }
 

@@ -39,12 +39,15 @@ Public Class Mp4plTests
         Install(Mp4)
         Using f As New mp4pl.mp4pl
             f.Show()
+            ' One click at a time, as a user does: the players append to one log.
+            Dim n = 0
             For Each b In {"Button6", "Button5", "Button12", "Button13"}
                 CType(f.Controls(b), Button).PerformClick()
+                n += 1
+                Played(n)
             Next
         End Using
         Dim lines = Played(4)
-        Array.Sort(lines)
         Assert.Equal(New String() {
             "mp4.exe " & Path.Combine(AppDir, "1.avi"), "mp4.exe " & Path.Combine(AppDir, "2.avi"),
             "mp4.exe " & Path.Combine(AppDir, "3.avi"), "mp4.exe " & Path.Combine(AppDir, "4.avi")}, lines)
