@@ -377,13 +377,11 @@ namespace gpscar
                 // Reads the source folder before the button text changes; a missing sound folder
                 // throws outside the try.
                 String[] files = Directory.GetFiles(this.apppath + "\\sound");
-                String[] ff = null;
                 Button5.Text = "正在复制，需要几分钟";
                 try
                 {
                     for (int i = 0; i <= files.Length - 1; i++)
                     {
-                        ff = files[i].Split('\\');
                         zcpfile(files[i], "\\SDMMC\\kbss3bak\\sound\\" + Path.GetFileName(files[i]));
                     }
                     Module1.zmsg("复制SOUND完成！", "", 0);
@@ -433,13 +431,11 @@ namespace gpscar
                     return;
                 }
                 String[] files = Directory.GetFiles("\\SDMMC\\kbss3bak\\sound");
-                String[] ff = null;
                 Button6.Text = "正在还原，需要几分钟";
                 try
                 {
                     for (int i = 0; i <= files.Length - 1; i++)
                     {
-                        ff = files[i].Split('\\');
                         zcpfile(files[i], this.apppath + "\\sound\\" + Path.GetFileName(files[i]));
                     }
                     Module1.zmsg("复制SOUND完成！", "", 0);
