@@ -234,6 +234,17 @@ namespace gpscar
             if (this.Button1.Text == "打开串口")
             {
                 this.SerialPort1.PortEncoding = "gb2312";
+                // Once 设置 has shown SetFrom (its Load fills the boxes), its choices are used;
+                // until then the control's defaults stand.
+                SetFrom setFrom = SetFrom.Default;
+                if (setFrom.ComboBox1.Text != "")
+                {
+                    this.SerialPort1.PortName = setFrom.ComboBox1.Text;
+                    this.SerialPort1.BaudRate = int.Parse(setFrom.ComboBox2.Text);
+                    this.SerialPort1.DataBit = int.Parse(setFrom.ComboBox3.Text);
+                    this.SerialPort1.StopBits = (SerialPort.DataStopBit)setFrom.ComboBox4.Items.IndexOf(setFrom.ComboBox4.Text);
+                    this.SerialPort1.Parity = (SerialPort.DataParity)setFrom.ComboBox5.Items.IndexOf(setFrom.ComboBox5.Text);
+                }
                 if (this.SerialPort1.Open())
                 {
                     this.Button1.Text = "关闭串口";
@@ -280,6 +291,9 @@ namespace gpscar
             {
                 for (int i = 0; i <= this.SerialPort1.InputStreamByte.Length - 1; i++)
                 {
+                    // Each byte shows as two hex digits and a space, the form that hex send reads.
+                    TextBox textBox = this.TextBox1;
+                    textBox.Text = textBox.Text + this.SerialPort1.InputStreamByte[i].ToString("X2") + " ";
                     Application.DoEvents();
                 }
             }

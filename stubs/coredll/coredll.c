@@ -3,7 +3,8 @@
    - PlaySound: checks that the file exists and appends its path to the log file named by
      COREDLL_SOUND_LOG (nothing is heard); fails for a missing file.
    - The serial API of 001_gpscar/src/SerialPort.cs: "COMn:" opens the path given by the
-     environment variable COREDLL_COMn (for example a pty made by socat), in raw mode.
+     environment variable COREDLL_COMn (for example a pty made by socat), in raw mode. As on the
+     device, a COM port that is open can't be opened again until its handle is closed.
      Events made by CreateEvent live in this library.
    - KernelIoControl: this host has no device id, so it fails with ERROR_NOT_SUPPORTED. */
 #include <errno.h>
@@ -25,7 +26,7 @@
 #define ERROR_NOT_SUPPORTED 50
 #define EV_RXCHAR 1
 
-typedef struct { int used, fd, isevent, manual; volatile int signaled; int mask, rtimeout; } handle_t;
+typedef struct { int used, fd, isevent, manual; volatile int signaled; int mask, rtimeout, port; } handle_t;
 static handle_t H[MAXH];
 static pthread_mutex_t lock = PTHREAD_MUTEX_INITIALIZER;
 
@@ -44,14 +45,17 @@ static handle_t *get(intptr_t h)
 }
 static handle_t *getcom(intptr_t h) { handle_t *p = get(h); return p && !p->isevent ? p : NULL; }
 
-static intptr_t alloc(int fd, int isevent)
+/* port: the COM port's number, or 0 for an event; fails while that port has a handle */
+static intptr_t alloc(int fd, int isevent, int port)
 {
     intptr_t r = -1;
     pthread_mutex_lock(&lock);
+    for (int i = 0; port && i < MAXH; i++)
+        if (H[i].used && H[i].port == port) { pthread_mutex_unlock(&lock); return -1; }
     for (int i = 0; i < MAXH; i++)
         if (!H[i].used) {
             memset(&H[i], 0, sizeof H[i]);
-            H[i].used = 1; H[i].fd = fd; H[i].isevent = isevent; H[i].rtimeout = 1500;
+            H[i].used = 1; H[i].fd = fd; H[i].isevent = isevent; H[i].rtimeout = 1500; H[i].port = port;
             r = HBASE + i; break;
         }
     pthread_mutex_unlock(&lock);
@@ -103,10 +107,10 @@ intptr_t CreateFile(const char *name, int access, int share, int sec, int disp, 
     unixpath(dev, path, sizeof path);
     int fd = open(path, O_RDWR | O_NOCTTY | O_NONBLOCK);
     if (fd < 0) return -1;
+    intptr_t h = alloc(fd, 0, n);
+    if (h < 0) { close(fd); return -1; } /* the port is open already */
     struct termios t;
     if (tcgetattr(fd, &t) == 0) { cfmakeraw(&t); tcsetattr(fd, TCSANOW, &t); }
-    intptr_t h = alloc(fd, 0);
-    if (h < 0) close(fd);
     return h;
 }
 
@@ -252,7 +256,7 @@ int WaitCommEvent(intptr_t h, int *mask, OVERLAPPED *ov)
 intptr_t CreateEvent(intptr_t attrs, int manual, int initial, const void *name)
 {
     (void)attrs; (void)name;
-    intptr_t h = alloc(-1, 1);
+    intptr_t h = alloc(-1, 1, 0);
     if (h > 0) { H[h - HBASE].manual = manual; H[h - HBASE].signaled = initial; }
     return h < 0 ? 0 : h;
 }
