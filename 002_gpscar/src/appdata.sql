@@ -47,3 +47,8 @@ CREATE TABLE judge_auto (judge_id INTEGER, a0188 INTEGER, j_gs TEXT, j_wztype TE
   j_sql2 TEXT, j_wav TEXT, j_type TEXT, j_gps1 TEXT, j_gps2 TEXT, j_km TEXT, j_isend BOOLEAN,
   b1 TEXT, b2 TEXT, b4 TEXT, b6 TEXT);
 CREATE TABLE judge_auto_cs (cs_bh TEXT, cs_name TEXT, cs_z TEXT, cs_type TEXT, cs_bz TEXT);
+-- presets that 生成 (参数设置) picks from: cs_bh its number (its place in the list), cs_name the rule's
+-- name, cs_z the default values (TextBox1, TextBox2, ...), cs_type the kind, cs_bz the 说明
+INSERT INTO judge_auto_cs VALUES ('1', '超速', '30,3', '按时', '车速上限(公里/小时),持续秒数');
+INSERT INTO judge_auto_cs VALUES ('2', '定点停车', '50,2', '按点', '距站点米数,停车秒数');
+INSERT INTO judge_auto_cs VALUES ('3', '连续变道', '100,2', '连续', '距离(米),变道次数');

@@ -137,14 +137,21 @@ public class JudgingTests
         main.runsql("insert into site(a0188,sitename,b1) values(5,'路口','2')");
         main.runsql("insert into site(a0188,sitename,b1) values(6,'坡道','3')");
         main.runsql("insert into judge_wav(bh,name,wav) values(7,'压线','yx')");
-        main.runsql("insert into judge_auto_cs values('1','限速','30,5','1','速度上限,秒')");
         Assert.Equal(new[] { "辅助评判|" }, FromSetting(main, s => s.Button38_Click(null, null)));
         Action<jude_wavlist> voice = w => { w.ListBox1.SelectedIndex = 0; w.Button1.PerformClick(); };
         var u = new jude_auto();
         // the message boxes (评判重复！, 修改, 停用, 删除) are answered OK
         using var a = new TestEnv.Modals()
             .Then(voice)
-            .Then<judge_cs>(c => { c.ListBox1.SelectedIndex = 0; c.Button1.PerformClick(); })
+            .Then<judge_cs>(c =>
+            {
+                // the shipped presets; the second, its first value raised by 增加
+                Assert.Equal(new[] { "超速", "定点停车", "连续变道" }, c.ListBox1.Items.Cast<autozt_val>().Select(v => v.val_ne));
+                c.ListBox1.SelectedIndex = 1;
+                c.TextBox1.Focus();
+                c.Button2.PerformClick();
+                c.Button1.PerformClick();
+            })
             .Then(voice)
             .Then(voice)
             .Then<judge_cs>(c => { c.TextBox1.Text = "40"; c.Button1.PerformClick(); });
@@ -156,9 +163,9 @@ public class JudgingTests
         u.Button6_Click(null, null);
         Assert.Equal("7|压线", u.Label6.Text);
         u.Button1_Click(null, null);
-        Assert.Equal("1\\30,5|限速", u.TextBox2.Text + "|" + u.TextBox4.Text);
+        Assert.Equal("2\\51,2|定点停车", u.TextBox2.Text + "|" + u.TextBox4.Text);
         u.Button9_Click(null, null);
-        Assert.Equal("1|限速|1\\30,5|7|1", One("select judge_id||'|'||j_gs||'|'||j_sql2||'|'||j_wav||'|'||j_isend from judge_auto where a0188=-1"));
+        Assert.Equal("1|定点停车|2\\51,2|7|1", One("select judge_id||'|'||j_gs||'|'||j_sql2||'|'||j_wav||'|'||j_isend from judge_auto where a0188=-1"));
 
         Click(u.Panel1, "路口");
         u.Button6_Click(null, null);
@@ -178,7 +185,7 @@ public class JudgingTests
         u.Button10_Click(null, null);
         Assert.Equal("1\\40,5", One("select j_sql2 from judge_auto where judge_id=2"));
         Click(u.Panel1, "路口");
-        Click(u.Panel3, "限速");
+        Click(u.Panel3, "超速");
         u.Button12_Click(null, null);
         Assert.Equal("0|启用评判", One("select j_isend+0 from judge_auto where judge_id=2") + "|" + u.Button12.Text);
         u.Button11_Click(null, null);
