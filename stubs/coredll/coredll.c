@@ -108,7 +108,7 @@ intptr_t CreateFile(const char *name, int access, int share, int sec, int disp, 
     int fd = open(path, O_RDWR | O_NOCTTY | O_NONBLOCK);
     if (fd < 0) return -1;
     intptr_t h = alloc(fd, 0, n);
-    if (h < 0) { close(fd); return -1; } /* the port is open already */
+    if (h < 0) { close(fd); return -1; } /* the port is open already, or no handle is free */
     struct termios t;
     if (tcgetattr(fd, &t) == 0) { cfmakeraw(&t); tcsetattr(fd, TCSANOW, &t); }
     return h;
