@@ -31,7 +31,7 @@ namespace gpscar
             try
             {
                 // Readings shorter than 3 characters are rejected before any Substring call.
-                if (wd1.Length < 3 | jd1.Length < 3 | wd2.Length < 3 | wd2.Length < 3)
+                if (wd1.Length < 3 | jd1.Length < 3 | wd2.Length < 3 | jd2.Length < 3)
                 {
                     return Convert.ToString(100);
                     //无效
@@ -42,12 +42,20 @@ namespace gpscar
                     return "100";
                 }
 
-                // Pad the fraction to four digits, because it is later read as ten-thousandths of
-                // a minute. For example, "3958.5" becomes "3958.5000", so dfz = 5000, which is 0.5
+                // Pad or cut each fraction to four digits, because it is later read as ten-thousandths
+                // of a minute. For example, "3958.5" becomes "3958.5000", so dfz = 5000, which is 0.5
                 // minute.
+                if (wd1.Split('.')[1].Length != 4)
+                {
+                    wd1 = wd1.Split('.')[0] + "." + wd1.Split('.')[1].PadRight(4, '0').Substring(0, 4);
+                }
+                if (jd1.Split('.')[1].Length != 4)
+                {
+                    jd1 = jd1.Split('.')[0] + "." + jd1.Split('.')[1].PadRight(4, '0').Substring(0, 4);
+                }
                 if (wd2.Split('.')[1].Length != 4)
                 {
-                    wd2 = wd2.Split('.')[0] + "." + wd2.Split('.')[1].PadRight(4, '0');
+                    wd2 = wd2.Split('.')[0] + "." + wd2.Split('.')[1].PadRight(4, '0').Substring(0, 4);
                 }
                 if (jd2.IndexOf(".") == -1)
                 {
@@ -55,7 +63,7 @@ namespace gpscar
                 }
                 if (jd2.Split('.')[1].Length != 4)
                 {
-                    jd2 = jd2.Split('.')[0] + "." + jd2.Split('.')[1].PadRight(4, '0');
+                    jd2 = jd2.Split('.')[0] + "." + jd2.Split('.')[1].PadRight(4, '0').Substring(0, 4);
                 }
 
                 //经

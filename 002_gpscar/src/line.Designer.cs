@@ -176,6 +176,10 @@ namespace gpscar
 		{
 			try
 			{
+				if (playsitetime != null)
+				{
+					playsitetime.Abort();
+				}
 				if (newtr2 != null)
 				{
 					newtr2.Abort();
@@ -395,110 +399,120 @@ namespace gpscar
 
 		public void playlh()
 		{
-			System.Data.DataTable linetb = new System.Data.DataTable();
-			linetb = Form2.Default.runsqltb("select  bh from n_light");
-			//带出路线
-			if (linetb.Rows.Count < 1)
+			while (true)
 			{
-				Module1.zmsg("没有灯光类别！", "", 0);
-				return;
+				System.Data.DataTable linetb = new System.Data.DataTable();
+				linetb = Form2.Default.runsqltb("select  bh from n_light");
+				//带出路线
+				if (linetb.Rows.Count < 1)
+				{
+					Module1.zmsg("没有灯光类别！", "", 0);
+					return;
+				}
+				List<int> jh = new List<int>();
+				int I;
+				for (I = 0; I <= linetb.Rows.Count - 1; I++)
+				{
+					jh.Add(int.Parse(linetb.Rows[I][0].ToString()));
+				}
+				System.Random rnd = new System.Random();
+				int curjh = jh[rnd.Next(0, jh.Count)];
+				bh = curjh.ToString();
+				play_lhz();
+				System.Threading.Thread.Sleep(3000);
 			}
-			List<int> jh = new List<int>();
-			int I;
-			for (I = 0; I <= linetb.Rows.Count - 1; I++)
-			{
-				jh.Add(int.Parse(linetb.Rows[I][0].ToString()));
-			}
-			System.Random rnd = new System.Random();
-			int curjh = jh[rnd.Next(0, jh.Count)];
-			bh = curjh.ToString();
-			play_lhz();
-			System.Threading.Thread.Sleep(3000);
-			playlh();
 		}
 		public void newplaylh()
 		{
 			byte wavtype = 0;
 			string lhbz = "";
-			System.Random rnd = new System.Random();
-			short curjh = newdgzxx[rnd.Next(0, newdgzxx.Count)];
-			bh = curjh.ToString();
-			//带出路线所有类别
-			sitetimetb = Form2.Default.runsqltb("SELECT  s.a0188, s.a02, s.mm, s.l_index, s2.sitewav,s2.sitewavtype,s2.sitebz,s2.b2 FROM  site_time s, site s2 WHERE  s.a02=s2.a0188 and s.a0188='" + lineno.ToString() + "' and s.b1='" + bh + "' order by s.l_index");
-			//带出路线下所有站点
-			if (sitetimetb.Rows.Count > 0)
+			if (newdgzxx.Count < 1)
 			{
-				int i;
-				for (i = 0; i <= sitetimetb.Rows.Count - 1; i++)
+				Module1.zmsg("没有灯光类别！", "", 0);
+				return;
+			}
+			do
+			{
+				System.Random rnd = new System.Random();
+				short curjh = newdgzxx[rnd.Next(0, newdgzxx.Count)];
+				bh = curjh.ToString();
+				//带出路线所有类别
+				sitetimetb = Form2.Default.runsqltb("SELECT  s.a0188, s.a02, s.mm, s.l_index, s2.sitewav,s2.sitewavtype,s2.sitebz,s2.b2 FROM  site_time s, site s2 WHERE  s.a02=s2.a0188 and s.a0188='" + lineno.ToString() + "' and s.b1='" + bh + "' order by s.l_index");
+				//带出路线下所有站点
+				if (sitetimetb.Rows.Count > 0)
 				{
-					if (System.Convert.ToString(sitetimetb.Rows[i]["b2"]) == "4")
+					int i;
+					for (i = 0; i <= sitetimetb.Rows.Count - 1; i++)
 					{
-						short time = short.Parse(System.Convert.ToString(sitetimetb.Rows[i]["mm"]));
-						System.Data.DataTable sttb = new System.Data.DataTable();
-						sttb = Form2.Default.runsqltb("SELECT  s.a0188, s.a02, s.mm, s.l_index, s2.sitewav,s2.sitewavtype,s2.sitebz,s2.b2 FROM  site_time s, site s2 WHERE  s.a02=s2.a0188 and s.a0188='" + sqlstr(sitetimetb.Rows[i]["a02"]) + "'   ORDER BY random() LIMIT '" + time.ToString() + "'");
-						if (sttb.Rows.Count < 1)
+						if (System.Convert.ToString(sitetimetb.Rows[i]["b2"]) == "4")
 						{
-							Module1.zmsg("随机灯光没有内容，请在站点设置里设置！", "", 0);
-						}
-						else
-						{
-							int j;
-							for (j = 0; j <= sttb.Rows.Count - 1; j++)
+							short time = short.Parse(System.Convert.ToString(sitetimetb.Rows[i]["mm"]));
+							System.Data.DataTable sttb = new System.Data.DataTable();
+							sttb = Form2.Default.runsqltb("SELECT  s.a0188, s.a02, s.mm, s.l_index, s2.sitewav,s2.sitewavtype,s2.sitebz,s2.b2 FROM  site_time s, site s2 WHERE  s.a02=s2.a0188 and s.a0188='" + sqlstr(sitetimetb.Rows[i]["a02"]) + "'   ORDER BY random() LIMIT '" + time.ToString() + "'");
+							if (sttb.Rows.Count < 1)
 							{
-								if (Information.IsDBNull(sttb.Rows[j]["sitewavtype"]))
+								Module1.zmsg("随机灯光没有内容，请在站点设置里设置！", "", 0);
+							}
+							else
+							{
+								int j;
+								for (j = 0; j <= sttb.Rows.Count - 1; j++)
 								{
-									wavtype = 0;
+									if (Information.IsDBNull(sttb.Rows[j]["sitewavtype"]))
+									{
+										wavtype = 0;
+									}
+									else if (Strings.Trim(System.Convert.ToString(sttb.Rows[j]["sitewavtype"])) == "")
+									{
+										wavtype = 0;
+									}
+									else
+									{
+										wavtype = System.Convert.ToByte(Strings.Trim(System.Convert.ToString(sttb.Rows[j]["sitewavtype"])));
+									}
+									if (Information.IsDBNull(sttb.Rows[j]["sitebz"]))
+									{
+										lhbz = "";
+									}
+									else
+									{
+										lhbz = Strings.Trim(System.Convert.ToString(sttb.Rows[j]["sitebz"]));
+									}
+									Form2.Default.playsitenl(Strings.Trim(System.Convert.ToString(sttb.Rows[j]["sitewav"])), wavtype, lhbz);
+									System.Threading.Thread.Sleep(int.Parse(Strings.Trim(System.Convert.ToString(sttb.Rows[j]["mm"]))) * 1000);
 								}
-								else if (Strings.Trim(System.Convert.ToString(sttb.Rows[j]["sitewavtype"])) == "")
-								{
-									wavtype = 0;
-								}
-								else
-								{
-									wavtype = System.Convert.ToByte(Strings.Trim(System.Convert.ToString(sttb.Rows[j]["sitewavtype"])));
-								}
-								if (Information.IsDBNull(sttb.Rows[j]["sitebz"]))
-								{
-									lhbz = "";
-								}
-								else
-								{
-									lhbz = Strings.Trim(System.Convert.ToString(sttb.Rows[j]["sitebz"]));
-								}
-								Form2.Default.playsitenl(Strings.Trim(System.Convert.ToString(sttb.Rows[j]["sitewav"])), wavtype, lhbz);
-								System.Threading.Thread.Sleep(int.Parse(Strings.Trim(System.Convert.ToString(sttb.Rows[j]["mm"]))) * 1000);
 							}
 						}
-					}
-					else
-					{
-						if (Information.IsDBNull(sitetimetb.Rows[i]["sitewavtype"]))
-						{
-							wavtype = 0;
-						}
-						else if (Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["sitewavtype"])) == "")
-						{
-							wavtype = 0;
-						}
 						else
 						{
-							wavtype = System.Convert.ToByte(Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["sitewavtype"])));
+							if (Information.IsDBNull(sitetimetb.Rows[i]["sitewavtype"]))
+							{
+								wavtype = 0;
+							}
+							else if (Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["sitewavtype"])) == "")
+							{
+								wavtype = 0;
+							}
+							else
+							{
+								wavtype = System.Convert.ToByte(Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["sitewavtype"])));
+							}
+							if (Information.IsDBNull(sitetimetb.Rows[i]["sitebz"]))
+							{
+								lhbz = "";
+							}
+							else
+							{
+								lhbz = Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["sitebz"]));
+							}
+							Form2.Default.playsitenl(Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["sitewav"])), wavtype, lhbz);
+							System.Threading.Thread.Sleep(int.Parse(Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["mm"]))) * 1000);
 						}
-						if (Information.IsDBNull(sitetimetb.Rows[i]["sitebz"]))
-						{
-							lhbz = "";
-						}
-						else
-						{
-							lhbz = Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["sitebz"]));
-						}
-						Form2.Default.playsitenl(Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["sitewav"])), wavtype, lhbz);
-						System.Threading.Thread.Sleep(int.Parse(Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["mm"]))) * 1000);
 					}
+					System.Threading.Thread.Sleep(3000);
 				}
-				System.Threading.Thread.Sleep(3000);
-				newplaylh();
 			}
+			while (sitetimetb.Rows.Count > 0);
 		}
 		public void play_lhz()
 		{
@@ -517,6 +531,7 @@ namespace gpscar
 				if (sttb.Rows.Count < 1)
 				{
 					Module1.zmsg("随机类下没有明细！", "", 0);
+					this.Invoke(new myDelegate(SetWindowText));
 					return;
 				}
 			}
@@ -632,9 +647,9 @@ namespace gpscar
 						System.Threading.Thread.Sleep(int.Parse(Strings.Trim(System.Convert.ToString(sitetimetb.Rows[i]["mm"]))) * 1000);
 					}
 				}
-				this.Invoke(new myDelegate(SetWindowText));
-				playsitetime.Abort();
 			}
+			this.Invoke(new myDelegate(SetWindowText));
+			playsitetime.Abort();
 		}
 	}
 }

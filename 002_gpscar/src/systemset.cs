@@ -413,7 +413,7 @@ namespace gpscar
         {
             if (checkdir() == true)
             {
-                if (!Directory.Exists("\\SDMMC\\kbss3bak\\sound"))
+                if (!Directory.Exists("\\SDMMC\\kbss3bak\\sound") || Directory.GetFiles("\\SDMMC\\kbss3bak\\sound").Length == 0)
                 {
                     Module1.zmsg("没有发现备份语音！", "", 0);
                     return;

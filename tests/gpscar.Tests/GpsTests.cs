@@ -44,6 +44,15 @@ public class GpsTests
     }
 
     [Theory]
+    [InlineData("3000.0000", "12000.0000", "3001.0000", "12000.0000", "1.8553")] // one minute of latitude
+    [InlineData("3000.5", "12000.25", "3000.5000", "12000.2500", "0")] // a short first point is the same point
+    [InlineData("3000.1234", "12000.2500", "3000.12345", "12000.25", "0")] // a fifth digit is below 0.0001 minute
+    public void DistanceBetweenDegreeMinuteReadings(string wd1, string jd1, string wd2, string jd2, string km)
+    {
+        Assert.Equal(km, new GpsCount().Getjwdjl(wd1, jd1, wd2, jd2));
+    }
+
+    [Theory]
     [InlineData("$GPRMC,1,A,3000.5,N,12000.25,E,0.0,45.5,010120,,*00")] // wrong checksum
     [InlineData("$GPGGA,1,3000.5,N,12000.25,E,1,08,0.9,545.4,M,46.9,M,,")] // not RMC
     [InlineData("$GPRMC,1,A,30x0.5,N,12000.25,E,0.0,45.5,010120,,")] // unreadable number

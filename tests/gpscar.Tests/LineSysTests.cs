@@ -70,6 +70,66 @@ public class LineSysTests
     }
 
     [Fact]
+    public void LightGroupWithoutLightsLeavesGroupsSelectable()
+    {
+        Form2 main = TestEnv.FreshMain();
+        using var closer = new TestEnv.Modals();
+        main.runsql("insert into n_light(bh,lh_name,lh_mood,lh_type) values (1,'空组','0',0)");
+        var form = new line { Text = main.Button2.Text };
+        try
+        {
+            form.Show();
+            form.Panel1.Controls.OfType<Button>().Single().PerformClick();
+            Assert.True(TestEnv.Pump(() => form.Panel1.Enabled && form.Button2.Enabled), "the groups stay disabled");
+            Assert.Equal(new[] { "随机类下没有明细！" }, closer.Messages);
+        }
+        finally
+        {
+            form.Close();
+        }
+    }
+
+    [Fact]
+    public void NewLightExamPlaysGroupUntilClosed()
+    {
+        Form2 main = TestEnv.FreshMain();
+        using var closer = new TestEnv.Modals();
+        Directory.CreateDirectory(SoundDir);
+        File.WriteAllText(Sound("l1.wav"), "RIFF");
+        // line 7: group 0 plays l1, pauses 1 s, then speaks a text; group 1's site has been deleted
+        main.runsql("insert into site(a0188,sitename,sitewav,b2,sitewavtype,sitebz) values (21,'近光','l1','0',0,''),(22,'文字','开前照灯','0',1,'')");
+        main.runsql("insert into site_time(a0188,a02,mm,mx_type,b1,l_index) values (7,21,1,'正常',0,1),(7,22,0,'正常',0,2),(7,23,0,'正常',1,1)");
+        var empty = new line { Text = "新选择灯光组" };
+        var form = new line { Text = "新选择灯光组" };
+        try
+        {
+            // a line without groups: 循环随机播放 has nothing to play
+            empty.Label3.Text = "8";
+            empty.Show();
+            empty.Button2.PerformClick();
+            Assert.True(TestEnv.Pump(() => closer.Messages.Count == 2), "random play of no groups said nothing");
+            Assert.Equal(new[] { "没有灯光类别！", "没有灯光类别！" }, closer.Messages);
+
+            form.Label3.Text = "7";
+            form.Show();
+            form.Panel1.Controls.OfType<Button>().Single(b => b.Text == "第2 组").PerformClick();
+            Assert.True(TestEnv.Pump(() => form.Panel1.Enabled), "the groups stay disabled");
+            form.Panel1.Controls.OfType<Button>().Single(b => b.Text == "第1 组").PerformClick();
+            Assert.True(TestEnv.Pump(() => Played().Length == 1), "the group played nothing");
+            // closing during l1's pause stops it: the spoken light after the pause never comes
+            form.Button1.PerformClick();
+            Thread.Sleep(1500);
+            Assert.Equal(new[] { "l1.wav" }, Played());
+            Assert.Empty(Spoken());
+        }
+        finally
+        {
+            empty.Close();
+            if (!form.IsDisposed) form.Close();
+        }
+    }
+
+    [Fact]
     public void SystemSetRegistrationCheckStaysInForce()
     {
         TestEnv.FreshMain();
@@ -116,6 +176,10 @@ public class LineSysTests
             form.Button7_Click(null, EventArgs.Empty);
             form.Button6_Click(null, EventArgs.Empty);
             Assert.Equal("RIFF a", File.ReadAllText(Sound("a.wav")));
+            // nor from an empty one, as an interrupted backup leaves
+            Directory.CreateDirectory(bak + "/sound");
+            form.Button6_Click(null, EventArgs.Empty);
+            Assert.Equal("RIFF a", File.ReadAllText(Sound("a.wav")));
 
             main.runsql("insert into n_light(bh,lh_name) values (1,'备份前')");
             form.Button4_Click(null, EventArgs.Empty);
@@ -139,7 +203,7 @@ public class LineSysTests
             form.Button3_Click(null, EventArgs.Empty);
             Assert.False(File.Exists(journal));
             form.Button3_Click(null, EventArgs.Empty);
-            Assert.Equal(new[] { "未找到备份数据库！", "没有发现备份语音！", "复制APPDATA完成！", "复制SOUND完成！", "还原APPDATA完成！",
+            Assert.Equal(new[] { "未找到备份数据库！", "没有发现备份语音！", "没有发现备份语音！", "复制APPDATA完成！", "复制SOUND完成！", "还原APPDATA完成！",
                 "复制SOUND完成！", "修复完成，请关机再开机。", "错误不存在，无法修复" }, closer.Seen.Select(s => s.Split('|')[1]));
         }
         finally
