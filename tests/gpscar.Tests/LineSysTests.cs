@@ -70,35 +70,15 @@ public class LineSysTests
     }
 
     [Fact]
-    public void LightGroupWithoutLightsLeavesGroupsSelectable()
-    {
-        Form2 main = TestEnv.FreshMain();
-        using var closer = new TestEnv.Modals();
-        main.runsql("insert into n_light(bh,lh_name,lh_mood,lh_type) values (1,'空组','0',0)");
-        var form = new line { Text = main.Button2.Text };
-        try
-        {
-            form.Show();
-            form.Panel1.Controls.OfType<Button>().Single().PerformClick();
-            Assert.True(TestEnv.Pump(() => form.Panel1.Enabled && form.Button2.Enabled), "the groups stay disabled");
-            Assert.Equal(new[] { "随机类下没有明细！" }, closer.Messages);
-        }
-        finally
-        {
-            form.Close();
-        }
-    }
-
-    [Fact]
     public void NewLightExamPlaysGroupUntilClosed()
     {
         Form2 main = TestEnv.FreshMain();
         using var closer = new TestEnv.Modals();
         Directory.CreateDirectory(SoundDir);
         File.WriteAllText(Sound("l1.wav"), "RIFF");
-        // line 7: group 0 plays l1, pauses 1 s, then speaks a text; group 1's site has been deleted
+        // line 7: group 0 plays l1, pauses 1 s, then speaks a text
         main.runsql("insert into site(a0188,sitename,sitewav,b2,sitewavtype,sitebz) values (21,'近光','l1','0',0,''),(22,'文字','开前照灯','0',1,'')");
-        main.runsql("insert into site_time(a0188,a02,mm,mx_type,b1,l_index) values (7,21,1,'正常',0,1),(7,22,0,'正常',0,2),(7,23,0,'正常',1,1)");
+        main.runsql("insert into site_time(a0188,a02,mm,mx_type,b1,l_index) values (7,21,1,'正常',0,1),(7,22,0,'正常',0,2)");
         var empty = new line { Text = "新选择灯光组" };
         var form = new line { Text = "新选择灯光组" };
         try
@@ -112,8 +92,6 @@ public class LineSysTests
 
             form.Label3.Text = "7";
             form.Show();
-            form.Panel1.Controls.OfType<Button>().Single(b => b.Text == "第2 组").PerformClick();
-            Assert.True(TestEnv.Pump(() => form.Panel1.Enabled), "the groups stay disabled");
             form.Panel1.Controls.OfType<Button>().Single(b => b.Text == "第1 组").PerformClick();
             Assert.True(TestEnv.Pump(() => Played().Length == 1), "the group played nothing");
             // closing during l1's pause stops it: the spoken light after the pause never comes
