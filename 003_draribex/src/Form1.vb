@@ -125,7 +125,8 @@ Public Class Form1
         End Try
     End Function
     ''' <summary>
-    ''' A failed query returns an empty table; the question loaders then draw nothing from it.
+    ''' A failed query shows its error and returns an empty table; the question loaders then draw
+    ''' nothing from it.
     ''' </summary>
     Public Function runsqltb(ByVal str As String) As DataTable
         Dim adp As New SQLiteDataAdapter(str, conn)
@@ -134,6 +135,7 @@ Public Class Form1
             adp.Fill(ds, "People")
             Return ds.Tables(0)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
             Return New DataTable
         End Try
 
@@ -194,8 +196,10 @@ Public Class Form1
             m = New MemoryStream(Bytes)
             ' The decoded image is copied into a second Bitmap so the result stays usable after
             ' the stream is closed in Finally.
-            Dim _bmp As Bitmap = New Bitmap(CType(New Bitmap(m), Image))
-            Return _bmp
+            Using decoded As New Bitmap(m)
+                Dim _bmp As Bitmap = New Bitmap(CType(decoded, Image))
+                Return _bmp
+            End Using
         Catch ex As ArgumentNullException
             Throw ex
         Catch ex As ArgumentException
@@ -670,19 +674,18 @@ ByVal FunctionName As String) As Object
     End Function
 
     ''' <summary>
-    ''' Returns up to r_c distinct row indices. rand.Next(0, ii) excludes ii, so values run from 0
-    ''' to r_max - 2; a 100-row table gives r_max 99, ii 98, values 0..97. There are ii + 1 draws in
-    ''' all and a repeated value still uses one up, so the list can hold fewer than r_c entries.
-    ''' Callers read the result in groups of five.
+    ''' Returns r_c distinct row indices from r_min to r_max; a 100-row table gives r_max 99,
+    ''' values 0..99. A repeated value is drawn again, so the list holds fewer than r_c entries
+    ''' only when the range has fewer than r_c values. Callers read the result in groups of five.
     ''' </summary>
     Public Function getrand(ByVal r_min As Int16, ByVal r_max As Int16, ByVal r_c As Int16) As List(Of Int16) '产生
         Dim rand As New Random()
         Dim r_list As New List(Of Int16) '存储已经产生的数
-        Dim ii As Int16 = r_max - 1
+        Dim ii As Int16 = r_max
         Dim idx As Int16 = 0
         Dim f As Boolean = False
-        For i As Int16 = 0 To ii
-            idx = rand.Next(0, ii)
+        Do While r_list.Count <= ii - r_min
+            idx = rand.Next(r_min, ii + 1)
             For j As Int16 = 0 To r_list.Count - 1
                 If idx = r_list.Item(j) Then
                     f = True
@@ -696,9 +699,9 @@ ByVal FunctionName As String) As Object
 
             End If
             If r_list.Count = r_c Then
-                Exit For
+                Exit Do
             End If
-        Next
+        Loop
         Return r_list
     End Function
     ''' <summary>
@@ -758,6 +761,8 @@ ByVal FunctionName As String) As Object
         End If
     End Sub
     Public Sub showphoto(ByVal src As String, ByVal ptype As Int16, Optional ByVal pd() As Byte = Nothing)
+        Dim old As Image = PictureBox1.Image
+        If Panel5.Controls.Count > 0 Then Panel5.Controls(0).Dispose()
         If ptype = 0 Then
             Panel5.Controls.Clear()
             Panel4.Visible = True
@@ -794,8 +799,9 @@ ByVal FunctionName As String) As Object
             Panel4.Visible = True
             Panel5.Visible = False
             PictureBox1.Visible = True
-            PictureBox1.Image = New Bitmap(src)
+            PictureBox1.Image = New Bitmap(src.Replace("\", Path.DirectorySeparatorChar))
         End If
+        If old IsNot Nothing And old IsNot PictureBox1.Image Then old.Dispose()
     End Sub
 
     Private Sub newtime_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles newtime.Tick
@@ -994,7 +1000,7 @@ ByVal FunctionName As String) As Object
         ' answers are frozen for review.
         If testms <> 0 Then
             If t_dangqan.Text <> "0" Then
-
+                Dim dq As String = t_dangqan.Text
                 If tklist(t_dangqan.Text - 1).t_class = 1 Then
                     tklist(t_dangqan.Text - 1).b2 = s
                     t_yida.Text = s
@@ -1060,13 +1066,12 @@ ByVal FunctionName As String) As Object
                     pustbu(s, 3)
                 End If
                 ' Red marks an answered question. Outside simulation mode a single-choice or
-                ' true/false answer has usually already moved t_dangqan on, so the answered button
-                ' is at t_dangqan - 2. When t_dangqan equals the button count no move happened,
-                ' and t_dangqan - 1 is marked as well.
+                ' true/false answer before the last question has moved t_dangqan on from dq, so
+                ' the answered button is then at t_dangqan - 2. When no move happened (a
+                ' multi-choice answer or the last question) it is at t_dangqan - 1.
                 If ismn = False Then
-                    If Panel3.Controls.Count = t_dangqan.Text Then
+                    If t_dangqan.Text = dq Then
                         CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button).BackColor = Color.Red
-                        CType(Panel3.Controls(CInt(t_dangqan.Text - 2)), Button).BackColor = Color.Red
                     Else
                         CType(Panel3.Controls(CInt(t_dangqan.Text - 2)), Button).BackColor = Color.Red
                     End If

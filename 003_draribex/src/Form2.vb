@@ -237,7 +237,7 @@ Public Class Form2
         Return result
     End Function
     ''' <summary>
-    ''' Returns an empty table on any error, so a failed query looks like one with no rows.
+    ''' Shows the error of a failed query in a message box and returns an empty table.
     ''' </summary>
     Public Function runsqltb(ByVal str As String) As DataTable
         Dim tb As DataTable
@@ -247,6 +247,7 @@ Public Class Form2
             da.Fill(ds, "People")
             tb = ds.Tables(0)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
             tb = New DataTable
         End Try
         Return tb
@@ -301,7 +302,9 @@ Public Class Form2
             ms = New MemoryStream(Bytes)
             ' A Bitmap built on a stream needs that stream to stay open. Copying into a second
             ' Bitmap lets the Finally block close it.
-            Return New Bitmap(New Bitmap(ms))
+            Using decoded As New Bitmap(ms)
+                Return New Bitmap(decoded)
+            End Using
         Catch ex As ArgumentNullException
             Throw ex
         Catch ex As ArgumentException
@@ -672,19 +675,20 @@ Public Class Form2
         Return str
     End Function
     ''' <summary>
-    ''' Draws distinct random numbers and stops once r_c of them are collected. Repeats are dropped
-    ''' and the loop makes at most maxn + 1 draws, so the list can come back shorter than r_c.
+    ''' Draws distinct random numbers from r_min to r_max and stops once r_c of them are collected.
+    ''' Repeats are dropped and drawn again, so the list comes back shorter than r_c only when the
+    ''' range holds fewer than r_c numbers.
     ''' </summary>
     Public Function getrand(ByVal r_min As Int16, ByVal r_max As Int16, ByVal r_c As Int16) As List(Of Int16)
         Dim randlist As List(Of Int16)
         Dim r As New Random
         randlist = New List(Of Int16)
         Dim isin As Boolean
-        Dim maxn As Int16 = r_max - 1
+        Dim maxn As Int16 = r_max
         Dim num As Int16 = 0
         isin = False
-        For i As Int16 = 0 To maxn
-            num = r.Next(0, maxn)
+        Do While randlist.Count <= maxn - r_min
+            num = r.Next(r_min, maxn + 1)
             For j As Int16 = 0 To randlist.Count - 1
                 If num = randlist(j) Then isin = True
             Next
@@ -694,9 +698,9 @@ Public Class Form2
                 isin = False
             End If
             If randlist.Count = r_c Then
-                Exit For
+                Exit Do
             End If
-        Next
+        Loop
         Return randlist
     End Function
     Public Sub inittests()
@@ -754,11 +758,13 @@ Public Class Form2
     ''' <summary>
     ''' ptype 0 shows pd in PictureBox1, 1 plays the file through a new ImageCtrl in Panel5, and 2
     ''' loads the file into PictureBox1. Panel4 and Panel5 overlap, so only one of them is visible
-    ''' at a time.
+    ''' at a time. The picture and ImageCtrl that this replaces are disposed.
     ''' </summary>
     Public Sub showphoto(ByVal src As String, ByVal ptype As Int16, Optional ByVal pd As Byte() = Nothing)
         Dim item As ImageCtrlItem
         Dim imgctrl As ImageCtrl.ImageCtrl
+        Dim old As Image = PictureBox1.Image
+        If Panel5.Controls.Count > 0 Then Panel5.Controls(0).Dispose()
         If ptype = 0 Then
             Panel5.Controls.Clear()
             Panel4.Visible = True
@@ -791,6 +797,7 @@ Public Class Form2
             PictureBox1.Visible = True
             PictureBox1.Image = New Bitmap(src.Replace("\", Path.DirectorySeparatorChar))
         End If
+        If old IsNot Nothing And old IsNot PictureBox1.Image Then old.Dispose()
     End Sub
     Private Sub newtime_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles newtime.Tick
         If testtimelog > 0 Then
@@ -965,6 +972,7 @@ Public Class Form2
         ' question.
         If Not testms = 0 And Not t_dangqan.Text = "0" Then
             Dim pd As String
+            Dim dq As String = t_dangqan.Text
             Select Case tklist(t_dangqan.Text - 1).t_class
                 Case 1
                     tklist(t_dangqan.Text - 1).b2 = s
@@ -1024,12 +1032,11 @@ Public Class Form2
                     End If
                     pustbu(s, 3)
             End Select
-            ' In exam mode, single-choice and true/false answers have already advanced t_dangqan,
-            ' so the answered button is at index t_dangqan - 2.
+            ' In exam mode, single-choice and true/false answers before the last question have
+            ' advanced t_dangqan from dq, so the answered button is then at index t_dangqan - 2.
             If Not ismn Then
-                If Panel3.Controls.Count = t_dangqan.Text Then
+                If t_dangqan.Text = dq Then
                     CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button).BackColor = Color.Red
-                    CType(Panel3.Controls(CInt(t_dangqan.Text - 2)), Button).BackColor = Color.Red
                 Else
                     CType(Panel3.Controls(CInt(t_dangqan.Text - 2)), Button).BackColor = Color.Red
                 End If
