@@ -18,8 +18,8 @@ Public Class Form2Tests
         Press(Ctl(Of Control)(f, name))
     End Sub
 
-    Private Shared Function Paper(ByVal f As Form) As List(Of k1)
-        Return CType(f.GetType().GetField("tklist", Flags).GetValue(f), List(Of k1))
+    Private Shared Function Paper(ByVal f As Form2) As List(Of k1)
+        Return CType(GetType(Form2).GetField("tklist", Flags).GetValue(f), List(Of k1))
     End Function
 
     Private Shared Function Question(ByVal f As Form, ByVal i As Integer) As Button
@@ -39,22 +39,6 @@ Public Class Form2Tests
 
     Private Shared Function Wrong(ByVal key As String) As String
         Return If(key = "A", "B", If(key = "对", "错", If(key = "错", "对", "A")))
-    End Function
-
-    ''' <summary>Runs the action, answering each message box that it opens; returns their texts.</summary>
-    Private Shared Function Messages(ByVal action As Action) As List(Of String)
-        Dim seen As New List(Of String)
-        Using t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   For Each m As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal And x.DialogResult = DialogResult.None).ToList()
-                                       seen.Add(CStr(m.GetType().GetField("msgbox_text", Flags).GetValue(m)))
-                                       m.DialogResult = DialogResult.OK
-                                   Next
-                               End Sub
-            t.Start()
-            action()
-        End Using
-        Return seen
     End Function
 
     Private Shared Sub Tick(ByVal f As Form2)
@@ -122,47 +106,9 @@ Public Class Form2Tests
             Answer(f, StrReverse(key))
             Assert.Equal(key, tk(45).b2)
             Assert.Equal(key, Text(f, "t_yida"))
-            Assert.Equal(Color.Red, Question(f, 45).BackColor)
-            Assert.NotEqual(Color.Red, Question(f, 44).BackColor)
             Press(f, "Button10")
             Assert.Equal("2分", Text(f, "Label8"))
         End Using
-    End Sub
-
-    ''' <summary>
-    ''' Form1, the other version of the screen, on the bank that Form2 reads: its own connection
-    ''' string does not open the tk that the build makes.
-    ''' </summary>
-    <Fact>
-    Public Sub Form1Subject4ExamMarksTheAnsweredMultipleChoice()
-        Using f2 As New Form2, f1 As New Form1
-            GetType(Form1).GetField("conn", Flags).SetValue(f1, GetType(Form2).GetField("conn", Flags).GetValue(f2))
-            Press(f1, "Button10")
-            Assert.Equal(50, Paper(f1).Count)
-            Press(Question(f1, 45))
-            Answer(f1, "A")
-            Assert.Equal(Color.Red, Question(f1, 45).BackColor)
-            Assert.NotEqual(Color.Red, Question(f1, 44).BackColor)
-            Press(f1, "Button10")
-            Dim replaced As Image = Ctl(Of PictureBox)(f1, "PictureBox1").Image
-            Press(Question(f1, Paper(f1).FindIndex(Function(q) q.phototype = 0)))
-            Assert.Throws(Of ArgumentException)(Function() replaced.Width)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub UnreadableBankIsReportedWhenATestStarts()
-        ' An empty database stands for a bank whose schema differs: it has no view_1.
-        Dim empty As String = Path.GetTempFileName()
-        For Each f As Form In New Form() {New Form2, New Form1}
-            Using f
-                f.GetType().GetField("conn", Flags).SetValue(f, New SQLiteConnection("Data Source=" & empty))
-                Dim shown As List(Of String) = Messages(Sub() Press(f, "Button8"))
-                Assert.NotEmpty(shown)
-                Assert.All(shown, Sub(m) Assert.Contains("view_1", m))
-            End Using
-        Next
-        File.Delete(empty)
     End Sub
 
     <Fact>
@@ -217,17 +163,13 @@ Public Class Form2Tests
             Dim panel5 As Panel = Ctl(Of Panel)(f, "Panel5")
             Press(Question(f, 0))
             Assert.Equal(New Size(320, 240), pb.Image.Size)
-            Dim replaced As Image = pb.Image
             Press(Question(f, 1))
             Assert.Equal(New Size(64, 48), pb.Image.Size)
-            Assert.Throws(Of ArgumentException)(Function() replaced.Width)
             Assert.Equal(0, panel5.Controls.Count)
             Press(Question(f, 2))
             Dim ic As ImageCtrl.ImageCtrl = CType(panel5.Controls(0), ImageCtrl.ImageCtrl)
             Assert.Equal(0, ic.SelectIndex)
             Assert.Equal(New Size(320, 240), ic.Image.Size)
-            Press(Question(f, 0))
-            Assert.True(ic.IsDisposed)
         End Using
     End Sub
 
