@@ -227,11 +227,12 @@ Public Class Form2Tests
     <Fact>
     Public Sub DrawsAreDistinctAndStayInRange()
         Using f As New Form2
-            Dim few As List(Of Short) = f.getrand(0, 5, 10)
-            Assert.InRange(few.Count, 1, 4)
-            Assert.True(few.All(Function(n) n >= 0 And n <= 3))
-            Assert.Equal(few.Count, few.Distinct().Count())
-            Assert.True(f.getrand(0, 120, 60).Count <= 60)
+            ' r_max is the last row index: asking more than the table holds gives every row once.
+            Assert.Equal(New Short() {0, 1, 2, 3, 4, 5}, f.getrand(0, 5, 10).OrderBy(Function(n) n).ToArray())
+            Assert.Equal(60, f.getrand(0, 59, 60).Distinct().Count())
+        End Using
+        Using f1 As New Form1
+            Assert.Equal(New Short() {0, 1, 2, 3, 4, 5}, f1.getrand(0, 5, 6).OrderBy(Function(n) n).ToArray())
         End Using
     End Sub
 
