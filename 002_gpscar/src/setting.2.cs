@@ -473,7 +473,8 @@ namespace gpscar
 					TextBox9 = { Text = Convert.ToString(Module1.gps3) }
 				}.ShowDialog();
 				// Reloads the correction values that Form3 may have saved to gpswc. The globals
-				// change only when gps1 and gps2 both came back non-empty.
+				// change only when gps1 and gps2 both came back non-empty, and gps3 only when it
+				// is non-empty too.
 				string a = Convert.ToString(Form2.Default.runsql2("select  gps1 from gpswc"));
 				string b = Convert.ToString(Form2.Default.runsql2("select  gps2 from gpswc"));
 				string c = Convert.ToString(Form2.Default.runsql2("select  gps3 from gpswc"));
@@ -481,7 +482,10 @@ namespace gpscar
 				{
 					Module1.gps1 = decimal.Parse(a);
 					Module1.gps2 = decimal.Parse(b);
-					Module1.gps3 = decimal.Parse(c);
+					if (!string.IsNullOrEmpty(c))
+					{
+						Module1.gps3 = decimal.Parse(c);
+					}
 				}
 			}
 		}

@@ -162,7 +162,7 @@ namespace gpscar {
         }
         
         public void Button1_Click(object sender, System.EventArgs e) {
-            f_text f = new f_text();
+            using f_text f = new f_text();
             f.Text = ("请输入路线名称");
             f.CheckBox1.Visible = true;
             string linename = "";
@@ -219,9 +219,14 @@ namespace gpscar {
                 return 0;
             }
             
-            Panel1.Controls.Clear();
+            // The old buttons are disposed, which also takes them off their panel.
+            while ((Panel1.Controls.Count > 0)) {
+                Panel1.Controls[0].Dispose();
+            }
             if ((panl2c == true)) {
-                Panel2.Controls.Clear();
+                while ((Panel2.Controls.Count > 0)) {
+                    Panel2.Controls[0].Dispose();
+                }
             }
             
             System.Collections.Generic.List<System.Windows.Forms.Button> buts = new System.Collections.Generic.List<System.Windows.Forms.Button>();
@@ -574,6 +579,8 @@ namespace gpscar {
                                     + (Microsoft.VisualBasic.Strings.Trim(System.Convert.ToString(tb.Rows[0][1])) + "秒")))));
             }
             catch (System.Exception) {
+                // No row for the light (or a failed query): there is nothing to play or add.
+                return;
             }
             
             if ((Label15.Text.Trim() == "第一组")) {

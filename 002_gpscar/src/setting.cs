@@ -40,17 +40,16 @@ namespace gpscar
 
 
             if ((lhname == "") == true) { Module1.zmsg("灯光不能为空！"); return; }
-            // l_index is the current ListBox2 count, so the new light takes the next slot at the
-            // end of the list, e.g. 3 items gives index 3. The same count is stored in lhsx below,
-            // so the list item matches its row.
-            if ((Form2.Default.runsql("insert into n_light_mx2(bh,a02,l_index)values('" + sqlq(lhbh.Trim()) + "','" + sqlq(lha02.Trim()) + "','" + this.ListBox2.Items.Count.ToString() + "') ")  >= 1) == false) { Module1.zmsg("失败" + lhname); return; }
+            // l_index is the one after the highest listed, so the new light takes the next slot at
+            // the end of the list even when a light taken out left a gap. The same value is
+            // stored in lhsx below, so the list item matches its row.
+            short lhsx = (short)this.ListBox2.Items.Cast<Module1.n_lh>().Select(l => l.lhsx + 1).DefaultIfEmpty(0).Max();
+            if ((Form2.Default.runsql("insert into n_light_mx2(bh,a02,l_index)values('" + sqlq(lhbh.Trim()) + "','" + sqlq(lha02.Trim()) + "','" + lhsx.ToString() + "') ")  >= 1) == false) { Module1.zmsg("失败" + lhname); return; }
             Module1.n_lh lh = new Module1.n_lh();
             lh.lhbh = lhbh;
             lh.lhname = lhname.Trim();
             lh.lha02 = lha02.Trim();
-            // The count is read before the Add below. Reading it after would be one too high and
-            // would not match the stored l_index.
-            lh.lhsx = short.Parse(this.ListBox2.Items.Count.ToString());
+            lh.lhsx = lhsx;
 
             this.ListBox2.Items.Add(lh);
 
@@ -444,25 +443,28 @@ namespace gpscar
                     Module1.c_gpssite gpsite = new Module1.c_gpssite();
                     gpsite = ListBox1.Items[i] as Module1.c_gpssite;
 
-                    // Entries with a negative sitesx are skipped and keep their stored index.
+                    // Entries with a negative sitesx are skipped.
                     if ((gpsite.sitesx > -1) == true)
                     {
-                        // Each row is found by its old l_index and given its list position as the
-                        // new index. Only a result of -1 counts as failure here.
-                        if ((Form2.Default.runsql("update line_mx set l_index='" + i + "' where a0188='" + sqlq(gpsite.sitebh.Trim()) + "' and a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "'") == -1)==true)
+                        // Each row is found by its old l_index and parked at -1-i, which no row
+                        // still to be found holds, even when the same site is listed twice. Only a
+                        // result of -1 counts as failure here.
+                        if ((Form2.Default.runsql("update line_mx set l_index='" + (-1 - i) + "' where a0188='" + sqlq(gpsite.sitebh.Trim()) + "' and a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "'") == -1)==true)
                         {
                             Module1.zmsg("失败" + gpsite.sitename);
                         }
                         else
                         {
                             // sitesx is updated only after the write succeeds, so the in-memory
-                            // key keeps matching the row's l_index.
+                            // key matches the row's l_index once the rows are put in place below.
                             gpsite.sitesx = i;
 
                         }
                     }
 
                 }
+                // The parked rows (all negative l_index values) take their list positions.
+                Form2.Default.runsql("update line_mx set l_index=-1-l_index where a01=? and l_index<0", linestr2.Trim());
                 // The list is reloaded so each item shows the order the database now holds.
                 this.changlindeshow( Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]));
                 Module1.zmsg("完成！");

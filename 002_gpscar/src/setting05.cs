@@ -127,7 +127,7 @@ namespace gpscar
 
 		public void Button19_Click(System.Object sender, System.EventArgs e)
 		{
-			f_text F5 = new f_text();
+			using f_text F5 = new f_text();
 			F5.Text = "请输入灯光组名称";
 
 			string T = "";
@@ -271,7 +271,7 @@ namespace gpscar
 
 		public void Button27_Click(System.Object sender, System.EventArgs e)
 		{
-			lh_add lh = new lh_add();
+			using lh_add lh = new lh_add();
 			lh.Top = 50;
 			lh.Left = 100;
 			lh.ShowDialog();
@@ -481,7 +481,11 @@ namespace gpscar
 					btl.Add(bt);
 				}
 
-				Panel9.Controls.Clear();
+				// The old buttons are disposed, which also takes them off the panel.
+				while (Panel9.Controls.Count > 0)
+				{
+					Panel9.Controls[0].Dispose();
+				}
 				putbuton(Panel9, btl, 75, 35, 5, 5);
 
 				return 1;
@@ -559,7 +563,7 @@ namespace gpscar
 
 		public void Button31_Click(System.Object sender, System.EventArgs e)
 		{
-			lh_add lh = new lh_add();
+			using lh_add lh = new lh_add();
 
 			lh.Text = "新增站点";
 			lh.Label8.Text = "站点名称";
@@ -772,7 +776,7 @@ namespace gpscar
 			// dialog opens. Any text that is not matched opens the night lighting settings.
 			if (ComboBox2.Text == "自动结束")
 			{
-				site_zdwc zdw = new site_zdwc();
+				using site_zdwc zdw = new site_zdwc();
 				zdw.label4.Text = Label19.Text;
 				zdw.ShowDialog();
 				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
@@ -782,7 +786,7 @@ namespace gpscar
 			else
 			{
 
-				site_time st = new site_time();
+				using site_time st = new site_time();
 
 				st.Label19.Text = Label19.Text;
 
@@ -827,7 +831,7 @@ namespace gpscar
 			}
 
 			
-			site_chang sc = new site_chang();
+			using site_chang sc = new site_chang();
 			sc.Left = 100;
 			sc.Top = 50;
 

@@ -5,6 +5,7 @@ using System.ComponentModel;
 using System.Data;
 using System.Diagnostics;
 using System.Drawing;
+using System.Linq;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
 
@@ -219,10 +220,11 @@ namespace gpscar
                 fz = ((listBox2.SelectedIndex == -1) ? Conversions.ToString((short)0) : Conversions.ToString(listBox2.SelectedIndex));
 
 
-                // A new stop is written with l_index equal to the current item count, which places
-                // it after every row already shown. A result below 1 counts as failure, and then
-                // the list is left unchanged.
-                if (Form2.Default.runsql("insert into site_time(a02,wav,mm,mx_type,b1,l_index,a0188)values('" + sqltext(site.Label1.Text.ToString().Trim()) + "','0','" + sqltext(TextBox5.Text.Trim()) + "','" + text2 + "','" + sqltext(fz.Trim()) + "','" + Conversions.ToString(ListBox1.Items.Count) + "','" + sqltext(Label19.Text.Split('|')[1].Trim()) + "') ") < 1)
+                // A new stop is written with l_index one after the highest shown, which places it
+                // after every row already shown, even when a deleted stop left a gap. A result below
+                // 1 counts as failure, and then the list is left unchanged.
+                short sitesx = (short)ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max();
+                if (Form2.Default.runsql("insert into site_time(a02,wav,mm,mx_type,b1,l_index,a0188)values('" + sqltext(site.Label1.Text.ToString().Trim()) + "','0','" + sqltext(TextBox5.Text.Trim()) + "','" + text2 + "','" + sqltext(fz.Trim()) + "','" + Conversions.ToString(sitesx) + "','" + sqltext(Label19.Text.Split('|')[1].Trim()) + "') ") < 1)
                 {
                     Module1.zmsg("失败" + ((Button)sender).Text);
                     return;
@@ -234,7 +236,7 @@ namespace gpscar
                 c_gpssite.sitebh = Label19.Text.Split('|')[1].Trim();
                 c_gpssite.sitewav = site.Label1.Text.ToString().Trim();
                 c_gpssite.sitename = site.Label2.Text;
-                c_gpssite.sitesx = (short)ListBox1.Items.Count;
+                c_gpssite.sitesx = sitesx;
                 c_gpssite.mm = short.Parse(TextBox5.Text.Trim());
                 c_gpssite.fenzu = short.Parse(fz);
                 ListBox1.Items.Add(c_gpssite);
@@ -305,14 +307,15 @@ namespace gpscar
 
             // Each item's l_index is set to its current list position. Rows are matched by group,
             // stop code, route code and the item's stored sitesx, so the moves made with the up
-            // and down buttons reach the database only here.
+            // and down buttons reach the database only here. Each row is first parked at -1-num,
+            // which no row still to be matched holds, even when the same stop is listed twice.
             short num = 0;
             do
             {
                 var c_gpssite = new Module1.c_gpssite();
                 c_gpssite = ListBox1.Items[(int)num] as Module1.c_gpssite;
                 // Items with a negative sitesx are skipped.
-                if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(num) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
+                if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - num) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
                     Module1.zmsg("失败" + c_gpssite.sitename);
                 }
@@ -324,6 +327,8 @@ namespace gpscar
                 num = (short)unchecked(num + 1);
             }
             while (num <= ListBox1.Items.Count - 1);
+            // The parked rows (all negative l_index values) take their list positions.
+            Form2.Default.runsql("update site_time set l_index=-1-l_index where a0188=? and l_index<0", text.Trim());
             Module1.zmsg("完成！");
         }
 
@@ -490,7 +495,7 @@ namespace gpscar
             {
                 // The nested screen reuses this form: the selected stop's code takes the place of
                 // the route code after "|", and the group panel is hidden.
-                var site_time = new site_time();
+                using var site_time = new site_time();
                 site_time.Label19.Text = "随机设置|" + label3.Text;
                 site_time.Text = "随机设置";
                 site_time.Panel1.Visible = false;

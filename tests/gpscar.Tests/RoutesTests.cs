@@ -59,13 +59,16 @@ public class RoutesTests
     {
         setting s = Open((1, "线路A", new[] { 1 }));
         string proposed = null;
+        f_text dialog = null;
         using var answers = new TestEnv.Modals().On<f_text>(f =>
         {
+            dialog = f;
             proposed = f.TextBox1.Text + "|" + (f.CheckBox1.Visible && f.CheckBox1.Checked);
             f.Button1.PerformClick();
         });
         Click(s.Button1);
         Assert.Equal("线路2|True", proposed);
+        Assert.True(dialog.IsDisposed);
         Assert.Equal("线路2", s.Label2.Text);
         Assert.Same(s.TabPage2, s.TabControl1.SelectedTab);
         Assert.True(s.Timer2.Enabled);
@@ -90,6 +93,13 @@ public class RoutesTests
         s.Button5.PerformClick();
         Assert.False(s.Timer2.Enabled);
         Assert.Equal("0", s.Label28.Text);
+
+        // the next new route refills both lists and releases their old buttons
+        Button site = s.Panel1.Controls.OfType<Button>().First(), stop = s.Panel2.Controls.OfType<Button>().First();
+        Click(s.Button1);
+        s.Timer2.Enabled = false;
+        Assert.Equal("线路3", s.Label2.Text);
+        Assert.True(site.IsDisposed && stop.IsDisposed);
     }
 
     [Fact]
@@ -204,6 +214,12 @@ public class RoutesTests
         Assert.Equal(new[] { 0.0012m, -0.0005m, 1.5m }, new[] { Module1.gps1, Module1.gps2, Module1.gps3 });
         Assert.Equal("0.0012|-0.0005|1.5", string.Join("|", Rows("select gps1,gps2,gps3 from gpswc").Rows[0].ItemArray));
         Assert.Empty(answers.Messages);
+
+        // closed without saving while the stored direction correction is empty
+        Sql("update gpswc set gps3=null");
+        answers.Then<Form3>(f => f.Button2.PerformClick());
+        Click(s.Button47);
+        Assert.Equal(new[] { 0.0012m, -0.0005m, 1.5m }, new[] { Module1.gps1, Module1.gps2, Module1.gps3 });
     }
 
     [Fact]
@@ -248,6 +264,22 @@ public class RoutesTests
         s.Button10.PerformClick();
         Assert.Equal("2@0,3@1,1@2", Stops(1));
         Assert.Equal(new short[] { 0, 1, 2 }, s.ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx));
+    }
+
+    [Fact]
+    public void StopOrderWithASiteTwice()
+    {
+        setting s = Open((1, "线路A", new[] { 1, 2, 1 }));
+        Sql("update line_mx set gps1='9' where l_index=2");
+        using var answers = new TestEnv.Modals();
+        Click(s.Button4);
+        Find(s.Panel5, "线路A").PerformClick();
+        s.ListBox1.SelectedIndex = 2;
+        s.Button8.PerformClick();
+        s.Button8.PerformClick();
+        s.Button10.PerformClick();
+        Assert.Equal("1@0,1@1,2@2", Stops(1));
+        Assert.Equal("9,0,0", string.Join(",", Rows("select gps1 from line_mx order by l_index").Rows.Cast<DataRow>().Select(r => r[0])));
     }
 
     [Fact]
