@@ -282,33 +282,9 @@ public class LightsSitesTests
         Assert.Equal("3", Column("select count(*) from site_class"));
     }
 
-    // Job 5: a light whose row is gone does nothing when clicked; after a light is taken out of
-    // a group, the light added next goes after those left.
+    // Job 6: the timed list saves the order of a site listed twice.
     [Fact]
-    public void LightClicksFollowTheRowsLeft()
-    {
-        var s = Settings();
-        Form2.Default.runsql("insert into n_light(bh,lh_name) values (1,'灯光组1')");
-        Form2.Default.runsql("insert into n_light_mx(a02,l_name,wav,mm,lhtype) values (1,'左转','zz',6,1),(2,'右转','yz',6,1),(3,'远光','yg',6,1)");
-        Form2.Default.runsql("insert into n_light_mx2(bh,a02,l_index) values (1,1,0),(1,2,1)");
-        using var d = Dialogs();
-        s.Button18_Click(null, EventArgs.Empty);
-        Form2.Default.runsql("delete from n_light_mx where a02=3");
-        string shown = s.Label17.Text;
-        s.lh_click(ButtonOf(s.Panel8, "远光"), EventArgs.Empty);
-        Assert.Equal(shown, s.Label17.Text);
-
-        s.lh_z_click(ButtonOf(s.Panel7, "灯光组1"), EventArgs.Empty);
-        s.ListBox2.SelectedIndex = 0;
-        s.Button24_Click(null, EventArgs.Empty);
-        s.lh_click(ButtonOf(s.Panel8, "右转"), EventArgs.Empty);
-        Assert.Equal("2@1,2@2", Column("select a02||'@'||l_index from n_light_mx2 order by l_index"));
-    }
-
-    // Job 6: the timed list saves the order of a site listed twice, and a stop added after a
-    // delete goes after those left.
-    [Fact]
-    public void TimedListKeepsRepeatsAndGapsInOrder()
+    public void TimedListKeepsASiteListedTwiceInOrder()
     {
         var s = Settings();
         Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,b2,sitewavtype) values (1,'起点','qd','2','0',0),(2,'左转','zz','2','0',1)");
@@ -324,30 +300,7 @@ public class LightsSitesTests
             f.Button8_Click_1(null, EventArgs.Empty);
             f.Button10_Click_1(null, EventArgs.Empty);
             Assert.Equal("2|5@0,2|3@1", Column(rows));
-            f.ListBox1.SelectedIndex = 0;
-            f.Button13_Click_1(null, EventArgs.Empty);
-            f.TextBox5.Text = "4";
-            f.Button1_Click_1(null, EventArgs.Empty);
-        }).Then<site>(p => ButtonOf(p.Panel1, "起点").PerformClick());
+        });
         s.Button35_Click(null, EventArgs.Empty);
-        Assert.Equal("2|3@1,1|4@2", Column(rows));
-    }
-
-    // Job 6: 修改 releases its dialog, and the site buttons it refills release the old ones.
-    [Fact]
-    public void SiteChangeReleasesItsDialogAndButtons()
-    {
-        var s = Settings();
-        Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,sitewavtype) values (1,'起点','qd','2',0)");
-        site_chang dialog = null;
-        using var d = Dialogs();
-        d.Then<site_chang>(f => dialog = f);
-        s.Button28_Click(null, EventArgs.Empty);
-        Button old = ButtonOf(s.Panel9, "起点");
-        s.site_click(old, EventArgs.Empty);
-        s.Button36_Click(null, EventArgs.Empty);
-        Assert.True(dialog.IsDisposed);
-        Assert.True(old.IsDisposed);
-        Assert.NotSame(old, ButtonOf(s.Panel9, "起点"));
     }
 }

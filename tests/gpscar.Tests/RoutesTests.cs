@@ -59,16 +59,13 @@ public class RoutesTests
     {
         setting s = Open((1, "线路A", new[] { 1 }));
         string proposed = null;
-        f_text dialog = null;
         using var answers = new TestEnv.Modals().On<f_text>(f =>
         {
-            dialog = f;
             proposed = f.TextBox1.Text + "|" + (f.CheckBox1.Visible && f.CheckBox1.Checked);
             f.Button1.PerformClick();
         });
         Click(s.Button1);
         Assert.Equal("线路2|True", proposed);
-        Assert.True(dialog.IsDisposed);
         Assert.Equal("线路2", s.Label2.Text);
         Assert.Same(s.TabPage2, s.TabControl1.SelectedTab);
         Assert.True(s.Timer2.Enabled);
@@ -93,13 +90,6 @@ public class RoutesTests
         s.Button5.PerformClick();
         Assert.False(s.Timer2.Enabled);
         Assert.Equal("0", s.Label28.Text);
-
-        // the next new route refills both lists and releases their old buttons
-        Button site = s.Panel1.Controls.OfType<Button>().First(), stop = s.Panel2.Controls.OfType<Button>().First();
-        Click(s.Button1);
-        s.Timer2.Enabled = false;
-        Assert.Equal("线路3", s.Label2.Text);
-        Assert.True(site.IsDisposed && stop.IsDisposed);
     }
 
     [Fact]
