@@ -281,4 +281,26 @@ public class LightsSitesTests
         Assert.Equal(new[] { "默认不可删！", "默认不可删！", "此类下有站点，不能删除" }, d.Messages);
         Assert.Equal("3", Column("select count(*) from site_class"));
     }
+
+    // Job 6: the timed list saves the order of a site listed twice.
+    [Fact]
+    public void TimedListKeepsASiteListedTwiceInOrder()
+    {
+        var s = Settings();
+        Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,b2,sitewavtype) values (1,'起点','qd','2','0',0),(2,'左转','zz','2','0',1)");
+        Form2.Default.runsql("insert into site_time(a0188,a02,mm,b1,l_index) values (1,2,3,0,0),(1,2,5,0,1)");
+        const string rows = "select a02||'|'||mm||'@'||l_index from site_time order by l_index";
+        using var d = Dialogs();
+        s.Button28_Click(null, EventArgs.Empty);
+        s.site_click(ButtonOf(s.Panel9, "起点"), EventArgs.Empty);
+        s.ComboBox2.SelectedIndex = 1;
+        d.Then<site_time>(f =>
+        {
+            f.ListBox1.SelectedIndex = 1;
+            f.Button8_Click_1(null, EventArgs.Empty);
+            f.Button10_Click_1(null, EventArgs.Empty);
+            Assert.Equal("2|5@0,2|3@1", Column(rows));
+        });
+        s.Button35_Click(null, EventArgs.Empty);
+    }
 }
