@@ -18,6 +18,7 @@ namespace gpscar
         internal Label Label3;
         internal Label Label4;
         internal Label label5;
+        private Font buttonFont; // the site buttons' font, made once for every refill
         private System.ComponentModel.Container components = null;
 
         public site()
@@ -98,6 +99,10 @@ namespace gpscar
                 return 0;
             else
                 tb = Form2.Default.runsqltb("select sitename as 名称,a0188 as 编号,b2  from site where b1 isnull or b1='" + Convert.ToString(type).Replace("'", "''") + "' order by a0188");
+            // Old buttons are disposed and cleared once the query has run, so a class with no
+            // sites leaves none of the previous class's buttons.
+            foreach (Control old in new System.Collections.ArrayList(Panel1.Controls)) old.Dispose();
+            Panel1.Controls.Clear();
             if (tb.Rows.Count < 1)
             {
                 Module1.zmsg("无项目信息！请添加！", "", 0);
@@ -105,10 +110,7 @@ namespace gpscar
             }
             Font F;
             List<System.Windows.Forms.Button> b;
-            // Old buttons are cleared only after the query returns rows, so an empty result keeps
-            // the previous buttons.
-            Panel1.Controls.Clear();
-            F = new Font("", 14, FontStyle.Bold);
+            F = buttonFont ?? (buttonFont = new Font("", 14, FontStyle.Bold));
             b = new List<System.Windows.Forms.Button>();
             for (short kk = 0; kk <= tb.Rows.Count - 1; kk += 1)
             {

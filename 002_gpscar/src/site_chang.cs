@@ -48,7 +48,7 @@ namespace gpscar
 
         public void Button5_Click(object sender, EventArgs e)
         {
-            if (!InputPanel1.Enabled)
+            if (InputPanel1.Enabled)
             {
                 InputPanel1.Enabled = false;
             }
@@ -62,7 +62,7 @@ namespace gpscar
         }
         public void Button4_Click(object sender, EventArgs e)
         {
-            if (!InputPanel1.Enabled)
+            if (InputPanel1.Enabled)
             {
                 InputPanel1.Enabled = false;
             }
@@ -185,9 +185,8 @@ namespace gpscar
         {
             try
             {
-                // Label3 is a hidden label used as the current record key. A non-numeric value, or
-                // a failure while loading the record, is swallowed by the empty catch, so the key
-                // may already have changed when loading fails.
+                // Label3 is a hidden label used as the current record key. A non-numeric value is
+                // swallowed by the empty catch.
                 Label3.Text = Convert.ToString(int.Parse(Label3.Text) - 1);
                 if (this.Text == "修改灯光")
                 {
@@ -229,9 +228,10 @@ namespace gpscar
         {   
             if (this.Text == "修改灯光")
             {
-                // TextBox1 starts with non-numeric text, so int.Parse throws until a light record
-                // has loaded a numeric mm value into it.
-                TextBox1.Text = Convert.ToString(int.Parse(TextBox1.Text) + 1);
+                // Text that is not a number (the starting caption, the box emptied by a save, or
+                // an empty mm) counts as 0.
+                int.TryParse(TextBox1.Text, out int mm);
+                TextBox1.Text = Convert.ToString(mm + 1);
 
             }
 
@@ -244,7 +244,8 @@ namespace gpscar
 
             if (this.Text == "修改灯光")
             {
-                TextBox1.Text = Convert.ToString(int.Parse(TextBox1.Text) - 1);
+                int.TryParse(TextBox1.Text, out int mm);
+                TextBox1.Text = Convert.ToString(mm - 1);
 
             }
         }
@@ -316,17 +317,17 @@ namespace gpscar
             {
                 TextBox4.Text = Strings.Trim(Convert.ToString(cmd_light.Rows[0]["sitewav"]));
                 TextBox6.Text = Strings.Trim(Convert.ToString(cmd_light.Rows[0]["sitename"]));
-                // A null category falls back to the first combo entry. SelectedIndex 0 throws if
-                // the combo box is empty, which happens when fill_site_c found no categories.
-                if (Information.IsDBNull(cmd_light.Rows[0]["b1"]) == true)
+                // A null category, or one that is not a number (text typed into the combo box),
+                // falls back to the first combo entry; with no categories (fill_site_c found none)
+                // nothing is selected.
+                short b1;
+                if (Information.IsDBNull(cmd_light.Rows[0]["b1"]) == true || !short.TryParse(Convert.ToString(cmd_light.Rows[0]["b1"]), out b1))
                 {
-                    ComboBox3.SelectedIndex = 0;
+                    ComboBox3.SelectedIndex = ComboBox3.Items.Count > 0 ? 0 : -1;
                 }
                 else
                 {
-                    // Convert.ToInt16 throws on a b1 value outside the short range or non-numeric
-                    // text.
-                    ComboBox3.SelectedIndex = changcombo(ComboBox3, Convert.ToInt16(cmd_light.Rows[0]["b1"]));
+                    ComboBox3.SelectedIndex = changcombo(ComboBox3, b1);
                 }
 
                 // A null or any value other than "1" means play from a sound file.
@@ -363,19 +364,21 @@ namespace gpscar
         }
 
         /// <summary>
-        /// Returns the index of the item whose key before '|' equals b1, or 0 when none matches, so
-        /// an unknown category silently selects the first entry.
+        /// Returns the index of the item whose key before '|' equals b1 (a key that is not a number
+        /// matches nothing), or 0 when none matches, so an unknown category silently selects the
+        /// first entry; -1 when the combo box is empty.
         /// </summary>
         public short changcombo(ComboBox combo, short b1)
         {
             for (int i = 0; i <= combo.Items.Count - 1; i++)
             {
-                if (b1 == short.Parse(Strings.Trim((combo.Items[i]).ToString()).Split('|')[0]))
+                short code;
+                if (short.TryParse(Strings.Trim((combo.Items[i]).ToString()).Split('|')[0], out code) && b1 == code)
                 {
                     return Convert.ToInt16(i);
                 }
             }
-            return 0;
+            return (short)(combo.Items.Count > 0 ? 0 : -1);
         }
 
         public void show_lh()

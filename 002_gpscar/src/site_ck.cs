@@ -10,6 +10,7 @@ namespace gpscar
 
 	public partial class site_ck : System.Windows.Forms.Form
 	{
+		private Font bufont; // the category buttons' font, made once for every refill
 
 		public site_ck()
 		{
@@ -37,16 +38,18 @@ namespace gpscar
 		{
 			DataTable tb = new DataTable();
 			tb = Form2.Default.runsqltb("select a21,c_name,isend,ismen  from site_class order by a21");
-			// With no rows the panel is left untouched and 0 is returned; 1 means the buttons were
+			// Old buttons are disposed and removed before refilling, so repeated calls neither stack
+			// duplicates nor keep their handles, and a deleted last category leaves no button.
+			foreach (Control old in new System.Collections.ArrayList(Panel1.Controls)) old.Dispose();
+			Panel1.Controls.Clear();
+			// With no rows the panel is left empty and 0 is returned; 1 means the buttons were
 			// rebuilt.
 			if (tb.Rows.Count < 1)
 			{
 				Module1.zmsg("无项目信息！请添加！");
 				return 0;
 			}
-			// Old buttons are removed before refilling so repeated calls do not stack duplicates.
-			Panel1.Controls.Clear();
-            Font font = new Font("", 14, FontStyle.Bold ); //设置按钮字体大小，第一个参数的是字体名字你可以换，默认系统的
+            Font font = bufont ?? (bufont = new Font("", 14, FontStyle.Bold )); //设置按钮字体大小，第一个参数的是字体名字你可以换，默认系统的
 			List<Button> li = new List<Button>(); //listbutton集合
 			Button bu;
 			for (short i = 0; i <= tb.Rows.Count - 1; i++)
@@ -272,9 +275,9 @@ namespace gpscar
 				return;
 			}
 			// Clears the default flag on every row first, so at most one category is marked
-			// default; the second update runs only if the first reports more than one row
+			// default; the second update runs only if the first reports at least one row
 			// affected.
-			if (Form2.Default.runsql("update site_class set ismen='0'") > 1)
+			if (Form2.Default.runsql("update site_class set ismen='0'") > 0)
 			{
 				string sss = "update site_class set ismen='1' where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
 				string ss = Convert.ToString(Form2.Default.runsql(sss));

@@ -281,4 +281,121 @@ public class LightsSitesTests
         Assert.Equal(new[] { "默认不可删！", "默认不可删！", "此类下有站点，不能删除" }, d.Messages);
         Assert.Equal("3", Column("select count(*) from site_class"));
     }
+
+    // 修改灯光 (site_chang): each keyboard button shows and hides the soft keyboard; + and −
+    // count the pause from 0 when the box holds no number (emptied by a save that finds no next
+    // light, or the light was deleted before the screen opened).
+    [Fact]
+    public void LightChangeTogglesKeyboardAndCountsPauseFromNothing()
+    {
+        var s = Settings();
+        using var d = Dialogs();
+        d.Then<lh_add>(f =>
+        {
+            f.TextBox6.Text = "右转";
+            f.TextBox4.Text = "yz";
+            f.Button2_Click(null, EventArgs.Empty);
+            f.Button3_Click_1(null, EventArgs.Empty);
+        });
+        s.Button27_Click(null, EventArgs.Empty);
+        s.lh_click(ButtonOf(s.Panel8, "右转"), EventArgs.Empty);
+        d.Then<site_chang>(f =>
+        {
+            f.Button5_Click(null, EventArgs.Empty);
+            Assert.True(f.InputPanel1.Enabled);
+            f.Button4_Click(null, EventArgs.Empty);
+            Assert.False(f.InputPanel1.Enabled);
+            f.Button2_Click(null, EventArgs.Empty);
+            Assert.Equal("保存成功|", f.Button2.Text + "|" + f.TextBox1.Text);
+            f.Button8_Click(null, EventArgs.Empty);
+            Assert.Equal("1", f.TextBox1.Text);
+        });
+        s.Button37_Click(null, EventArgs.Empty);
+        s.Button26_Click(null, EventArgs.Empty);
+        d.Then<site_chang>(f =>
+        {
+            f.Button7_Click(null, EventArgs.Empty);
+            Assert.Equal("-1", f.TextBox1.Text);
+        });
+        s.Button37_Click(null, EventArgs.Empty);
+    }
+
+    // 修改 (site_chang in site mode) loads in full a site whose category is text typed into the
+    // box, reached forward or back, and sites with or without a category when no library is
+    // enabled.
+    [Fact]
+    public void SiteChangeLoadsSitesWithoutUsableCategory()
+    {
+        TestEnv.FreshMain();
+        Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz) values (1,'起点','qd','3',1,'慢行'),(2,'左转','zz','夜',0,null),(3,'终点','zd','3',1,'停车')");
+        using var d = Dialogs();
+        static string Shown(site_chang c) => c.TextBox6.Text + "|" + c.TextBox5.Text + "|" + c.ComboBox3.Text + "|" + c.Button1.Text;
+        var f = new site_chang();
+        f.Label3.Text = "1";
+        f.Show();
+        Assert.Equal("起点|慢行|3|语音库3|按文字播报", Shown(f));
+        f.Button14_Click_1(null, EventArgs.Empty);
+        Assert.Equal("左转||2|语音库2|按文件播报", Shown(f));
+        f.Button14_Click_1(null, EventArgs.Empty);
+        f.Button19_Click_1(null, EventArgs.Empty);
+        Assert.Equal("左转||2|语音库2|按文件播报", Shown(f));
+
+        Form2.Default.runsql("update site_class set isend=0");
+        Form2.Default.runsql("update site set b1=null where a0188=1");
+        var g = new site_chang();
+        g.Label3.Text = "1";
+        g.Show();
+        Assert.Equal("起点|慢行||按文字播报", Shown(g));
+        g.Button14_Click_1(null, EventArgs.Empty);
+        g.Button14_Click_1(null, EventArgs.Empty);
+        Assert.Equal("终点|停车||按文字播报", Shown(g));
+        Assert.Equal(new[] { "无项目信息！请添加！" }, d.Messages);
+    }
+
+    // 语音库 (site_ck) with a single library: it is made the default, renamed and deleted; each
+    // refill disposes the old buttons and keeps one font, and the last deletion leaves none.
+    [Fact]
+    public void OnlyVoiceLibraryIsMadeDefaultAndDeleted()
+    {
+        TestEnv.FreshMain();
+        Form2.Default.runsql("delete from site_class");
+        Form2.Default.runsql("insert into site_class(a21,c_name,isend,ismen) values (5,'夜间库',1,0)");
+        using var d = Dialogs();
+        var ck = new site_ck();
+        ck.Show();
+        Button lib = ButtonOf(ck.Panel1, "夜间库");
+        lib.PerformClick();
+        ck.Button4_Click_1(null, EventArgs.Empty);
+        Assert.Equal("5", Column("select a21 from site_class where ismen"));
+        ck.TextBox2.Text = "夜库";
+        ck.Button2_Click(null, EventArgs.Empty);
+        Assert.True(lib.IsDisposed);
+        Button renamed = ButtonOf(ck.Panel1, "夜库");
+        Assert.Same(lib.Font, renamed.Font);
+        renamed.PerformClick();
+        ck.Button3_Click(null, EventArgs.Empty);
+        Assert.Empty(ck.Panel1.Controls);
+        Assert.True(renamed.IsDisposed);
+        Assert.Equal(new[] { "修改成功", "确实要修改！夜库", "确实要删除！夜库", "无项目信息！请添加！" }, d.Messages);
+    }
+
+    // 选择站点 (site): another class disposes the previous buttons and keeps one font; a class
+    // with no sites shows none.
+    [Fact]
+    public void SitePickerRefillsByClass()
+    {
+        TestEnv.FreshMain();
+        Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1) values (1,'起点','qd','2'),(2,'左转','zz','2')");
+        using var d = Dialogs();
+        var p = new site();
+        p.Show();
+        Button first = ButtonOf(p.Panel1, "起点");
+        var font = first.Font;
+        p.ComboBox2.SelectedIndex = 0;
+        Assert.True(first.IsDisposed);
+        Assert.Same(font, ButtonOf(p.Panel1, "起点").Font);
+        p.ComboBox2.SelectedIndex = 1;
+        Assert.Empty(p.Panel1.Controls);
+        Assert.Equal(new[] { "无项目信息！请添加！" }, d.Messages);
+    }
 }
