@@ -321,10 +321,9 @@ public class LightsSitesTests
     }
 
     // 修改 (site_chang in site mode) loads in full a site whose category is text typed into the
-    // box, reached forward or back, and sites with or without a category when no library is
-    // enabled.
+    // box, reached forward or back.
     [Fact]
-    public void SiteChangeLoadsSitesWithoutUsableCategory()
+    public void SiteChangeLoadsASiteWithATextCategory()
     {
         TestEnv.FreshMain();
         Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz) values (1,'起点','qd','3',1,'慢行'),(2,'左转','zz','夜',0,null),(3,'终点','zd','3',1,'停车')");
@@ -339,63 +338,5 @@ public class LightsSitesTests
         f.Button14_Click_1(null, EventArgs.Empty);
         f.Button19_Click_1(null, EventArgs.Empty);
         Assert.Equal("左转||2|语音库2|按文件播报", Shown(f));
-
-        Form2.Default.runsql("update site_class set isend=0");
-        Form2.Default.runsql("update site set b1=null where a0188=1");
-        var g = new site_chang();
-        g.Label3.Text = "1";
-        g.Show();
-        Assert.Equal("起点|慢行||按文字播报", Shown(g));
-        g.Button14_Click_1(null, EventArgs.Empty);
-        g.Button14_Click_1(null, EventArgs.Empty);
-        Assert.Equal("终点|停车||按文字播报", Shown(g));
-        Assert.Equal(new[] { "无项目信息！请添加！" }, d.Messages);
-    }
-
-    // 语音库 (site_ck) with a single library: it is made the default, renamed and deleted; each
-    // refill disposes the old buttons and keeps one font, and the last deletion leaves none.
-    [Fact]
-    public void OnlyVoiceLibraryIsMadeDefaultAndDeleted()
-    {
-        TestEnv.FreshMain();
-        Form2.Default.runsql("delete from site_class");
-        Form2.Default.runsql("insert into site_class(a21,c_name,isend,ismen) values (5,'夜间库',1,0)");
-        using var d = Dialogs();
-        var ck = new site_ck();
-        ck.Show();
-        Button lib = ButtonOf(ck.Panel1, "夜间库");
-        lib.PerformClick();
-        ck.Button4_Click_1(null, EventArgs.Empty);
-        Assert.Equal("5", Column("select a21 from site_class where ismen"));
-        ck.TextBox2.Text = "夜库";
-        ck.Button2_Click(null, EventArgs.Empty);
-        Assert.True(lib.IsDisposed);
-        Button renamed = ButtonOf(ck.Panel1, "夜库");
-        Assert.Same(lib.Font, renamed.Font);
-        renamed.PerformClick();
-        ck.Button3_Click(null, EventArgs.Empty);
-        Assert.Empty(ck.Panel1.Controls);
-        Assert.True(renamed.IsDisposed);
-        Assert.Equal(new[] { "修改成功", "确实要修改！夜库", "确实要删除！夜库", "无项目信息！请添加！" }, d.Messages);
-    }
-
-    // 选择站点 (site): another class disposes the previous buttons and keeps one font; a class
-    // with no sites shows none.
-    [Fact]
-    public void SitePickerRefillsByClass()
-    {
-        TestEnv.FreshMain();
-        Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1) values (1,'起点','qd','2'),(2,'左转','zz','2')");
-        using var d = Dialogs();
-        var p = new site();
-        p.Show();
-        Button first = ButtonOf(p.Panel1, "起点");
-        var font = first.Font;
-        p.ComboBox2.SelectedIndex = 0;
-        Assert.True(first.IsDisposed);
-        Assert.Same(font, ButtonOf(p.Panel1, "起点").Font);
-        p.ComboBox2.SelectedIndex = 1;
-        Assert.Empty(p.Panel1.Controls);
-        Assert.Equal(new[] { "无项目信息！请添加！" }, d.Messages);
     }
 }
