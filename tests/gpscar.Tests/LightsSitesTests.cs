@@ -303,4 +303,62 @@ public class LightsSitesTests
         });
         s.Button35_Click(null, EventArgs.Empty);
     }
+
+    // 修改灯光 (site_chang): each keyboard button shows and hides the soft keyboard; + and −
+    // count the pause from 0 when the box holds no number (emptied by a save that finds no next
+    // light, or the light was deleted before the screen opened).
+    [Fact]
+    public void LightChangeTogglesKeyboardAndCountsPauseFromNothing()
+    {
+        var s = Settings();
+        using var d = Dialogs();
+        d.Then<lh_add>(f =>
+        {
+            f.TextBox6.Text = "右转";
+            f.TextBox4.Text = "yz";
+            f.Button2_Click(null, EventArgs.Empty);
+            f.Button3_Click_1(null, EventArgs.Empty);
+        });
+        s.Button27_Click(null, EventArgs.Empty);
+        s.lh_click(ButtonOf(s.Panel8, "右转"), EventArgs.Empty);
+        d.Then<site_chang>(f =>
+        {
+            f.Button5_Click(null, EventArgs.Empty);
+            Assert.True(f.InputPanel1.Enabled);
+            f.Button4_Click(null, EventArgs.Empty);
+            Assert.False(f.InputPanel1.Enabled);
+            f.Button2_Click(null, EventArgs.Empty);
+            Assert.Equal("保存成功|", f.Button2.Text + "|" + f.TextBox1.Text);
+            f.Button8_Click(null, EventArgs.Empty);
+            Assert.Equal("1", f.TextBox1.Text);
+        });
+        s.Button37_Click(null, EventArgs.Empty);
+        s.Button26_Click(null, EventArgs.Empty);
+        d.Then<site_chang>(f =>
+        {
+            f.Button7_Click(null, EventArgs.Empty);
+            Assert.Equal("-1", f.TextBox1.Text);
+        });
+        s.Button37_Click(null, EventArgs.Empty);
+    }
+
+    // 修改 (site_chang in site mode) loads in full a site whose category is text typed into the
+    // box, reached forward or back.
+    [Fact]
+    public void SiteChangeLoadsASiteWithATextCategory()
+    {
+        TestEnv.FreshMain();
+        Form2.Default.runsql("insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz) values (1,'起点','qd','3',1,'慢行'),(2,'左转','zz','夜',0,null),(3,'终点','zd','3',1,'停车')");
+        using var d = Dialogs();
+        static string Shown(site_chang c) => c.TextBox6.Text + "|" + c.TextBox5.Text + "|" + c.ComboBox3.Text + "|" + c.Button1.Text;
+        var f = new site_chang();
+        f.Label3.Text = "1";
+        f.Show();
+        Assert.Equal("起点|慢行|3|语音库3|按文字播报", Shown(f));
+        f.Button14_Click_1(null, EventArgs.Empty);
+        Assert.Equal("左转||2|语音库2|按文件播报", Shown(f));
+        f.Button14_Click_1(null, EventArgs.Empty);
+        f.Button19_Click_1(null, EventArgs.Empty);
+        Assert.Equal("左转||2|语音库2|按文件播报", Shown(f));
+    }
 }
