@@ -258,8 +258,9 @@ public class Form2 : Form
         }
     }
 
-    /// <summary>The first column of the first row: null when there is no row or on an error.</summary>
-    public object runsql2(string str)
+    /// <summary>The first column of the first row, with the query's values as parameters (?, in
+    /// order) where it has any: null when there is no row or on an error.</summary>
+    public object runsql2(string str, params object[] values)
     {
         lock (conn)
         {
@@ -268,6 +269,10 @@ public class Form2 : Form
                 OpenConnection();
                 using (SQLiteCommand cmd = new SQLiteCommand(str, conn))
                 {
+                    foreach (object v in values)
+                    {
+                        cmd.Parameters.Add(new SQLiteParameter { Value = v });
+                    }
                     return cmd.ExecuteScalar();
                 }
             }

@@ -77,8 +77,9 @@ namespace gpscar
             if (dt.Rows.Count < 1)
             {
                 Module1.zmsg("无项目信息！请添加！", "", 0);
-                // Returns 0 when there are no sites and 1 after building buttons. In that case the
-                // panel keeps its old buttons.
+                // Returns 0 when there are no sites and 1 after building buttons. A class with no
+                // sites still clears the panel, so the previous class's buttons do not remain.
+                this.Panel1.Controls.Clear();
                 return 0;
             }
 
@@ -256,7 +257,10 @@ namespace gpscar
             // by 1, the end distance by 5.
             if (System.Convert.ToString(s.Name) == "TextBox1")
             {
-                TextBox1.Text = System.Convert.ToString(int.Parse(TextBox1.Text) + 1);
+                int wz;
+                // Unparsable text is treated as 0, as for the end distance below.
+                int.TryParse(TextBox1.Text, out wz);
+                TextBox1.Text = System.Convert.ToString(wz + 1);
             }
             else
             {
@@ -275,19 +279,24 @@ namespace gpscar
         {
             if (System.Convert.ToString(s.Name) == "TextBox1")
             {
-                if (int.Parse(TextBox1.Text) > 0)
+                int wz;
+                // Unparsable text is treated as 0, and the field does not go below zero.
+                int.TryParse(TextBox1.Text, out wz);
+                if (wz > 0)
                 {
-                    TextBox1.Text = System.Convert.ToString(int.Parse(TextBox1.Text) - 1);
+                    TextBox1.Text = System.Convert.ToString(wz - 1);
                 }
             }
             else
             {
                 if (System.Convert.ToString(s.Name) == "TextBox3")
                 {
-                    // The check is only > 0, so an end value from 1 to 4 drops below zero.
-                    if (int.Parse(TextBox3.Text) > 0)
+                    int km;
+                    // Unparsable text is treated as 0, and an end value from 1 to 4 stops at zero.
+                    int.TryParse(TextBox3.Text, out km);
+                    if (km > 0)
                     {
-                        TextBox3.Text = System.Convert.ToString(int.Parse(TextBox3.Text) - 5);
+                        TextBox3.Text = System.Convert.ToString(Math.Max(km - 5, 0));
                     }
                 }
             }
@@ -399,7 +408,7 @@ namespace gpscar
 
             try
             {
-                if (Label12.Text == "ID")
+                if (Label12.Text == "ID" || Label1.Text == "序号")
                 {
                     Module1.zmsg("未选中！", "", 0);
                     return;
@@ -421,8 +430,8 @@ namespace gpscar
                 if (rsl == "1")
                 {
                     // showpp needs Label1 to still hold the site code, so the fields are cleared
-                    // only after it runs. Afterwards Label1 is "序号", and add, edit and delete all
-                    // stop until a site is picked again.
+                    // only after it runs. Afterwards Label1 is "序号", and add, edit, delete and
+                    // enable/disable all stop until a site is picked again.
                     this.showpp(short.Parse(this.Label1.Text));
                     this.TextBox4.Text = "";
                     this.Label6.Text = "";
@@ -444,7 +453,7 @@ namespace gpscar
 
             try
             {
-                if (Label12.Text == "ID")
+                if (Label12.Text == "ID" || Label1.Text == "序号")
                 {
                     Module1.zmsg("未选中！", "", 0);
                     return;
@@ -534,6 +543,12 @@ namespace gpscar
                     return;
                 }
 
+                // As when adding, no other rule at this site may already have the name.
+                if (System.Convert.ToString(Form2.Default.runsql2("select j_gs from  judge_auto where j_gs=? and a0188=? and judge_id<>?", TextBox4.Text, Label1.Text, Label12.Text.Trim())) != "")
+                {
+                    Module1.zmsg("评判重复！", "", 0);
+                    return;
+                }
 
                 if (Module1.zmsg("确实要修改当前评判么！", "注意", 1) == DialogResult.OK)
                 {
@@ -686,10 +701,9 @@ namespace gpscar
             }
             sc = true;
             // Every site_class row is cleared to ismen='0' before the chosen one is set to '1', so
-            // at most one class stays the default. The chosen class is only marked when the
-            // clearing statement reports more than one affected row; with a single class row this
-            // path shows the failure message.
-            if (Form2.Default.runsql("update site_class set ismen='0'") > 1)
+            // at most one class stays the default. The chosen class is marked when the clearing
+            // statement reports at least one affected row.
+            if (Form2.Default.runsql("update site_class set ismen='0'") > 0)
             {
                 sql = "update site_class set ismen='1' where a21='" + sqlText(Strings.Trim(System.Convert.ToString(this.ComboBox3.Text.Split('|')[0]))) + "'";
                 ert = System.Convert.ToString(Form2.Default.runsql(sql));

@@ -34,13 +34,19 @@ namespace gpscar
                 t.val_bh = Strings.Trim(Convert.ToString(dt.Rows[i]["cs_bh"]));
                 ListBox1.Items.Add(t);
             }
-            if (Label5.Text != "")
+            if (Label5.Text.Contains("\\"))
             {
-                // Label5 holds "number\value,value,…", and the number is read as a 1-based list
-                // position, so "3\10,20" selects the third row. Selecting fires
-                // SelectedIndexChanged, which fills the boxes with the preset values. The loop
-                // below then overwrites them with the saved values, so this order matters.
-                ListBox1.SelectedIndex = Convert.ToInt32(double.Parse(Label5.Text.Split('\\')[0]) - 1.0);
+                // Label5 holds "number\value,value,…", and the number is the preset's cs_bh, so
+                // "3\10,20" selects the row numbered 3. Selecting fires SelectedIndexChanged, which
+                // fills the boxes with the preset values. The loop below then overwrites them with
+                // the saved values, so this order matters.
+                for (i = 0; i <= ListBox1.Items.Count - 1; i++)
+                {
+                    if (((autozt_val)ListBox1.Items[i]).val_bh == Label5.Text.Split('\\')[0].Trim())
+                    {
+                        ListBox1.SelectedIndex = i;
+                    }
+                }
                var s =Label5.Text.Split('\\')[1].Split(',');
                 for (i = 0; i <= s.Length - 1; i++)
                 {
@@ -58,7 +64,8 @@ namespace gpscar
         {
             // Rebuild Label5 first so the check below sees the current box values.
             Button5_Click(sender, e);
-            if (Label5.Text == "")
+            // Label5 is empty, or ends at the separator when every value box is empty.
+            if (Label5.Text == "" || Label5.Text.EndsWith("\\"))
             {
                 Module1.zmsg("参数不能为空为空", "", 0);
             }
@@ -82,13 +89,13 @@ namespace gpscar
             Label3.Text = t.val_bz;
             Label6.Text = t.val_bh.ToString();
             Label7.Text = t.val_ne;
-            // Value i goes to TextBox(i+1). Boxes past the end of this list keep their earlier
-            // text.
+            // Value i goes to TextBox(i+1). Boxes past the end of this list are emptied, so no
+            // value of an earlier preset stays.
             var s = t.val_cs.Split(','); 
             int i;
-            for (i = 0; i <= s.Length - 1;i++ )
+            for (i = 0; i <= 9;i++ )
             {
-                Module1.SetValueControlProperty(this, "TextBox" + (i+1), "Text", s[i]);
+                Module1.SetValueControlProperty(this, "TextBox" + (i+1), "Text", i < s.Length ? s[i] : "");
             }
         }
 
@@ -150,49 +157,22 @@ namespace gpscar
             {
                 s = s + TextBox1.Text;
             }
-            if (TextBox2.Text != "")
-            {
-                s = s + "," + TextBox2.Text;
-            }
-            if (TextBox3.Text != "")
-            {
-                s = s + "," + TextBox3.Text;
-            }
-            if (TextBox4.Text != "")
-            {
-                s = s + "," + TextBox4.Text;
-            }
-            if (TextBox5.Text != "")
-            {
-                s = s + "," + TextBox5.Text;
-            }
-            if (TextBox6.Text != "")
-            {
-                s = s + "," + TextBox6.Text;
-            }
-            if (TextBox7.Text != "")
-            {
-                s = s + "," + TextBox7.Text;
-            }
-            if (TextBox8.Text != "")
-            {
-                s = s + "," + TextBox8.Text;
-            }
-            if (TextBox9.Text != "")
-            {
-                s = s + "," + TextBox9.Text;
-            }
-            if (TextBox10.Text != "")
-            {
-                s = s + "," + TextBox10.Text;
-            }
+            s = s + "," + TextBox2.Text;
+            s = s + "," + TextBox3.Text;
+            s = s + "," + TextBox4.Text;
+            s = s + "," + TextBox5.Text;
+            s = s + "," + TextBox6.Text;
+            s = s + "," + TextBox7.Text;
+            s = s + "," + TextBox8.Text;
+            s = s + "," + TextBox9.Text;
+            s = s + "," + TextBox10.Text;
             // Label6 keeps its placeholder text until an item is selected, and until then Label5
             // is left as it was.
             if (Label6.Text != "编号")
             {
-                // Empty boxes are skipped, so number 5 with boxes 1 to 3 holding 10, 20 and 30
-                // gives "5\10,20,30".
-                Label5.Text = Label6.Text + "\\" + s;
+                // An empty box keeps its place and only the empty boxes at the end are dropped, so
+                // number 5 with boxes 1 to 3 holding 10, nothing and 30 gives "5\10,,30".
+                Label5.Text = Label6.Text + "\\" + s.TrimEnd(',');
             }
         }
 
