@@ -157,22 +157,49 @@ namespace gpscar
             {
                 s = s + TextBox1.Text;
             }
-            s = s + "," + TextBox2.Text;
-            s = s + "," + TextBox3.Text;
-            s = s + "," + TextBox4.Text;
-            s = s + "," + TextBox5.Text;
-            s = s + "," + TextBox6.Text;
-            s = s + "," + TextBox7.Text;
-            s = s + "," + TextBox8.Text;
-            s = s + "," + TextBox9.Text;
-            s = s + "," + TextBox10.Text;
+            if (TextBox2.Text != "")
+            {
+                s = s + "," + TextBox2.Text;
+            }
+            if (TextBox3.Text != "")
+            {
+                s = s + "," + TextBox3.Text;
+            }
+            if (TextBox4.Text != "")
+            {
+                s = s + "," + TextBox4.Text;
+            }
+            if (TextBox5.Text != "")
+            {
+                s = s + "," + TextBox5.Text;
+            }
+            if (TextBox6.Text != "")
+            {
+                s = s + "," + TextBox6.Text;
+            }
+            if (TextBox7.Text != "")
+            {
+                s = s + "," + TextBox7.Text;
+            }
+            if (TextBox8.Text != "")
+            {
+                s = s + "," + TextBox8.Text;
+            }
+            if (TextBox9.Text != "")
+            {
+                s = s + "," + TextBox9.Text;
+            }
+            if (TextBox10.Text != "")
+            {
+                s = s + "," + TextBox10.Text;
+            }
             // Label6 keeps its placeholder text until an item is selected, and until then Label5
             // is left as it was.
             if (Label6.Text != "编号")
             {
-                // An empty box keeps its place and only the empty boxes at the end are dropped, so
-                // number 5 with boxes 1 to 3 holding 10, nothing and 30 gives "5\10,,30".
-                Label5.Text = Label6.Text + "\\" + s.TrimEnd(',');
+                // Empty boxes are skipped, so number 5 with boxes 1 to 3 holding 10, 20 and 30
+                // gives "5\10,20,30".
+                Label5.Text = Label6.Text + "\\" + s;
             }
         }
 
