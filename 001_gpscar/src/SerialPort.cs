@@ -436,8 +436,9 @@ namespace gpscar
 
 			for (i = StartPort; i <= EndPort; i++)
 			{
-				//Attempt to open the port
-				hCom = CreateFile(
+				//Attempt to open the port; the probe keeps its own handle, so a port this
+				//instance has open stays open
+				IntPtr hPort = CreateFile(
 					"COM" + Convert.ToString(i) + ":",
 					GENERIC_READ | GENERIC_WRITE,
 					0,
@@ -446,10 +447,10 @@ namespace gpscar
 					0,
 					0);
 
-				if (hCom.ToInt32() != -1 && hCom.ToInt32() != 0)
+				if (hPort.ToInt32() != -1 && hPort.ToInt32() != 0)
 				{
 					Item[j] = i;
-					Close();
+					CloseHandle(hPort);
 					j++;
 				}
 			}
@@ -493,6 +494,8 @@ namespace gpscar
 			{
 				try
 				{
+					//A port this instance still holds is closed first
+					Close();
 					//Attempt to open the seriel port
 					hCom = CreateFile(
 						"COM" + Convert.ToString(this.ComNime) + ":",
@@ -523,13 +526,15 @@ namespace gpscar
 						MyDCB.StopBits = Convert.ToByte(this.ComStopBit);
 						MyDCB.Parity = Convert.ToByte(this.ComParity);
 
+						// Only the Xon/Xoff bits (fOutX, fInX) change; the driver's binary-mode and
+						// DTR/RTS bits stay as read.
 						if (this.CombUseXonXoff)
 						{
-							MyDCB.Bits1 = 768;
+							MyDCB.Bits1 |= 768;
 						}
 						else
 						{
-							MyDCB.Bits1 = 0;
+							MyDCB.Bits1 &= ~768;
 						}
 
 						RetVal = SetCommState(hCom, ref MyDCB);
@@ -608,8 +613,10 @@ namespace gpscar
 			//Validate current port
 			if (hCom.ToInt32() != 0 && hCom.ToInt32() != -1)
 			{
-				// If CloseHandle fails, a Win32Exception is thrown and hCom keeps its old value.
-				// Close does not stop the event thread.
+				// The event thread is stopped first: its wait on a closed handle would fail at
+				// once and spin. If CloseHandle fails, a Win32Exception is thrown and hCom keeps
+				// its old value.
+				this.DisableEvents();
 				RetVal = System.Convert.ToBoolean(CloseHandle(hCom));
 				if (!RetVal)
 				{
@@ -696,9 +703,11 @@ namespace gpscar
 					return 0;
 				}
 
+				// The bytes go into the caller's buffer, so it must hold Count of them.
 				if (Buffer == null || Buffer.Length < Count)
 				{
-					Buffer = new byte[Count - 1 + 1];
+					if (ErrorReceivedEvent != null) ErrorReceivedEvent(this, "读取缓冲区太小");
+					return 0;
 				}
 				//Read
 				retval = ReadFile(hCom, Buffer, Count, ref nBytes, ref ComuOvlR);
@@ -960,6 +969,8 @@ namespace gpscar
 			{
 				this.CombEnableEvents = true;
 				this.ComoEvents = new System.Threading.Thread(new System.Threading.ThreadStart(this.EventWait));
+				// A listener left running does not keep the application from exiting.
+				ComoEvents.IsBackground = true;
 				ComoEvents.Start();
 			}
 		}
@@ -976,11 +987,18 @@ namespace gpscar
 				{
 					this.CombEnableEvents = false;
 				}
+				// WaitCommEvent on the port (opened without FILE_FLAG_OVERLAPPED) does not watch
+				// the event; a new mask ends the wait, so the listener ends.
+				SetCommMask(this.hCom, 0);
 				if (this.ComuOvlE.hEvent.ToInt32() != 0)
 				{
 					this.SetEvent(this.ComuOvlE.hEvent);
 				}
-				CloseHandle(this.ComuOvlE.hEvent);
+				// A listener still running closes its event itself as it ends.
+				if (ComoEvents == null || !ComoEvents.IsAlive)
+				{
+					CloseHandle(this.ComuOvlE.hEvent);
+				}
 				// Clearing the reference lets a later EnableEvents start a new thread.
 				ComoEvents = null;
 			}
@@ -1128,7 +1146,7 @@ namespace gpscar
 
 			// Each pass blocks in WaitCommEvent, which overwrites ReturnMask with the events that
 			// fired. The loop re-checks CombEnableEvents after waking, so DisableEvents stops it
-			// by clearing the flag and signalling the event.
+			// by clearing the flag and setting a new mask, which ends the wait.
 			while (this.CombEnableEvents)
 			{
 				WaitCommEvent(hCom, ref ReturnMask, ref ComuOvlE);
@@ -1538,6 +1556,11 @@ namespace gpscar
 		[System.Diagnostics.DebuggerNonUserCode()]
 		protected override void Dispose(bool disposing)
 		{
+			// The port is closed, and its event thread stopped, with the control.
+			if (disposing)
+			{
+				this.Close();
+			}
 			if (disposing && (components != null))
 			{
 				components.Dispose();

@@ -97,6 +97,7 @@ namespace gpscar
             this.Button5.Size = new Size(89, 22);
             this.Button5.TabIndex = 31;
             this.Button5.Text = "清除发送区";
+            this.Button5.Click += this.Button5_Click;
             this.Button6.Location = new Point(194, 178);
             this.Button6.Name = "Button6";
             this.Button6.Size = new Size(50, 22);
@@ -304,6 +305,11 @@ namespace gpscar
             this.TextBox1.Text = "";
         }
 
+        public void Button5_Click(object sender, EventArgs e)
+        {
+            this.TextBox2.Text = "";
+        }
+
         public void Button7_Click(object sender, EventArgs e)
         {
             SetFrom.Default.Show();
@@ -320,8 +326,9 @@ namespace gpscar
                 this.SerialPort1.WriteData(this.TextBox2.Text);
                 return;
             }
-            // The split uses exactly one space, so tabs and line breaks stay inside a token.
-            string[] array = Strings.Split(this.TextBox2.Text, " ", -1, CompareMethod.Binary);
+            // Spaces, tabs and line breaks separate the bytes; a run of them, or one at either end,
+            // leaves no empty token.
+            string[] array = this.TextBox2.Text.Split(new char[] { ' ', '\t', '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries);
             if (array != null)
             {
                 byte[] array2 = new byte[array.Length];
@@ -329,8 +336,7 @@ namespace gpscar
                 for (int i = 0; i <= lastIndex; i++)
                 {
                     // Every token must be one hex byte from 00 to FF, so "53 45" sends 0x53, 0x45.
-                    // An empty token, such as one left by two adjacent spaces, or a token above FF
-                    // makes byte.Parse throw.
+                    // A token above FF makes byte.Parse throw.
                     array2[i] = byte.Parse(array[i], NumberStyles.HexNumber);
                 }
                 this.SerialPort1.WriteData(array2);

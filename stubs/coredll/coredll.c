@@ -26,7 +26,9 @@
 #define ERROR_NOT_SUPPORTED 50
 #define EV_RXCHAR 1
 
-typedef struct { int used, fd, isevent, manual; volatile int signaled; int mask, rtimeout, port; } handle_t;
+typedef struct { int used, fd, isevent, manual; volatile int signaled; int mask, rtimeout, port;
+    volatile unsigned id, maskset; } handle_t;
+static unsigned lastid;
 static handle_t H[MAXH];
 static pthread_mutex_t lock = PTHREAD_MUTEX_INITIALIZER;
 
@@ -56,6 +58,7 @@ static intptr_t alloc(int fd, int isevent, int port)
         if (!H[i].used) {
             memset(&H[i], 0, sizeof H[i]);
             H[i].used = 1; H[i].fd = fd; H[i].isevent = isevent; H[i].rtimeout = 1500; H[i].port = port;
+            H[i].id = ++lastid;
             r = HBASE + i; break;
         }
     pthread_mutex_unlock(&lock);
@@ -173,7 +176,7 @@ int PurgeComm(intptr_t h, int flags)
     return 1;
 }
 
-int SetCommMask(intptr_t h, int mask) { handle_t *p = getcom(h); if (!p) return 0; p->mask = mask; return 1; }
+int SetCommMask(intptr_t h, int mask) { handle_t *p = getcom(h); if (!p) return 0; p->mask = mask; p->maskset++; return 1; }
 int GetCommMask(intptr_t h, int *mask) { handle_t *p = getcom(h); if (!p) return 0; *mask = p->mask; return 1; }
 
 int SetCommTimeouts(intptr_t h, COMMTIMEOUTS *t)
@@ -238,14 +241,18 @@ int ReadFile(intptr_t h, unsigned char *buf, int n, int *nread, OVERLAPPED *ov)
     return 1;
 }
 
-/* Blocks until bytes arrive (EV_RXCHAR) or the OVERLAPPED's event is set, as DisableEvents does. */
+/* Blocks until bytes arrive (EV_RXCHAR). As on the device, the OVERLAPPED is not used (the port
+   is not opened for overlapped I/O); the wait fails at once without a mask, and ends with mask 0
+   when SetCommMask sets a new mask or the handle is closed. */
 int WaitCommEvent(intptr_t h, int *mask, OVERLAPPED *ov)
 {
+    handle_t *p = getcom(h);
+    (void)ov;
+    *mask = 0;
+    if (!p || !p->mask) return 0;
+    unsigned id = p->id, maskset = p->maskset;
     for (;;) {
-        handle_t *e = ov ? get(ov->hEvent) : NULL;
-        if (e && e->isevent && e->signaled) { if (!e->manual) e->signaled = 0; *mask = 0; return 0; }
-        handle_t *p = getcom(h);
-        if (!p) { *mask = 0; sleep_ms(100); if (!e) return 0; continue; }
+        if (!p->used || p->id != id || p->maskset != maskset) return 0;
         struct pollfd pf = { p->fd, POLLIN, 0 };
         int r = poll(&pf, 1, 50);
         if (r > 0 && (pf.revents & POLLIN)) { *mask = EV_RXCHAR; return 1; }

@@ -26,6 +26,11 @@ public class SerialDebugTests
         form.TextBox2.Text = "53 45 54 3A";
         form.Button6.PerformClick();
         Assert.Equal(new byte[] { 0x53, 0x45, 0x54, 0x3A }, pty.Read(4));
+        form.TextBox2.Text = "53  45\r\n54 3A ";
+        form.Button6.PerformClick();
+        Assert.Equal(new byte[] { 0x53, 0x45, 0x54, 0x3A }, pty.Read(4));
+        form.Button5.PerformClick();
+        Assert.Equal("", form.TextBox2.Text);
 
         pty.Write(Encoding.ASCII.GetBytes("OK 123"));
         Assert.True(TestEnv.Pump(() => form.TextBox1.Text.Contains("OK 123")), "received: " + form.TextBox1.Text);
@@ -40,6 +45,29 @@ public class SerialDebugTests
         form.Button7.PerformClick();
         Assert.True(SetFrom.Default.Visible);
         form.Button2.PerformClick();
+    }
+
+    /// <summary>Closing the window with the port open releases the port: the next 串口控件调试 opens it.</summary>
+    [Fact]
+    public void ClosingTheWindowReleasesThePort()
+    {
+        using var pty = new TestEnv.Pty();
+        TestEnv.FreshMain(pty.Device);
+        var form = new Form1();
+        form.Show();
+        form.Button1.PerformClick();
+        Assert.Equal("关闭串口", form.Button1.Text);
+        form.Close();
+
+        var again = new Form1();
+        again.Show();
+        using (var boxes = new TestEnv.Modals())
+        {
+            again.Button1.PerformClick();
+            Assert.Empty(boxes.Messages);
+        }
+        Assert.Equal("关闭串口", again.Button1.Text);
+        again.Button2.PerformClick();
     }
 
     /// <summary>With the GPS reader holding COM1: 打开串口 fails there; 设置 lists the free ports
