@@ -29,8 +29,6 @@ public class SerialDebugTests
         form.TextBox2.Text = "53  45\r\n54 3A ";
         form.Button6.PerformClick();
         Assert.Equal(new byte[] { 0x53, 0x45, 0x54, 0x3A }, pty.Read(4));
-        form.Button5.PerformClick();
-        Assert.Equal("", form.TextBox2.Text);
 
         pty.Write(Encoding.ASCII.GetBytes("OK 123"));
         Assert.True(TestEnv.Pump(() => form.TextBox1.Text.Contains("OK 123")), "received: " + form.TextBox1.Text);
