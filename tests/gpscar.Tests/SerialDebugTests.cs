@@ -37,26 +37,8 @@ public class SerialDebugTests
         pty.Write(new byte[] { 0x41, 0x42, 0x0D });
         Assert.True(TestEnv.Pump(() => form.TextBox1.Text == "41 42 0D "), "received: " + form.TextBox1.Text);
 
-        form.Button1.PerformClick();
-        Assert.Equal("打开串口", form.Button1.Text);
-
-        form.Button7.PerformClick();
-        Assert.True(SetFrom.Default.Visible);
-        form.Button2.PerformClick();
-    }
-
-    /// <summary>Closing the window with the port open releases the port: the next 串口控件调试 opens it.</summary>
-    [Fact]
-    public void ClosingTheWindowReleasesThePort()
-    {
-        using var pty = new TestEnv.Pty();
-        TestEnv.FreshMain(pty.Device);
-        var form = new Form1();
-        form.Show();
-        form.Button1.PerformClick();
-        Assert.Equal("关闭串口", form.Button1.Text);
+        // closing the window with the port open releases the port: the next screen opens it
         form.Close();
-
         var again = new Form1();
         again.Show();
         using (var boxes = new TestEnv.Modals())
@@ -65,6 +47,11 @@ public class SerialDebugTests
             Assert.Empty(boxes.Messages);
         }
         Assert.Equal("关闭串口", again.Button1.Text);
+        again.Button1.PerformClick();
+        Assert.Equal("打开串口", again.Button1.Text);
+
+        again.Button7.PerformClick();
+        Assert.True(SetFrom.Default.Visible);
         again.Button2.PerformClick();
     }
 
