@@ -99,10 +99,12 @@ namespace gpscar
                 return 0;
             else
                 tb = Form2.Default.runsqltb("select sitename as 名称,a0188 as 编号,b2  from site where b1 isnull or b1='" + Convert.ToString(type).Replace("'", "''") + "' order by a0188");
-            // Old buttons are disposed and cleared once the query has run, so a class with no
-            // sites leaves none of the previous class's buttons.
-            foreach (Control old in new System.Collections.ArrayList(Panel1.Controls)) old.Dispose();
-            Panel1.Controls.Clear();
+            // Old buttons are disposed, which also takes them off the panel, once the query has
+            // run, so a class with no sites leaves none of the previous class's buttons.
+            while (Panel1.Controls.Count > 0)
+            {
+                Panel1.Controls[0].Dispose();
+            }
             if (tb.Rows.Count < 1)
             {
                 Module1.zmsg("无项目信息！请添加！", "", 0);

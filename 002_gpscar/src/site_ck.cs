@@ -38,10 +38,13 @@ namespace gpscar
 		{
 			DataTable tb = new DataTable();
 			tb = Form2.Default.runsqltb("select a21,c_name,isend,ismen  from site_class order by a21");
-			// Old buttons are disposed and removed before refilling, so repeated calls neither stack
-			// duplicates nor keep their handles, and a deleted last category leaves no button.
-			foreach (Control old in new System.Collections.ArrayList(Panel1.Controls)) old.Dispose();
-			Panel1.Controls.Clear();
+			// Old buttons are disposed, which also takes them off the panel, before refilling, so
+			// repeated calls neither stack duplicates nor keep their handles, and a deleted last
+			// category leaves no button.
+			while (Panel1.Controls.Count > 0)
+			{
+				Panel1.Controls[0].Dispose();
+			}
 			// With no rows the panel is left empty and 0 is returned; 1 means the buttons were
 			// rebuilt.
 			if (tb.Rows.Count < 1)
