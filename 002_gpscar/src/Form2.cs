@@ -211,6 +211,18 @@ public class Form2 : Form
         }
     }
 
+    /// <summary>A command on the open connection, with its values as parameters (?, in order).</summary>
+    private SQLiteCommand Command(string str, object[] values)
+    {
+        OpenConnection();
+        SQLiteCommand cmd = new SQLiteCommand(str, conn);
+        foreach (object v in values)
+        {
+            cmd.Parameters.Add(new SQLiteParameter { Value = v });
+        }
+        return cmd;
+    }
+
     /// <summary>Runs a statement, with its values as parameters (?, in order) where it has any:
     /// the number of rows it changed, or -1 on an error.</summary>
     public int runsql(string str, params object[] values)
@@ -219,13 +231,8 @@ public class Form2 : Form
         {
             try
             {
-                OpenConnection();
-                using (SQLiteCommand cmd = new SQLiteCommand(str, conn))
+                using (SQLiteCommand cmd = Command(str, values))
                 {
-                    foreach (object v in values)
-                    {
-                        cmd.Parameters.Add(new SQLiteParameter { Value = v });
-                    }
                     return cmd.ExecuteNonQuery();
                 }
             }
@@ -266,13 +273,8 @@ public class Form2 : Form
         {
             try
             {
-                OpenConnection();
-                using (SQLiteCommand cmd = new SQLiteCommand(str, conn))
+                using (SQLiteCommand cmd = Command(str, values))
                 {
-                    foreach (object v in values)
-                    {
-                        cmd.Parameters.Add(new SQLiteParameter { Value = v });
-                    }
                     return cmd.ExecuteScalar();
                 }
             }
