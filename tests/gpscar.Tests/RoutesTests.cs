@@ -237,7 +237,7 @@ public class RoutesTests
     [Fact]
     public void StopOrderAfterMoves()
     {
-        setting s = Open((1, "线路A", new[] { 1, 2, 3 }));
+        setting s = Open((1, "线路A", new[] { 1, 2, 3 }), (2, "线路B", new[] { 1, 2, 1 }));
         using var answers = new TestEnv.Modals();
         Click(s.Button4);
         Find(s.Panel5, "线路A").PerformClick();
@@ -254,22 +254,16 @@ public class RoutesTests
         s.Button10.PerformClick();
         Assert.Equal("2@0,3@1,1@2", Stops(1));
         Assert.Equal(new short[] { 0, 1, 2 }, s.ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx));
-    }
 
-    [Fact]
-    public void StopOrderWithASiteTwice()
-    {
-        setting s = Open((1, "线路A", new[] { 1, 2, 1 }));
-        Sql("update line_mx set gps1='9' where l_index=2");
-        using var answers = new TestEnv.Modals();
-        Click(s.Button4);
-        Find(s.Panel5, "线路A").PerformClick();
+        // a site listed twice: each of its rows keeps its own place
+        Sql("update line_mx set gps1='9' where a01=2 and l_index=2");
+        Find(s.Panel5, "线路B").PerformClick();
         s.ListBox1.SelectedIndex = 2;
         s.Button8.PerformClick();
         s.Button8.PerformClick();
         s.Button10.PerformClick();
-        Assert.Equal("1@0,1@1,2@2", Stops(1));
-        Assert.Equal("9,0,0", string.Join(",", Rows("select gps1 from line_mx order by l_index").Rows.Cast<DataRow>().Select(r => r[0])));
+        Assert.Equal("1@0,1@1,2@2", Stops(2));
+        Assert.Equal("9,0,0", string.Join(",", Rows("select gps1 from line_mx where a01=2 order by l_index").Rows.Cast<DataRow>().Select(r => r[0])));
     }
 
     [Fact]
