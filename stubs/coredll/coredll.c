@@ -2,7 +2,7 @@
    It serves the calls the programs P/Invoke:
    - PlaySound: checks that the file exists and appends its path to the log file named by
      COREDLL_SOUND_LOG (nothing is heard); fails for a missing file.
-   - The serial API of 001_gpscar/src/SerialPort.cs: "COMn:" opens the path given by the
+   - The serial API of gpscar/SerialPort.cs: "COMn:" opens the path given by the
      environment variable COREDLL_COMn (for example a pty made by socat), in raw mode. As on the
      device, a COM port that is open can't be opened again until its handle is closed.
      Events made by CreateEvent live in this library.
