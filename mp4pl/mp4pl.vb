@@ -7,7 +7,7 @@ Public Class mp4pl
     ''' GetDirectoryName returns no trailing separator, so each handler joins the file name with
     ''' Path.Combine.
     ''' </summary>
-    Dim apppath As String = Convert.ToString(Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location))
+    Dim apppath As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
