@@ -1,4 +1,4 @@
-' The launcher's jobs, through its own form and buttons. The player stand-in (stubs/player, built
+' The launcher's buttons, through its own form. The player stand-in (stubs/player, built
 ' beside these tests as mp4.exe) is put where the form looks for the device's players.
 Public Class Mp4plTests
     Const Mp4 As String = "/residentflash2/YFAPP/Player/mp4.exe"
