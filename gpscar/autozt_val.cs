@@ -12,7 +12,7 @@ public class autozt_val
 
     private string m_val_ne;
 
-    private string m_val_cans;
+    private string m_val_cs;
 
     private string m_val_bz;
 
@@ -93,18 +93,17 @@ public class autozt_val
     }
 
     /// <summary>
-    /// This property reads and writes m_val_cans. No field has the name val_cs, so renaming either
-    /// side will not keep them paired.
+    /// This property reads and writes m_val_cs.
     /// </summary>
     public string val_cs
     {
         get
         {
-            return m_val_cans;
+            return m_val_cs;
         }
         set
         {
-            m_val_cans = value;
+            m_val_cs = value;
         }
     }
 }
