@@ -1,6 +1,5 @@
 using System;
 using System.Runtime.InteropServices;
-using Microsoft.VisualBasic;
 
 namespace gpscar;
 
@@ -37,12 +36,12 @@ public class Sound
         object result;
         if (t == 0)
         {
-            int flags = Convert.ToInt32(Conversion.Fix(Flags.SND_ASYNC | Flags.SND_FILENAME));
+            int flags = (int)(Flags.SND_ASYNC | Flags.SND_FILENAME);
             result = WCE_PlaySound(files, IntPtr.Zero, flags);
         }
         else if (t == 1)
         {
-            int flags2 = Convert.ToInt32(Conversion.Fix(Flags.SND_FILENAME));
+            int flags2 = (int)Flags.SND_FILENAME;
             result = WCE_PlaySound(files, IntPtr.Zero, flags2);
         }
         else
