@@ -41,8 +41,8 @@ public class Sound
         }
         else if (t == 1)
         {
-            int flags2 = (int)Flags.SND_FILENAME;
-            result = WCE_PlaySound(files, IntPtr.Zero, flags2);
+            int flags = (int)Flags.SND_FILENAME;
+            result = WCE_PlaySound(files, IntPtr.Zero, flags);
         }
         else
         {
