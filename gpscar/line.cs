@@ -134,7 +134,7 @@ namespace gpscar
 
 		public line()
 		{
-			apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
+			apppath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location);
 			InitializeComponent();
 		}
 
@@ -523,7 +523,7 @@ namespace gpscar
 			cmmtxt = cmmtxt + "n_light_mx.lhtype,n_light_mx.lhbz";
 			cmmtxt = cmmtxt + " FROM   n_light_mx2 INNER JOIN";
 			cmmtxt = cmmtxt + "  n_light_mx ON n_light_mx2.a02 = n_light_mx.a02";
-			cmmtxt = cmmtxt + " where n_light_mx2.bh='" + sqlstr(bh.ToString().Trim()) + "' and mx_type='正常' ORDER BY n_light_mx2.l_index ";
+			cmmtxt = cmmtxt + " where n_light_mx2.bh='" + sqlstr(bh.Trim()) + "' and mx_type='正常' ORDER BY n_light_mx2.l_index ";
 			sttb = Form2.Default.runsqltb(cmmtxt);
 			//带出路线下所有站点
 			try
@@ -537,7 +537,7 @@ namespace gpscar
 			}
 			catch (Exception ex)
 			{
-				Module1.zmsg(System.Convert.ToString(ex.Message), "", 0);
+				Module1.zmsg(ex.Message, "", 0);
 				return;
 			}
 
@@ -561,7 +561,7 @@ namespace gpscar
 			int j;
 			for (j = 0; j <= sitetb.Count - 1; j++)
 			{
-				Form2.Default.playsitenl(Strings.Trim(System.Convert.ToString(sitetb[j].lhwav)), byte.Parse(Strings.Trim(System.Convert.ToString(sitetb[j].lhwavtype))), Strings.Trim(System.Convert.ToString(sitetb[j].lhbz)));
+				Form2.Default.playsitenl(Strings.Trim(sitetb[j].lhwav), byte.Parse(Strings.Trim(System.Convert.ToString(sitetb[j].lhwavtype))), Strings.Trim(sitetb[j].lhbz));
 				System.Threading.Thread.Sleep(sitetb[j].lhmm * 1000);
 			}
 			this.Invoke(new myDelegate(SetWindowText));

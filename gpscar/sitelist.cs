@@ -114,7 +114,7 @@ namespace gpscar
         public sitelist()
             : base()
         {
-            this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
+            this.apppath = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location);
             //此调用是 Windows 窗体设计器所必需的。
             InitializeComponent();
         }
@@ -148,11 +148,11 @@ namespace gpscar
         {
             if (this.Text == "声音文件列表-评判")
             {
-                newsound.playwav(Convert.ToString(this.apppath + "\\psounds\\" + Label1.Text.Trim()), 1);
+                newsound.playwav(this.apppath + "\\psounds\\" + Label1.Text.Trim(), 1);
             }
             else
             {
-                newsound.playwav(Convert.ToString(this.apppath + "\\sound\\" + Label1.Text.Trim()), 1);
+                newsound.playwav(this.apppath + "\\sound\\" + Label1.Text.Trim(), 1);
             }
         }
         public void Button1_Click(System.Object sender, System.EventArgs e)

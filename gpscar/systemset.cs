@@ -183,7 +183,7 @@ namespace gpscar
 		public systemset()
 			: base()
 		{
-			this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
+			this.apppath = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location);
 			//此调用是 Windows 窗体设计器所必需的。
 			InitializeComponent();
 		}
@@ -278,15 +278,15 @@ namespace gpscar
                 }
                 catch (System.Exception e)
                 {
-                    MessageBox.Show(Convert.ToString(e.Message));
+                    MessageBox.Show(e.Message);
                 }
             }
             String[] files = Directory.GetFiles(fromDir);//获取该文件夹下所有文件                      
 
             foreach (String formFileName in files)
             {
-                String fileName = Convert.ToString(Path.GetFileName(formFileName));   //取出文件名                
-                String toFileName = Convert.ToString(Path.Combine(toDir, fileName));  //构造目标路径
+                String fileName = Path.GetFileName(formFileName);   //取出文件名                
+                String toFileName = Path.Combine(toDir, fileName);  //构造目标路径
                 File.Copy(formFileName, toFileName);
             }
             //递归调用
@@ -294,9 +294,9 @@ namespace gpscar
 
             foreach (String formSubDir in fromDirs)
             {
-                String fileName = Convert.ToString(Path.GetFileName(formSubDir));//取出文件夹名               
+                String fileName = Path.GetFileName(formSubDir);//取出文件夹名               
                 String toSubDir = Path.Combine(toDir, fileName);//构造目标路径                 
-                CopyDir(formSubDir, Convert.ToString(toSubDir));//递归调用
+                CopyDir(formSubDir, toSubDir);//递归调用
             }
             return 1;
         }
@@ -345,7 +345,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                 }
             }
             else
@@ -388,7 +388,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                 }
                 Button5.Text = "备份语音到SD卡";
             }
@@ -427,7 +427,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                     return;
                 }
                 String[] files = Directory.GetFiles("\\SDMMC\\kbss3bak\\sound");
@@ -442,7 +442,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                 }
                 Button6.Text = "从SD卡还原语音";
             }
@@ -469,7 +469,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                 }
             }
         }
