@@ -78,7 +78,7 @@ namespace gpscar
                     // Minutes plus fractional minutes, for example 23 + 5000/10000 = 23.5.
                     dfm = m + Convert.ToDouble(dfz) / 10000;
 
-                    Sdf = d + Convert.ToDouble(dfm / 60);
+                    Sdf = d + dfm / 60;
                 }
                 else
                 {
@@ -90,7 +90,7 @@ namespace gpscar
 
                     dfm = m + Convert.ToDouble(dfz) / 10000;
 
-                    Sdf = d + Convert.ToDouble(dfm / 60);
+                    Sdf = d + dfm / 60;
                 }
                 if (jd2.IndexOf(".") == 5)
                 {
@@ -102,7 +102,7 @@ namespace gpscar
 
                     dfm = m + Convert.ToDouble(dfz) / 10000;
 
-                    Edf = d + Convert.ToDouble(dfm / 60);
+                    Edf = d + dfm / 60;
                 }
                 else
                 {
@@ -114,7 +114,7 @@ namespace gpscar
 
                     dfm = m + Convert.ToDouble(dfz) / 10000;
 
-                    Edf = d + Convert.ToDouble(dfm / 60);
+                    Edf = d + dfm / 60;
                 }
 
 
@@ -129,7 +129,7 @@ namespace gpscar
 
                     dfm = m + Convert.ToDouble(dfz) / 10000;
 
-                    Wdf = d + Convert.ToDouble(dfm / 60);
+                    Wdf = d + dfm / 60;
                     
                 }
                 else
@@ -142,7 +142,7 @@ namespace gpscar
 
                     dfm = m + Convert.ToDouble(dfz) / 10000;
 
-                    Wdf = d + Convert.ToDouble(dfm / 60);
+                    Wdf = d + dfm / 60;
                    
                 }
                 if (wd2.IndexOf(".") == 4)
@@ -155,7 +155,7 @@ namespace gpscar
 
                     dfm = m + Convert.ToDouble(dfz) / 10000;
 
-                    Ndf = d + Convert.ToDouble(dfm / 60);
+                    Ndf = d + dfm / 60;
                    
                 }
                 else
@@ -168,7 +168,7 @@ namespace gpscar
 
                     dfm = m + Convert.ToDouble(dfz) / 10000;
 
-                    Ndf = d + Convert.ToDouble(dfm / 60);
+                    Ndf = d + dfm / 60;
                     
                 }
 
@@ -203,11 +203,11 @@ namespace gpscar
             double radLat1 = rad(lat1);
             double radLat2 = rad(lat2);
             double a = radLat1 - radLat2;
-            double b = Convert.ToDouble(rad(lng1) - rad(lng2));
+            double b = rad(lng1) - rad(lng2);
 
             // Haversine central angle in radians, scaled by EARTH_RADIUS on the next line to give
             // kilometres.
-            double result = Convert.ToDouble(2 * Math.Asin(Math.Sqrt(Math.Pow(Math.Sin(a / 2), 2) + Math.Cos(radLat1) * Math.Cos(radLat2) * Math.Pow(Math.Sin(b / 2), 2))));
+            double result = 2 * Math.Asin(Math.Sqrt(Math.Pow(Math.Sin(a / 2), 2) + Math.Cos(radLat1) * Math.Cos(radLat2) * Math.Pow(Math.Sin(b / 2), 2)));
             result = result * EARTH_RADIUS;
             // Rounded to four decimals, which is 0.1 m. For example, 12.345678 becomes 12.3457.
             double goal = Math.Round(result * 10000) / 10000;
