@@ -33,7 +33,7 @@ namespace gpscar
                 // Readings shorter than 3 characters are rejected before any Substring call.
                 if (wd1.Length < 3 | jd1.Length < 3 | wd2.Length < 3 | jd2.Length < 3)
                 {
-                    return Convert.ToString(100);
+                    return "100";
                     //无效
                 }
 
