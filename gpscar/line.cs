@@ -220,8 +220,7 @@ namespace gpscar
 		}
 		public short fill_lh()
 		{
-			System.Data.DataTable linetb = new System.Data.DataTable();
-			linetb = Form2.Default.runsqltb("select lh_name as 名称,bh as 编号 from n_light  order by bh ");
+			System.Data.DataTable linetb = Form2.Default.runsqltb("select lh_name as 名称,bh as 编号 from n_light  order by bh ");
 			if (linetb.Rows.Count < 1)
 			{
 				Module1.zmsg("无项目信息！请添加！", "", 0);
@@ -247,7 +246,7 @@ namespace gpscar
 		}
 		public short fill_lh2()
 		{
-			System.Data.DataTable linetb = new System.Data.DataTable();
+			System.Data.DataTable linetb;
 			string cmdstr = "";
 			if (Module1.lh_pbclass == 3)
 			{
@@ -288,8 +287,7 @@ namespace gpscar
 		}
 		public short fill_site()
 		{
-			System.Data.DataTable linetb = new System.Data.DataTable();
-			linetb = Form2.Default.runsqltb("select linename as 名称,a01 as 编号  from line order by linename");
+			System.Data.DataTable linetb = Form2.Default.runsqltb("select linename as 名称,a01 as 编号  from line order by linename");
 			if (linetb.Rows.Count < 1)
 			{
 				Module1.zmsg("无项目信息！请添加！", "", 0);
@@ -401,8 +399,7 @@ namespace gpscar
 		{
 			while (true)
 			{
-				System.Data.DataTable linetb = new System.Data.DataTable();
-				linetb = Form2.Default.runsqltb("select  bh from n_light");
+				System.Data.DataTable linetb = Form2.Default.runsqltb("select  bh from n_light");
 				//带出路线
 				if (linetb.Rows.Count < 1)
 				{
@@ -447,8 +444,7 @@ namespace gpscar
 						if (System.Convert.ToString(sitetimetb.Rows[i]["b2"]) == "4")
 						{
 							short time = short.Parse(System.Convert.ToString(sitetimetb.Rows[i]["mm"]));
-							System.Data.DataTable sttb = new System.Data.DataTable();
-							sttb = Form2.Default.runsqltb("SELECT  s.a0188, s.a02, s.mm, s.l_index, s2.sitewav,s2.sitewavtype,s2.sitebz,s2.b2 FROM  site_time s, site s2 WHERE  s.a02=s2.a0188 and s.a0188='" + sqlstr(sitetimetb.Rows[i]["a02"]) + "'   ORDER BY random() LIMIT '" + time.ToString() + "'");
+							System.Data.DataTable sttb = Form2.Default.runsqltb("SELECT  s.a0188, s.a02, s.mm, s.l_index, s2.sitewav,s2.sitewavtype,s2.sitebz,s2.b2 FROM  site_time s, site s2 WHERE  s.a02=s2.a0188 and s.a0188='" + sqlstr(sitetimetb.Rows[i]["a02"]) + "'   ORDER BY random() LIMIT '" + time.ToString() + "'");
 							if (sttb.Rows.Count < 1)
 							{
 								Module1.zmsg("随机灯光没有内容，请在站点设置里设置！", "", 0);
@@ -516,7 +512,7 @@ namespace gpscar
 		}
 		public void play_lhz()
 		{
-			System.Data.DataTable sttb = new System.Data.DataTable();
+			System.Data.DataTable sttb;
 			//带出路线所有类别
 			string cmmtxt;
 			cmmtxt = "SELECT    n_light_mx2.bh, n_light_mx.wav, n_light_mx.mm, n_light_mx.mx_type, n_light_mx.b1, n_light_mx.l_name, n_light_mx2.l_index, n_light_mx2.a02,";
@@ -585,8 +581,7 @@ namespace gpscar
 					if (System.Convert.ToString(sitetimetb.Rows[i]["b2"]) == "4")
 					{
 						short time = short.Parse(System.Convert.ToString(sitetimetb.Rows[i]["mm"]));
-						System.Data.DataTable sttb = new System.Data.DataTable();
-						sttb = Form2.Default.runsqltb("SELECT  s.a0188, s.a02, s.mm, s.l_index, s2.sitewav,s2.sitewavtype,s2.sitebz,s2.b2 FROM  site_time s, site s2 WHERE  s.a02=s2.a0188 and s.a0188='" + sqlstr(sitetimetb.Rows[i]["a02"]) + "'   ORDER BY random() LIMIT '" + time.ToString() + "'");
+						System.Data.DataTable sttb = Form2.Default.runsqltb("SELECT  s.a0188, s.a02, s.mm, s.l_index, s2.sitewav,s2.sitewavtype,s2.sitebz,s2.b2 FROM  site_time s, site s2 WHERE  s.a02=s2.a0188 and s.a0188='" + sqlstr(sitetimetb.Rows[i]["a02"]) + "'   ORDER BY random() LIMIT '" + time.ToString() + "'");
 						if (sttb.Rows.Count < 1)
 						{
 							Module1.zmsg("随机灯光没有内容，请在站点设置里设置！", "", 0);
