@@ -527,7 +527,7 @@ namespace gpscar
 				if (sttb.Rows.Count < 1)
 				{
 					Module1.zmsg("随机类下没有明细！", "", 0);
-					this.Invoke(new myDelegate(SetWindowText));
+					this.Invoke(new myDelegate(EnableButtons));
 					return;
 				}
 			}
@@ -560,11 +560,11 @@ namespace gpscar
 				Form2.Default.playsitenl(Strings.Trim(sitetb[j].lhwav), byte.Parse(Strings.Trim(System.Convert.ToString(sitetb[j].lhwavtype))), Strings.Trim(sitetb[j].lhbz));
 				System.Threading.Thread.Sleep(sitetb[j].lhmm * 1000);
 			}
-			this.Invoke(new myDelegate(SetWindowText));
+			this.Invoke(new myDelegate(EnableButtons));
 		}
 		private delegate void myDelegate();
 
-		private void SetWindowText()
+		private void EnableButtons()
 		{
 			Panel1.Enabled = true;
 			Button2.Enabled = true;
@@ -643,7 +643,7 @@ namespace gpscar
 					}
 				}
 			}
-			this.Invoke(new myDelegate(SetWindowText));
+			this.Invoke(new myDelegate(EnableButtons));
 			playsitetime.Abort();
 		}
 	}
