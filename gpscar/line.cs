@@ -118,7 +118,7 @@ namespace gpscar
 		}
 
 		private Sound newsound = new Sound();
-		private string bh = System.Convert.ToString(0);
+		private string bh = "0";
 		//路线
 		private System.Threading.Thread newtr;
 		private System.Threading.Thread newtr1;
