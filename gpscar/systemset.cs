@@ -309,7 +309,7 @@ namespace gpscar
 		{
 			// Deleting the journal makes SQLite treat the database as having no pending rollback.
 			// The message asks for a restart so the database is reopened without it.
-			if ((System.IO.File.Exists(this.apppath + "\\appdata.db-journal") == false))
+			if (!System.IO.File.Exists(this.apppath + "\\appdata.db-journal"))
 			{
 				Module1.zmsg("错误不存在，无法修复", "", 0);
 				return;
@@ -330,7 +330,7 @@ namespace gpscar
         //备份数据库到SD卡
         public void Button4_Click(System.Object sender, System.EventArgs e)
         {
-            if (checkdir() == true)
+            if (checkdir())
             {
                 // Only the backup folder is created here; \SDMMC itself must already exist, which
                 // checkdir confirms.
@@ -356,7 +356,7 @@ namespace gpscar
         //检测SD卡
         public bool checkdir()
         {
-            if ((System.IO.Directory.Exists("\\SDMMC") == true))
+            if (System.IO.Directory.Exists("\\SDMMC"))
             {
                 return true;
             }
@@ -368,7 +368,7 @@ namespace gpscar
         //备份语音到SD卡
         public void Button5_Click(System.Object sender, System.EventArgs e)
         {
-            if (checkdir() == true)
+            if (checkdir())
             {
                 if (!Directory.Exists("\\SDMMC\\kbss3bak\\sound"))
                 {
@@ -402,7 +402,7 @@ namespace gpscar
         /// </summary>
         public void zcpfile(string s, string e)
         {
-            if (System.IO.File.Exists(e) == true)
+            if (System.IO.File.Exists(e))
             {
                 System.IO.File.Delete(e);
             }
@@ -411,7 +411,7 @@ namespace gpscar
         //从SD卡还原语音
         public void Button6_Click(System.Object sender, System.EventArgs e)
         {
-            if (checkdir() == true)
+            if (checkdir())
             {
                 if (!Directory.Exists("\\SDMMC\\kbss3bak\\sound") || Directory.GetFiles("\\SDMMC\\kbss3bak\\sound").Length == 0)
                 {
@@ -454,7 +454,7 @@ namespace gpscar
 
         public void cpsdtodebug()
         {
-            if ((System.IO.File.Exists("\\SDMMC\\kbss3bak\\appdata.db") == false))
+            if (!System.IO.File.Exists("\\SDMMC\\kbss3bak\\appdata.db"))
             {
                 Module1.zmsg("未找到备份数据库！", "", 0);
                 return;
