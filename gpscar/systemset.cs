@@ -112,7 +112,7 @@ namespace gpscar
 			this.Button3.Name = "Button3";
 			this.Button3.Size = new System.Drawing.Size(136, 49);
 			this.Button3.TabIndex = 39;
-			this.Button3.Text = "修复Some Kind错误";
+			this.Button3.Text = "修复SQLite错误";
 			this.Button3.Click += new System.EventHandler(this.Button3_Click);
 			// 
 			// Button4
