@@ -115,15 +115,15 @@ public class Form3 : Form
 
     public void Button1_Click(object sender, EventArgs e)
     {
-        decimal a, b, c;
-        if (!decimal.TryParse(TextBox1.Text.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, out a)
-            || !decimal.TryParse(TextBox2.Text.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, out b)
-            || !decimal.TryParse(TextBox9.Text.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, out c))
+        decimal gps1, gps2, gps3;
+        if (!decimal.TryParse(TextBox1.Text.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, out gps1)
+            || !decimal.TryParse(TextBox2.Text.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, out gps2)
+            || !decimal.TryParse(TextBox9.Text.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, out gps3))
         {
             Module1.zmsg("请输入数字！");
             return;
         }
-        if (Form2.Default.runsql("update gpswc set gps1=?,gps2=?,gps3=?", a, b, c) < 1)
+        if (Form2.Default.runsql("update gpswc set gps1=?,gps2=?,gps3=?", gps1, gps2, gps3) < 1)
         {
             Module1.zmsg("保存失败");
             return;
