@@ -112,7 +112,7 @@ namespace gpscar
 			this.Button3.Name = "Button3";
 			this.Button3.Size = new System.Drawing.Size(136, 49);
 			this.Button3.TabIndex = 39;
-			this.Button3.Text = "修复Some Kind错误";
+			this.Button3.Text = "修复SQLite错误";
 			this.Button3.Click += new System.EventHandler(this.Button3_Click);
 			// 
 			// Button4
@@ -183,7 +183,7 @@ namespace gpscar
 		public systemset()
 			: base()
 		{
-			this.apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
+			this.apppath = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location);
 			//此调用是 Windows 窗体设计器所必需的。
 			InitializeComponent();
 		}
@@ -278,15 +278,15 @@ namespace gpscar
                 }
                 catch (System.Exception e)
                 {
-                    MessageBox.Show(Convert.ToString(e.Message));
+                    MessageBox.Show(e.Message);
                 }
             }
             String[] files = Directory.GetFiles(fromDir);//获取该文件夹下所有文件                      
 
             foreach (String formFileName in files)
             {
-                String fileName = Convert.ToString(Path.GetFileName(formFileName));   //取出文件名                
-                String toFileName = Convert.ToString(Path.Combine(toDir, fileName));  //构造目标路径
+                String fileName = Path.GetFileName(formFileName);   //取出文件名                
+                String toFileName = Path.Combine(toDir, fileName);  //构造目标路径
                 File.Copy(formFileName, toFileName);
             }
             //递归调用
@@ -294,9 +294,9 @@ namespace gpscar
 
             foreach (String formSubDir in fromDirs)
             {
-                String fileName = Convert.ToString(Path.GetFileName(formSubDir));//取出文件夹名               
+                String fileName = Path.GetFileName(formSubDir);//取出文件夹名               
                 String toSubDir = Path.Combine(toDir, fileName);//构造目标路径                 
-                CopyDir(formSubDir, Convert.ToString(toSubDir));//递归调用
+                CopyDir(formSubDir, toSubDir);//递归调用
             }
             return 1;
         }
@@ -309,7 +309,7 @@ namespace gpscar
 		{
 			// Deleting the journal makes SQLite treat the database as having no pending rollback.
 			// The message asks for a restart so the database is reopened without it.
-			if ((System.IO.File.Exists(this.apppath + "\\appdata.db-journal") == false))
+			if (!System.IO.File.Exists(this.apppath + "\\appdata.db-journal"))
 			{
 				Module1.zmsg("错误不存在，无法修复", "", 0);
 				return;
@@ -330,7 +330,7 @@ namespace gpscar
         //备份数据库到SD卡
         public void Button4_Click(System.Object sender, System.EventArgs e)
         {
-            if (checkdir() == true)
+            if (checkdir())
             {
                 // Only the backup folder is created here; \SDMMC itself must already exist, which
                 // checkdir confirms.
@@ -345,7 +345,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                 }
             }
             else
@@ -356,7 +356,7 @@ namespace gpscar
         //检测SD卡
         public bool checkdir()
         {
-            if ((System.IO.Directory.Exists("\\SDMMC") == true))
+            if (System.IO.Directory.Exists("\\SDMMC"))
             {
                 return true;
             }
@@ -368,7 +368,7 @@ namespace gpscar
         //备份语音到SD卡
         public void Button5_Click(System.Object sender, System.EventArgs e)
         {
-            if (checkdir() == true)
+            if (checkdir())
             {
                 if (!Directory.Exists("\\SDMMC\\kbss3bak\\sound"))
                 {
@@ -388,7 +388,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                 }
                 Button5.Text = "备份语音到SD卡";
             }
@@ -402,7 +402,7 @@ namespace gpscar
         /// </summary>
         public void zcpfile(string s, string e)
         {
-            if (System.IO.File.Exists(e) == true)
+            if (System.IO.File.Exists(e))
             {
                 System.IO.File.Delete(e);
             }
@@ -411,7 +411,7 @@ namespace gpscar
         //从SD卡还原语音
         public void Button6_Click(System.Object sender, System.EventArgs e)
         {
-            if (checkdir() == true)
+            if (checkdir())
             {
                 if (!Directory.Exists("\\SDMMC\\kbss3bak\\sound") || Directory.GetFiles("\\SDMMC\\kbss3bak\\sound").Length == 0)
                 {
@@ -427,7 +427,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                     return;
                 }
                 String[] files = Directory.GetFiles("\\SDMMC\\kbss3bak\\sound");
@@ -442,7 +442,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                 }
                 Button6.Text = "从SD卡还原语音";
             }
@@ -454,7 +454,7 @@ namespace gpscar
 
         public void cpsdtodebug()
         {
-            if ((System.IO.File.Exists("\\SDMMC\\kbss3bak\\appdata.db") == false))
+            if (!System.IO.File.Exists("\\SDMMC\\kbss3bak\\appdata.db"))
             {
                 Module1.zmsg("未找到备份数据库！", "", 0);
                 return;
@@ -469,7 +469,7 @@ namespace gpscar
                 }
                 catch (System.Exception ex)
                 {
-                    Module1.zmsg(Convert.ToString(ex.Message), "", 0);
+                    Module1.zmsg(ex.Message, "", 0);
                 }
             }
         }
