@@ -138,40 +138,40 @@ namespace gpscar
 
         public void Button8_Click_1(object sender, EventArgs e)
         {
-            short num = 0;
-            num = (short)ListBox1.SelectedIndex;
-            if (num == -1)
+            short index = 0;
+            index = (short)ListBox1.SelectedIndex;
+            if (index == -1)
             {
                 return;
             }
             // The item is swapped with the one above it in the list only; nothing is saved until
             // the order is updated.
-            if (num > 0)
+            if (index > 0)
             {
                 object selectedItem = ListBox1.SelectedItem;
-                ListBox1.Items.RemoveAt((int)num);
-                ListBox1.Items.Insert((int)num, ListBox1.Items[num - 1]);
-                ListBox1.Items.RemoveAt(num - 1);
-                ListBox1.Items.Insert(num - 1, selectedItem);
-                ListBox1.SelectedIndex = num - 1;
+                ListBox1.Items.RemoveAt((int)index);
+                ListBox1.Items.Insert((int)index, ListBox1.Items[index - 1]);
+                ListBox1.Items.RemoveAt(index - 1);
+                ListBox1.Items.Insert(index - 1, selectedItem);
+                ListBox1.SelectedIndex = index - 1;
             }
         }
 
         public void Button9_Click_1(object sender, EventArgs e)
         {
-            short num = 0;
-            num = (short)ListBox1.SelectedIndex;
-            if (num == -1)
+            short index = 0;
+            index = (short)ListBox1.SelectedIndex;
+            if (index == -1)
             {
                 return;
             }
             // The last item cannot move further down.
-            if (num < ListBox1.Items.Count - 1)
+            if (index < ListBox1.Items.Count - 1)
             {
                 object selectedItem = ListBox1.SelectedItem;
-                ListBox1.Items.RemoveAt((int)num);
-                ListBox1.Items.Insert(num + 1, selectedItem);
-                ListBox1.SelectedIndex = num + 1;
+                ListBox1.Items.RemoveAt((int)index);
+                ListBox1.Items.Insert(index + 1, selectedItem);
+                ListBox1.SelectedIndex = index + 1;
             }
         }
 
@@ -307,26 +307,26 @@ namespace gpscar
 
             // Each item's l_index is set to its current list position. Rows are matched by group,
             // stop code, route code and the item's stored sitesx, so the moves made with the up
-            // and down buttons reach the database only here. Each row is first parked at -1-num,
+            // and down buttons reach the database only here. Each row is first parked at -1-position,
             // which no row still to be matched holds, even when the same stop is listed twice.
-            short num = 0;
+            short position = 0;
             do
             {
                 var c_gpssite = new Module1.c_gpssite();
-                c_gpssite = ListBox1.Items[(int)num] as Module1.c_gpssite;
+                c_gpssite = ListBox1.Items[(int)position] as Module1.c_gpssite;
                 // Items with a negative sitesx are skipped.
-                if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - num) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
+                if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - position) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
                     Module1.zmsg("失败" + c_gpssite.sitename);
                 }
                 else if (c_gpssite.sitesx > -1)
                 {
-                    c_gpssite.sitesx = num;
+                    c_gpssite.sitesx = position;
                 }
 
-                num = (short)unchecked(num + 1);
+                position = (short)unchecked(position + 1);
             }
-            while (num <= ListBox1.Items.Count - 1);
+            while (position <= ListBox1.Items.Count - 1);
             // The parked rows (all negative l_index values) take their list positions.
             Form2.Default.runsql("update site_time set l_index=-1-l_index where a0188=? and l_index<0", text.Trim());
             Module1.zmsg("完成！");
@@ -376,23 +376,23 @@ namespace gpscar
             }
 
             ListBox1.Items.Clear();
-            short num = 0;
+            short row = 0;
             do
             {
                 var c_gpssite = new Module1.c_gpssite();
                 // Column indexes follow the SELECT list: 7 a02, 0 a0188, 1 sitename, 6 l_index, 2
                 // mm, 4 b1.
-                c_gpssite.sitewav = Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][7]));
-                c_gpssite.sitebh = Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][0]));
-                c_gpssite.sitename = Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][1]));
+                c_gpssite.sitewav = Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][7]));
+                c_gpssite.sitebh = Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][0]));
+                c_gpssite.sitename = Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][1]));
                 // short.Parse throws if a stored value is empty or not numeric.
-                c_gpssite.sitesx = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][6])));
-                c_gpssite.mm = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][2])));
-                c_gpssite.fenzu = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][4])));
+                c_gpssite.sitesx = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][6])));
+                c_gpssite.mm = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][2])));
+                c_gpssite.fenzu = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][4])));
                 ListBox1.Items.Add(c_gpssite);
-                num = (short)unchecked(num + 1);
+                row = (short)unchecked(row + 1);
             }
-            while (num <= ((InternalDataCollectionBase)dataTable.Rows).Count - 1);
+            while (row <= ((InternalDataCollectionBase)dataTable.Rows).Count - 1);
         }
 
         /// <summary>
