@@ -189,14 +189,14 @@ namespace gpscar
             // If the stop dialog's Label1 still reads "站点", no stop was chosen there.
             if (site.Label1.Text != "站点")
             {
-                string text = "";
-                string text2 = "正常";
+                string name = "";
+                string mxType = "正常";
                 try
                 {
                     // Label19 holds "name|code"; part 0 must be non-empty, and part 1 is the route
                     // code written as a0188.
-                    text = Conversions.ToString(Label19.Text.Split('|')[0]);
-                    if (string.IsNullOrEmpty(text))
+                    name = Conversions.ToString(Label19.Text.Split('|')[0]);
+                    if (string.IsNullOrEmpty(name))
                     {
                         Module1.zmsg("路线未选中！");
                         return;
@@ -224,7 +224,7 @@ namespace gpscar
                 // after every row already shown, even when a deleted stop left a gap. A result below
                 // 1 counts as failure, and then the list is left unchanged.
                 short sitesx = (short)ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max();
-                if (Form2.Default.runsql("insert into site_time(a02,wav,mm,mx_type,b1,l_index,a0188)values('" + sqltext(site.Label1.Text.ToString().Trim()) + "','0','" + sqltext(TextBox5.Text.Trim()) + "','" + text2 + "','" + sqltext(fz.Trim()) + "','" + Conversions.ToString(sitesx) + "','" + sqltext(Label19.Text.Split('|')[1].Trim()) + "') ") < 1)
+                if (Form2.Default.runsql("insert into site_time(a02,wav,mm,mx_type,b1,l_index,a0188)values('" + sqltext(site.Label1.Text.ToString().Trim()) + "','0','" + sqltext(TextBox5.Text.Trim()) + "','" + mxType + "','" + sqltext(fz.Trim()) + "','" + Conversions.ToString(sitesx) + "','" + sqltext(Label19.Text.Split('|')[1].Trim()) + "') ") < 1)
                 {
                     Module1.zmsg("失败" + ((Button)sender).Text);
                     return;
@@ -251,8 +251,8 @@ namespace gpscar
         {
             if (ListBox1.SelectedIndex >= 0)
             {
-                string text = Conversions.ToString(Label19.Text.Split('|')[1]);
-                if (string.IsNullOrEmpty(text))
+                string code = Conversions.ToString(Label19.Text.Split('|')[1]);
+                if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
                     return;
@@ -262,7 +262,7 @@ namespace gpscar
                 c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                 // A row is deleted only when group, position, stop and route code all match the
                 // selected item. The list item is removed only after the delete succeeds.
-                if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "' and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "'") < 1)
+                if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(code.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "' and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "'") < 1)
                 {
                     Module1.zmsg(c_gpssite.sitename + "失败");
                 }
@@ -283,11 +283,11 @@ namespace gpscar
             {
                 return;
             }
-            string text = "";
+            string code = "";
             try
             {
-                text = Conversions.ToString(Label19.Text.Split('|')[1]);
-                if (string.IsNullOrEmpty(text))
+                code = Conversions.ToString(Label19.Text.Split('|')[1]);
+                if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
                     return;
@@ -315,7 +315,7 @@ namespace gpscar
                 var c_gpssite = new Module1.c_gpssite();
                 c_gpssite = ListBox1.Items[(int)position] as Module1.c_gpssite;
                 // Items with a negative sitesx are skipped.
-                if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - position) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
+                if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - position) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(code.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
                     Module1.zmsg("失败" + c_gpssite.sitename);
                 }
@@ -328,7 +328,7 @@ namespace gpscar
             }
             while (position <= ListBox1.Items.Count - 1);
             // The parked rows (all negative l_index values) take their list positions.
-            Form2.Default.runsql("update site_time set l_index=-1-l_index where a0188=? and l_index<0", text.Trim());
+            Form2.Default.runsql("update site_time set l_index=-1-l_index where a0188=? and l_index<0", code.Trim());
             Module1.zmsg("完成！");
         }
 
@@ -434,11 +434,11 @@ namespace gpscar
 
         public void Button3_Click(object sender, EventArgs e)
         {
-            string text = "";
+            string code = "";
             try
             {
-                text = Conversions.ToString(Label19.Text.Split('|')[1]);
-                if (string.IsNullOrEmpty(text))
+                code = Conversions.ToString(Label19.Text.Split('|')[1]);
+                if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
                     return;
@@ -460,7 +460,7 @@ namespace gpscar
             
             // Removes every row of the selected group for this route, then reloads the group from
             // the database.
-            if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(text.Trim()) + "'  and b1='" + sqltext(fz.Trim()) + "'") < 1)
+            if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(code.Trim()) + "'  and b1='" + sqltext(fz.Trim()) + "'") < 1)
             {
                 Module1.zmsg("失败");
             }
