@@ -76,7 +76,7 @@ namespace gpscar
         /// <summary>
         /// Current group number as text; it starts at "0" until a group is chosen.
         /// </summary>
-        private string fz = Conversions.ToString((short)0);
+        private string fz = "0";
 
         private IContainer components = null;
 
@@ -110,7 +110,7 @@ namespace gpscar
                 c_gpssite.mm = short.Parse(TextBox5.Text);
                 // The row is found by stop code, route code, group and position. A result of -1 is
                 // treated as failure.
-                if (Conversions.ToLong(Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'")) == -1L)
+                if (Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
                     Module1.zmsg("失败" + c_gpssite.sitename);
                 }
@@ -128,7 +128,7 @@ namespace gpscar
                     var c_gpssite = default(Module1.c_gpssite);
                     c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                     c_gpssite.mm = short.Parse(TextBox5.Text);
-                    if (Conversions.ToLong(Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'")) == -1L)
+                    if (Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                     {
                         Module1.zmsg("失败" + c_gpssite.sitename);
                     }
@@ -149,8 +149,8 @@ namespace gpscar
             if (index > 0)
             {
                 object selectedItem = ListBox1.SelectedItem;
-                ListBox1.Items.RemoveAt((int)index);
-                ListBox1.Items.Insert((int)index, ListBox1.Items[index - 1]);
+                ListBox1.Items.RemoveAt(index);
+                ListBox1.Items.Insert(index, ListBox1.Items[index - 1]);
                 ListBox1.Items.RemoveAt(index - 1);
                 ListBox1.Items.Insert(index - 1, selectedItem);
                 ListBox1.SelectedIndex = index - 1;
@@ -169,7 +169,7 @@ namespace gpscar
             if (index < ListBox1.Items.Count - 1)
             {
                 object selectedItem = ListBox1.SelectedItem;
-                ListBox1.Items.RemoveAt((int)index);
+                ListBox1.Items.RemoveAt(index);
                 ListBox1.Items.Insert(index + 1, selectedItem);
                 ListBox1.SelectedIndex = index + 1;
             }
@@ -195,7 +195,7 @@ namespace gpscar
                 {
                     // Label19 holds "name|code"; part 0 must be non-empty, and part 1 is the route
                     // code written as a0188.
-                    name = Conversions.ToString(Label19.Text.Split('|')[0]);
+                    name = Label19.Text.Split('|')[0];
                     if (string.IsNullOrEmpty(name))
                     {
                         Module1.zmsg("路线未选中！");
@@ -217,14 +217,14 @@ namespace gpscar
                 }
 
                 // The group number is the listBox2 index, so "灯光组1" is stored as b1 = 0.
-                fz = ((listBox2.SelectedIndex == -1) ? Conversions.ToString((short)0) : Conversions.ToString(listBox2.SelectedIndex));
+                fz = ((listBox2.SelectedIndex == -1) ? "0" : Conversions.ToString(listBox2.SelectedIndex));
 
 
                 // A new stop is written with l_index one after the highest shown, which places it
                 // after every row already shown, even when a deleted stop left a gap. A result below
                 // 1 counts as failure, and then the list is left unchanged.
                 short sitesx = (short)ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max();
-                if (Form2.Default.runsql("insert into site_time(a02,wav,mm,mx_type,b1,l_index,a0188)values('" + sqltext(site.Label1.Text.ToString().Trim()) + "','0','" + sqltext(TextBox5.Text.Trim()) + "','" + mxType + "','" + sqltext(fz.Trim()) + "','" + Conversions.ToString(sitesx) + "','" + sqltext(Label19.Text.Split('|')[1].Trim()) + "') ") < 1)
+                if (Form2.Default.runsql("insert into site_time(a02,wav,mm,mx_type,b1,l_index,a0188)values('" + sqltext(site.Label1.Text.Trim()) + "','0','" + sqltext(TextBox5.Text.Trim()) + "','" + mxType + "','" + sqltext(fz.Trim()) + "','" + Conversions.ToString(sitesx) + "','" + sqltext(Label19.Text.Split('|')[1].Trim()) + "') ") < 1)
                 {
                     Module1.zmsg("失败" + ((Button)sender).Text);
                     return;
@@ -234,7 +234,7 @@ namespace gpscar
                 // calls match it by the same four keys.
                 var c_gpssite = new Module1.c_gpssite();
                 c_gpssite.sitebh = Label19.Text.Split('|')[1].Trim();
-                c_gpssite.sitewav = site.Label1.Text.ToString().Trim();
+                c_gpssite.sitewav = site.Label1.Text.Trim();
                 c_gpssite.sitename = site.Label2.Text;
                 c_gpssite.sitesx = sitesx;
                 c_gpssite.mm = short.Parse(TextBox5.Text.Trim());
@@ -251,7 +251,7 @@ namespace gpscar
         {
             if (ListBox1.SelectedIndex >= 0)
             {
-                string code = Conversions.ToString(Label19.Text.Split('|')[1]);
+                string code = Label19.Text.Split('|')[1];
                 if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
@@ -286,7 +286,7 @@ namespace gpscar
             string code = "";
             try
             {
-                code = Conversions.ToString(Label19.Text.Split('|')[1]);
+                code = Label19.Text.Split('|')[1];
                 if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
@@ -313,7 +313,7 @@ namespace gpscar
             do
             {
                 var c_gpssite = new Module1.c_gpssite();
-                c_gpssite = ListBox1.Items[(int)position] as Module1.c_gpssite;
+                c_gpssite = ListBox1.Items[position] as Module1.c_gpssite;
                 // Items with a negative sitesx are skipped.
                 if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - position) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(code.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
@@ -337,7 +337,7 @@ namespace gpscar
             // When label4 is "1", group 0 is shown directly and whole-group delete is hidden.
             if (label4.Text == "1")
             {
-                show_site(Conversions.ToString(0));
+                show_site("0");
                 Button3.Visible = false;
             }
             else if (Module1.lh_pbclass == 4)
@@ -369,7 +369,7 @@ namespace gpscar
             }
 
             // An empty result leaves the list cleared.
-            if (((InternalDataCollectionBase)dataTable.Rows).Count < 1)
+            if (dataTable.Rows.Count < 1)
             {
                 ListBox1.Items.Clear();
                 return;
@@ -382,17 +382,17 @@ namespace gpscar
                 var c_gpssite = new Module1.c_gpssite();
                 // Column indexes follow the SELECT list: 7 a02, 0 a0188, 1 sitename, 6 l_index, 2
                 // mm, 4 b1.
-                c_gpssite.sitewav = Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][7]));
-                c_gpssite.sitebh = Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][0]));
-                c_gpssite.sitename = Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][1]));
+                c_gpssite.sitewav = Strings.Trim(Convert.ToString(dataTable.Rows[row][7]));
+                c_gpssite.sitebh = Strings.Trim(Convert.ToString(dataTable.Rows[row][0]));
+                c_gpssite.sitename = Strings.Trim(Convert.ToString(dataTable.Rows[row][1]));
                 // short.Parse throws if a stored value is empty or not numeric.
-                c_gpssite.sitesx = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][6])));
-                c_gpssite.mm = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][2])));
-                c_gpssite.fenzu = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)row][4])));
+                c_gpssite.sitesx = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[row][6])));
+                c_gpssite.mm = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[row][2])));
+                c_gpssite.fenzu = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[row][4])));
                 ListBox1.Items.Add(c_gpssite);
                 row = (short)unchecked(row + 1);
             }
-            while (row <= ((InternalDataCollectionBase)dataTable.Rows).Count - 1);
+            while (row <= dataTable.Rows.Count - 1);
         }
 
         /// <summary>
@@ -437,7 +437,7 @@ namespace gpscar
             string code = "";
             try
             {
-                code = Conversions.ToString(Label19.Text.Split('|')[1]);
+                code = Label19.Text.Split('|')[1];
                 if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
@@ -456,7 +456,7 @@ namespace gpscar
                 return;
             }
 
-            fz = ((listBox2.SelectedIndex == -1) ? Conversions.ToString((short)0) : Conversions.ToString(listBox2.SelectedIndex));
+            fz = ((listBox2.SelectedIndex == -1) ? "0" : Conversions.ToString(listBox2.SelectedIndex));
             
             // Removes every row of the selected group for this route, then reloads the group from
             // the database.
@@ -483,7 +483,7 @@ namespace gpscar
             }
             else
             {
-                fz = ((listBox2.SelectedIndex == -1) ? Conversions.ToString((short)0) : Conversions.ToString(listBox2.SelectedIndex));
+                fz = ((listBox2.SelectedIndex == -1) ? "0" : Conversions.ToString(listBox2.SelectedIndex));
 
                 show_site(fz);
             }
