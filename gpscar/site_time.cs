@@ -105,8 +105,7 @@ namespace gpscar
             TextBox5.Text = Conversions.ToString(int.Parse(TextBox5.Text) + 1);
             if (ListBox1.SelectedIndex > -1)
             {
-                var c_gpssite = default(Module1.c_gpssite);
-                c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
+                var c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                 c_gpssite.mm = short.Parse(TextBox5.Text);
                 // The row is found by stop code, route code, group and position. A result of -1 is
                 // treated as failure.
@@ -125,8 +124,7 @@ namespace gpscar
                 TextBox5.Text = Conversions.ToString(int.Parse(TextBox5.Text) - 1);
                 if (ListBox1.SelectedIndex > -1)
                 {
-                    var c_gpssite = default(Module1.c_gpssite);
-                    c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
+                    var c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                     c_gpssite.mm = short.Parse(TextBox5.Text);
                     if (Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                     {
@@ -138,8 +136,7 @@ namespace gpscar
 
         public void Button8_Click_1(object sender, EventArgs e)
         {
-            short index = 0;
-            index = (short)ListBox1.SelectedIndex;
+            short index = (short)ListBox1.SelectedIndex;
             if (index == -1)
             {
                 return;
@@ -159,8 +156,7 @@ namespace gpscar
 
         public void Button9_Click_1(object sender, EventArgs e)
         {
-            short index = 0;
-            index = (short)ListBox1.SelectedIndex;
+            short index = (short)ListBox1.SelectedIndex;
             if (index == -1)
             {
                 return;
@@ -258,8 +254,7 @@ namespace gpscar
                     return;
                 }
 
-                var c_gpssite = default(Module1.c_gpssite);
-                c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
+                var c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                 // A row is deleted only when group, position, stop and route code all match the
                 // selected item. The list item is removed only after the delete succeeds.
                 if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(code.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "' and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "'") < 1)
@@ -312,8 +307,7 @@ namespace gpscar
             short position = 0;
             do
             {
-                var c_gpssite = new Module1.c_gpssite();
-                c_gpssite = ListBox1.Items[position] as Module1.c_gpssite;
+                var c_gpssite = ListBox1.Items[position] as Module1.c_gpssite;
                 // Items with a negative sitesx are skipped.
                 if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - position) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(code.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
@@ -356,7 +350,7 @@ namespace gpscar
 
         public void show_site(string fengz)
         {
-            var dataTable = new DataTable();
+            DataTable dataTable;
             // Only the night light screen filters by group; other screens show every group for the
             // route, ordered by l_index.
             if (this.Text == "夜间灯光设置")
@@ -403,8 +397,7 @@ namespace gpscar
         {
             try
             {
-                var c_gpssite = new Module1.c_gpssite();
-                c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
+                var c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                 // Only a stop named "随机" in class 4 offers the random setup button, and for it the
                 // number box means how many stops are chosen.
                 if (c_gpssite.sitename == "随机" & Module1.lh_pbclass == 4)
