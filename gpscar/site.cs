@@ -35,12 +35,12 @@ namespace gpscar
         }
         public void site_Load(object sender, EventArgs e)
         {
-            string s;
-            s = "0";
+            string classFilter;
+            classFilter = "0";
             // Returns the class a21 marked ismen, or 3 when none is marked or the table is empty;
             // it is then passed to fill_site as the class filter.
-            short z = fill_site_c();
-            s = z.ToString();
+            short defaultClass = fill_site_c();
+            classFilter = defaultClass.ToString();
             // Label4 starts as "-1". Any other value is a saved combo index; setting SelectedIndex
             // raises SelectedIndexChanged, which builds the buttons, so fill_site is called
             // directly only on the "-1" path.
@@ -49,7 +49,7 @@ namespace gpscar
                 this.ComboBox2.SelectedIndex = Int16.Parse(this.Label4.Text);
             }
             else
-                fill_site(s);
+                fill_site(classFilter);
 
         }
         public short fill_site_c()
