@@ -36,7 +36,6 @@ namespace gpscar
         public void site_Load(object sender, EventArgs e)
         {
             string classFilter;
-            classFilter = "0";
             // Returns the class a21 marked ismen, or 3 when none is marked or the table is empty;
             // it is then passed to fill_site as the class filter.
             short defaultClass = fill_site_c();
@@ -54,8 +53,7 @@ namespace gpscar
         }
         public short fill_site_c()
         {
-            System.Data.DataTable tb = new System.Data.DataTable();
-            tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
+            System.Data.DataTable tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
             if (tb.Rows.Count < 1)
             {
                 Module1.zmsg("无项目信息！请添加！", "", 0);
@@ -90,7 +88,7 @@ namespace gpscar
         /// </summary>
         public short fill_site(string type)
         {
-            System.Data.DataTable tb = new System.Data.DataTable();
+            System.Data.DataTable tb;
             if (type == "0")
             {
                 tb = Form2.Default.runsqltb("select sitename as 名称,a0188 as 编号,b2  from site  order by a0188");
