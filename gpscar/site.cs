@@ -96,7 +96,7 @@ namespace gpscar
             else if (type == "")
                 return 0;
             else
-                tb = Form2.Default.runsqltb("select sitename as 名称,a0188 as 编号,b2  from site where b1 isnull or b1='" + Convert.ToString(type).Replace("'", "''") + "' order by a0188");
+                tb = Form2.Default.runsqltb("select sitename as 名称,a0188 as 编号,b2  from site where b1 isnull or b1='" + type.Replace("'", "''") + "' order by a0188");
             // Old buttons are disposed, which also takes them off the panel, once the query has
             // run, so a class with no sites leaves none of the previous class's buttons.
             while (Panel1.Controls.Count > 0)
@@ -160,7 +160,7 @@ namespace gpscar
         public void ComboBox2_SelectedIndexChanged_1(object sender, EventArgs e)
         {
             this.Label4.Text = System.Convert.ToString(this.ComboBox2.SelectedIndex);
-            this.fill_site(Microsoft.VisualBasic.Strings.Trim(Convert.ToString(this.ComboBox2.Text.Split('|')[0])));
+            this.fill_site(Microsoft.VisualBasic.Strings.Trim(this.ComboBox2.Text.Split('|')[0]));
         }
 
         [System.Diagnostics.DebuggerNonUserCode()]
