@@ -133,7 +133,7 @@ namespace gpscar
                     string b1 = ComboBox3.Text;
                     // Only the part before the first '|' is stored in b1. For an item "12|name"
                     // the saved value is "12".
-                    string ss = Strings.Trim(Convert.ToString(b1.Split('|')[0]));
+                    string code = Strings.Trim(Convert.ToString(b1.Split('|')[0]));
                     short lhtype = 0;
                     if (Button1.Text == "按文字播报")
                     {
@@ -146,7 +146,7 @@ namespace gpscar
 
                     // Here the row is keyed by a0188, while the light branch keys on a02; Label3
                     // holds the current key in both modes.
-                    string sql = "update site set sitename='" + TextBox6.Text.Trim().Replace("'", "''") + "',sitewav='" + TextBox4.Text.Trim().Replace("'", "''") + "',b1='" + ss.Trim().Replace("'", "''") + "',sitebz='" + TextBox5.Text.Trim().Replace("'", "''") + "',sitewavtype='" + lhtype + "' where a0188='" + a02 + "'";
+                    string sql = "update site set sitename='" + TextBox6.Text.Trim().Replace("'", "''") + "',sitewav='" + TextBox4.Text.Trim().Replace("'", "''") + "',b1='" + code.Trim().Replace("'", "''") + "',sitebz='" + TextBox5.Text.Trim().Replace("'", "''") + "',sitewavtype='" + lhtype + "' where a0188='" + a02 + "'";
                     string str = Convert.ToString(Form2.Default.runsql(sql));
                     if (str == "1")
                     {
@@ -272,9 +272,9 @@ namespace gpscar
         /// </summary>
         public short fill_site_c()
         {
-            DataTable cmd_path = new DataTable();
-            cmd_path = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
-            if (cmd_path.Rows.Count < 1)
+            DataTable tb = new DataTable();
+            tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
+            if (tb.Rows.Count < 1)
             {
                 Module1.zmsg("无项目信息！请添加！", "", 0);
                 return 3;
@@ -286,14 +286,14 @@ namespace gpscar
                 // newFont and al are created here but never read.
                 Font newFont = new Font("", 14, FontStyle.Bold);
                 System.Collections.Generic.List<Button> al = new System.Collections.Generic.List<Button>();
-                for (short i = 0; i <= cmd_path.Rows.Count - 1; i++)
+                for (short i = 0; i <= tb.Rows.Count - 1; i++)
                 {
                     // Each item is "a21|c_name", so the part before '|' can be parsed back to the
                     // key by changcombo and Button2_Click.
-                    ComboBox3.Items.Add(Strings.Trim(Convert.ToString(cmd_path.Rows[i][0])) + "|" + Strings.Trim(Convert.ToString(cmd_path.Rows[i][1])));
-                    if (Strings.Trim(Convert.ToString(cmd_path.Rows[i][2])) == "1")
+                    ComboBox3.Items.Add(Strings.Trim(Convert.ToString(tb.Rows[i][0])) + "|" + Strings.Trim(Convert.ToString(tb.Rows[i][1])));
+                    if (Strings.Trim(Convert.ToString(tb.Rows[i][2])) == "1")
                     {
-                        yi_x = int.Parse(Strings.Trim(Convert.ToString(cmd_path.Rows[i][0])));
+                        yi_x = int.Parse(Strings.Trim(Convert.ToString(tb.Rows[i][0])));
                     }
                 }
                 return (short)yi_x;
@@ -303,11 +303,11 @@ namespace gpscar
         public void show_site()
         {
 
-            DataTable cmd_light = new DataTable();
+            DataTable tb = new DataTable();
             // Label3 is concatenated unescaped into the query; it is only ever set from integer
             // arithmetic or the designer default "0".
-            cmd_light = Form2.Default.runsqltb("SELECT  a0188,sitename,sitewav,b1,sitebz,sitewavtype from site WHERE  a0188='" + Label3.Text + "' ");
-            if (cmd_light.Rows.Count < 1)
+            tb = Form2.Default.runsqltb("SELECT  a0188,sitename,sitewav,b1,sitebz,sitewavtype from site WHERE  a0188='" + Label3.Text + "' ");
+            if (tb.Rows.Count < 1)
             {
                 TextBox4.Text = "";
                 TextBox5.Text = "";
@@ -315,13 +315,13 @@ namespace gpscar
             }
             else
             {
-                TextBox4.Text = Strings.Trim(Convert.ToString(cmd_light.Rows[0]["sitewav"]));
-                TextBox6.Text = Strings.Trim(Convert.ToString(cmd_light.Rows[0]["sitename"]));
+                TextBox4.Text = Strings.Trim(Convert.ToString(tb.Rows[0]["sitewav"]));
+                TextBox6.Text = Strings.Trim(Convert.ToString(tb.Rows[0]["sitename"]));
                 // A null category, or one that is not a number (text typed into the combo box),
                 // falls back to the first combo entry; with no categories (fill_site_c found none)
                 // nothing is selected.
                 short b1;
-                if (Information.IsDBNull(cmd_light.Rows[0]["b1"]) == true || !short.TryParse(Convert.ToString(cmd_light.Rows[0]["b1"]), out b1))
+                if (Information.IsDBNull(tb.Rows[0]["b1"]) == true || !short.TryParse(Convert.ToString(tb.Rows[0]["b1"]), out b1))
                 {
                     ComboBox3.SelectedIndex = ComboBox3.Items.Count > 0 ? 0 : -1;
                 }
@@ -331,13 +331,13 @@ namespace gpscar
                 }
 
                 // A null or any value other than "1" means play from a sound file.
-                if (Information.IsDBNull(cmd_light.Rows[0]["sitewavtype"]) == true)
+                if (Information.IsDBNull(tb.Rows[0]["sitewavtype"]) == true)
                 {
                     Button1.Text = "按文件播报";
                 }
                 else
                 {
-                    if (Strings.Trim(Convert.ToString(cmd_light.Rows[0]["sitewavtype"])) == "1")
+                    if (Strings.Trim(Convert.ToString(tb.Rows[0]["sitewavtype"])) == "1")
                     {
                         Button1.Text = "按文字播报";
                     }
@@ -348,13 +348,13 @@ namespace gpscar
 
                 }
 
-                if (Information.IsDBNull(cmd_light.Rows[0]["sitebz"]) == true)
+                if (Information.IsDBNull(tb.Rows[0]["sitebz"]) == true)
                 {
                     TextBox5.Text = "";
                 }
                 else
                 {
-                    TextBox5.Text = Strings.Trim(Convert.ToString(cmd_light.Rows[0]["sitebz"]));
+                    TextBox5.Text = Strings.Trim(Convert.ToString(tb.Rows[0]["sitebz"]));
                 }
 
                 // Resets the caption that a previous save changed to a success or failure message.
