@@ -42,7 +42,7 @@ namespace gpscar
         public site_chang() : base()
         {
             carname = My.Resources.Resources.carname;
-            apppath = Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
+            apppath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location);
             InitializeComponent();
         }
 
@@ -133,7 +133,7 @@ namespace gpscar
                     string b1 = ComboBox3.Text;
                     // Only the part before the first '|' is stored in b1. For an item "12|name"
                     // the saved value is "12".
-                    string code = Strings.Trim(Convert.ToString(b1.Split('|')[0]));
+                    string code = Strings.Trim(b1.Split('|')[0]);
                     short lhtype = 0;
                     if (Button1.Text == "按文字播报")
                     {
