@@ -272,8 +272,7 @@ namespace gpscar
         /// </summary>
         public short fill_site_c()
         {
-            DataTable tb = new DataTable();
-            tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
+            DataTable tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
             if (tb.Rows.Count < 1)
             {
                 Module1.zmsg("无项目信息！请添加！", "", 0);
@@ -303,7 +302,7 @@ namespace gpscar
         public void show_site()
         {
 
-            DataTable tb = new DataTable();
+            DataTable tb;
             // Label3 is concatenated unescaped into the query; it is only ever set from integer
             // arithmetic or the designer default "0".
             tb = Form2.Default.runsqltb("SELECT  a0188,sitename,sitewav,b1,sitebz,sitewavtype from site WHERE  a0188='" + Label3.Text + "' ");
@@ -383,8 +382,7 @@ namespace gpscar
 
         public void show_lh()
         {
-            DataTable cmd_light = new DataTable();
-            cmd_light = Form2.Default.runsqltb("SELECT *  from n_light_mx WHERE  a02='" + Label3.Text + "' ");
+            DataTable cmd_light = Form2.Default.runsqltb("SELECT *  from n_light_mx WHERE  a02='" + Label3.Text + "' ");
             if (cmd_light.Rows.Count < 1)
             {
                 TextBox4.Text = "";
