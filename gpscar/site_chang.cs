@@ -320,7 +320,7 @@ namespace gpscar
                 // falls back to the first combo entry; with no categories (fill_site_c found none)
                 // nothing is selected.
                 short b1;
-                if (Information.IsDBNull(tb.Rows[0]["b1"]) == true || !short.TryParse(Convert.ToString(tb.Rows[0]["b1"]), out b1))
+                if (Information.IsDBNull(tb.Rows[0]["b1"]) || !short.TryParse(Convert.ToString(tb.Rows[0]["b1"]), out b1))
                 {
                     ComboBox3.SelectedIndex = ComboBox3.Items.Count > 0 ? 0 : -1;
                 }
@@ -330,7 +330,7 @@ namespace gpscar
                 }
 
                 // A null or any value other than "1" means play from a sound file.
-                if (Information.IsDBNull(tb.Rows[0]["sitewavtype"]) == true)
+                if (Information.IsDBNull(tb.Rows[0]["sitewavtype"]))
                 {
                     Button1.Text = "按文件播报";
                 }
@@ -347,7 +347,7 @@ namespace gpscar
 
                 }
 
-                if (Information.IsDBNull(tb.Rows[0]["sitebz"]) == true)
+                if (Information.IsDBNull(tb.Rows[0]["sitebz"]))
                 {
                     TextBox5.Text = "";
                 }
@@ -400,7 +400,7 @@ namespace gpscar
 
 
 
-                if (Information.IsDBNull(cmd_light.Rows[0]["lhtype"]) == true)
+                if (Information.IsDBNull(cmd_light.Rows[0]["lhtype"]))
                 {
                     Button1.Text = "按文件播报";
                 }
@@ -417,7 +417,7 @@ namespace gpscar
 
                 }
 
-                if (Information.IsDBNull(cmd_light.Rows[0]["lhbz"]) == true)
+                if (Information.IsDBNull(cmd_light.Rows[0]["lhbz"]))
                 {
                     TextBox5.Text = "";
                 }
