@@ -110,18 +110,18 @@ namespace gpscar
 				Module1.zmsg("项目内容不能为空！");
 				return;
 			}
-			string a = null;
+			string found = null;
 			// The name is checked before the code, so a duplicate name is reported even when the
 			// code is also taken.
-			a = Convert.ToString(Form2.Default.runsql2("select c_name from site_class where c_name='" + sqlstr(TextBox2.Text.Trim()) + "'"));
-			if (!string.IsNullOrEmpty(a))
+			found = Convert.ToString(Form2.Default.runsql2("select c_name from site_class where c_name='" + sqlstr(TextBox2.Text.Trim()) + "'"));
+			if (!string.IsNullOrEmpty(found))
 			{
 				Module1.zmsg("名称重复");
 			}
 			else
 			{
-				a = Convert.ToString(Form2.Default.runsql2("select a21 from site_class where a21='" + sqlstr(TextBox1.Text.Trim()) + "'"));
-				if (! string.IsNullOrEmpty(a))
+				found = Convert.ToString(Form2.Default.runsql2("select a21 from site_class where a21='" + sqlstr(TextBox1.Text.Trim()) + "'"));
+				if (! string.IsNullOrEmpty(found))
 				{
 					Module1.zmsg("编号重复！");
 					try
@@ -136,18 +136,18 @@ namespace gpscar
 				}
 				else
 				{
-					string aa = "";
+					string isend = "";
 					if (ComboBox1.Text == "禁用")
 					{
-						aa = Convert.ToString(0);
+						isend = Convert.ToString(0);
 					}
 					else
 					{
-						aa = Convert.ToString(1);
+						isend = Convert.ToString(1);
 					}
 					string sql = "insert into site_class(a21,c_name,isend,ismen)values('" + sqlstr(TextBox1.Text.Trim()) + "','" + sqlstr(TextBox2.Text.Trim()) + "',";
 					// New categories are always inserted with ismen 0, not default.
-					sql = sql + "'" + aa.Trim() + "',0)";
+					sql = sql + "'" + isend.Trim() + "',0)";
 					string a1 = Convert.ToString(Form2.Default.runsql(sql));
 					if (a1 == "1")
 					{
@@ -208,10 +208,10 @@ namespace gpscar
 				Module1.zmsg("默认不可删！");
 				return;
 			}
-			string a = null;
+			string found = null;
 			// A category whose code appears in site.b1 still has stops and must not be deleted.
-			a = Convert.ToString(Form2.Default.runsql2("select sitename from site where b1='" + sqlstr(TextBox1.Text.Trim()) + "'"));
-			if (!string.IsNullOrEmpty(a))
+			found = Convert.ToString(Form2.Default.runsql2("select sitename from site where b1='" + sqlstr(TextBox1.Text.Trim()) + "'"));
+			if (!string.IsNullOrEmpty(found))
 			{
 				Module1.zmsg("此类下有站点，不能删除");
 				return;
@@ -243,18 +243,18 @@ namespace gpscar
 			}
 			if (Module1.zmsg("确实要修改！" + TextBox2.Text.Trim(), "", 1) == System.Windows.Forms.DialogResult.OK)
 			{
-				string ssd = "";
+				string isend = "";
 				if (ComboBox1.Text == "禁用")
 				{
-					ssd = Convert.ToString(0);
+					isend = Convert.ToString(0);
 				}
 				else
 				{
-					ssd = Convert.ToString(1);
+					isend = Convert.ToString(1);
 				}
 				// Only the name and enabled state are updated; the code in TextBox1 selects the
 				// row and is not changed.
-				string sqs = "update site_class set c_name='" + sqlstr(TextBox2.Text.Trim()) + "' ,isend='" + ssd.Trim() + "' where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
+				string sqs = "update site_class set c_name='" + sqlstr(TextBox2.Text.Trim()) + "' ,isend='" + isend.Trim() + "' where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
 				string ss = Convert.ToString(Form2.Default.runsql(sqs));
 				if (ss == "1")
 				{
