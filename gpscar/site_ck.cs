@@ -87,7 +87,7 @@ namespace gpscar
 		{
 			TextBox2.Text = ((Button)sender).Text;
 			//{类别代码 启用 默认}
-			string[] shudut = (((object)((Button)sender).Tag)).ToString().Split('|');
+			string[] shudut = ((Button)sender).Tag.ToString().Split('|');
 			TextBox1.Text = shudut[0].Trim();
 			// Only "1" shows as enabled; any other stored value, including empty, shows as
 			// disabled.
@@ -139,11 +139,11 @@ namespace gpscar
 					string isend = "";
 					if (ComboBox1.Text == "禁用")
 					{
-						isend = Convert.ToString(0);
+						isend = "0";
 					}
 					else
 					{
-						isend = Convert.ToString(1);
+						isend = "1";
 					}
 					string sql = "insert into site_class(a21,c_name,isend,ismen)values('" + sqlstr(TextBox1.Text.Trim()) + "','" + sqlstr(TextBox2.Text.Trim()) + "',";
 					// New categories are always inserted with ismen 0, not default.
@@ -246,11 +246,11 @@ namespace gpscar
 				string isend = "";
 				if (ComboBox1.Text == "禁用")
 				{
-					isend = Convert.ToString(0);
+					isend = "0";
 				}
 				else
 				{
-					isend = Convert.ToString(1);
+					isend = "1";
 				}
 				// Only the name and enabled state are updated; the code in TextBox1 selects the
 				// row and is not changed.
