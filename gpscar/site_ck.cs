@@ -36,8 +36,7 @@ namespace gpscar
 
 		public short fill_site_c()
 		{
-			DataTable tb = new DataTable();
-			tb = Form2.Default.runsqltb("select a21,c_name,isend,ismen  from site_class order by a21");
+			DataTable tb = Form2.Default.runsqltb("select a21,c_name,isend,ismen  from site_class order by a21");
 			// Old buttons are disposed, which also takes them off the panel, before refilling, so
 			// repeated calls neither stack duplicates nor keep their handles, and a deleted last
 			// category leaves no button.
@@ -110,7 +109,7 @@ namespace gpscar
 				Module1.zmsg("项目内容不能为空！");
 				return;
 			}
-			string found = null;
+			string found;
 			// The name is checked before the code, so a duplicate name is reported even when the
 			// code is also taken.
 			found = Convert.ToString(Form2.Default.runsql2("select c_name from site_class where c_name='" + sqlstr(TextBox2.Text.Trim()) + "'"));
@@ -136,7 +135,7 @@ namespace gpscar
 				}
 				else
 				{
-					string isend = "";
+					string isend;
 					if (ComboBox1.Text == "禁用")
 					{
 						isend = "0";
@@ -208,7 +207,7 @@ namespace gpscar
 				Module1.zmsg("默认不可删！");
 				return;
 			}
-			string found = null;
+			string found;
 			// A category whose code appears in site.b1 still has stops and must not be deleted.
 			found = Convert.ToString(Form2.Default.runsql2("select sitename from site where b1='" + sqlstr(TextBox1.Text.Trim()) + "'"));
 			if (!string.IsNullOrEmpty(found))
@@ -243,7 +242,7 @@ namespace gpscar
 			}
 			if (Module1.zmsg("确实要修改！" + TextBox2.Text.Trim(), "", 1) == System.Windows.Forms.DialogResult.OK)
 			{
-				string isend = "";
+				string isend;
 				if (ComboBox1.Text == "禁用")
 				{
 					isend = "0";
