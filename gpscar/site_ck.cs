@@ -301,7 +301,7 @@ namespace gpscar
 		public void Button6_Click(object sender, System.EventArgs e)
 		{
 			//英文输入键盘
-			if (InputPanel1.Enabled == true)
+			if (InputPanel1.Enabled)
 			{
 				InputPanel1.Enabled = false;
 			}
@@ -314,7 +314,7 @@ namespace gpscar
 		public void Button5_Click_1(object sender, System.EventArgs e)
 		{
 			//汉字输入键盘
-			if (InputPanel1.Enabled == true)
+			if (InputPanel1.Enabled)
 			{
 				InputPanel1.Enabled = false;
 			}
