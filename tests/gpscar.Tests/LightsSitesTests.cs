@@ -7,7 +7,7 @@ using Xunit;
 
 namespace gpscar.Tests;
 
-/// <summary>The lights (灯光设置) and sites (站点设置) jobs of the quick-settings screen, driven
+/// <summary>The lights (灯光设置) and sites (站点设置) parts of the quick-settings screen, driven
 /// through setting's own handlers and the dialogs they open.</summary>
 public class LightsSitesTests
 {
@@ -41,7 +41,7 @@ public class LightsSitesTests
     private static Button ButtonOf(Panel panel, string text) =>
         panel.Controls.OfType<Button>().Single(b => b.Text == text);
 
-    // Job 5: lights are added (lh_add), gathered into a new group (f_text), moved, saved in
+    // Lights are added (lh_add), gathered into a new group (f_text), moved, saved in
     // their new order, one taken out, and the group deleted; the play mode goes to b23.
     [Fact]
     public void LightGroupIsMadeOrderedAndDeleted()
@@ -97,7 +97,7 @@ public class LightsSitesTests
         Assert.Equal("第一组", s.Label15.Text);
     }
 
-    // Job 5: with no group chosen a light's button plays it; 修改灯光 (site_chang in light mode)
+    // With no group chosen a light's button plays it; 修改灯光 (site_chang in light mode)
     // saves name, pause and announce type, which the next play follows; 删除灯光 deletes it.
     [Fact]
     public void LightIsPlayedChangedAndDeleted()
@@ -137,7 +137,7 @@ public class LightsSitesTests
         Assert.Empty(s.Panel8.Controls);
     }
 
-    // Job 6: 新增 (lh_add in site mode) takes its sound from the list (sitelist, played there),
+    // 新增 (lh_add in site mode) takes its sound from the list (sitelist, played there),
     // the site's button announces it, the announce type goes to b2, 修改 (site_chang) saves it.
     [Fact]
     public void SiteIsAddedAnnouncedAndChanged()
@@ -181,7 +181,7 @@ public class LightsSitesTests
         Assert.Equal("起点|2|1", Column("select sitename||'|'||b1||'|'||sitewavtype from site"));
     }
 
-    // Job 6: 设置 opens the list of the announce type: the timed list (site_time) takes sites from
+    // 设置 opens the list of the announce type: the timed list (site_time) takes sites from
     // the picker, moves one and saves the order, after which its rows are still found; the night
     // list keeps them in a group; 自动结束 opens site_zdwc; 删除 deletes a site with its rules.
     [Fact]
@@ -232,7 +232,7 @@ public class LightsSitesTests
         Assert.Equal("0,0,0", Column("select (select count(*) from judge_auto)||','||(select count(*) from site_judge)||','||(select count(*) from site_time where a0188=1)"));
     }
 
-    // Job 6: 语音库 (site_ck): a library is added disabled, renamed and enabled, made the default
+    // 语音库 (site_ck): a library is added disabled, renamed and enabled, made the default
     // and deleted.
     [Fact]
     public void VoiceLibraryIsAddedRenamedMadeDefaultAndDeleted()
@@ -282,7 +282,7 @@ public class LightsSitesTests
         Assert.Equal("3", Column("select count(*) from site_class"));
     }
 
-    // Job 6: the timed list saves the order of a site listed twice.
+    // The timed list saves the order of a site listed twice.
     [Fact]
     public void TimedListKeepsASiteListedTwiceInOrder()
     {
