@@ -147,8 +147,8 @@ namespace gpscar
 					string sql = "insert into site_class(a21,c_name,isend,ismen)values('" + sqlstr(TextBox1.Text.Trim()) + "','" + sqlstr(TextBox2.Text.Trim()) + "',";
 					// New categories are always inserted with ismen 0, not default.
 					sql = sql + "'" + isend.Trim() + "',0)";
-					string a1 = Convert.ToString(Form2.Default.runsql(sql));
-					if (a1 == "1")
+					string result = Convert.ToString(Form2.Default.runsql(sql));
+					if (result == "1")
 					{
 						Module1.zmsg("成功");
 						TextBox1.Text = "";
@@ -157,7 +157,7 @@ namespace gpscar
 					}
 					else
 					{
-						Module1.zmsg(a1, "失败");
+						Module1.zmsg(result, "失败");
 					}
 				}
 			}
@@ -218,8 +218,8 @@ namespace gpscar
 			if (Module1.zmsg("确实要删除！" + TextBox2.Text.Trim(), "", 1) == System.Windows.Forms.DialogResult.OK)
 			{
 				string sqs = "delete from site_class where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
-				string ss = Convert.ToString(Form2.Default.runsql(sqs));
-				if (ss == "1")
+				string result = Convert.ToString(Form2.Default.runsql(sqs));
+				if (result == "1")
 				{
 					TextBox1.Text = "";
 					TextBox2.Text = "";
@@ -227,7 +227,7 @@ namespace gpscar
 				}
 				else
 				{
-					Module1.zmsg(ss);
+					Module1.zmsg(result);
 				}
 			}
 		}
@@ -254,8 +254,8 @@ namespace gpscar
 				// Only the name and enabled state are updated; the code in TextBox1 selects the
 				// row and is not changed.
 				string sqs = "update site_class set c_name='" + sqlstr(TextBox2.Text.Trim()) + "' ,isend='" + isend.Trim() + "' where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
-				string ss = Convert.ToString(Form2.Default.runsql(sqs));
-				if (ss == "1")
+				string result = Convert.ToString(Form2.Default.runsql(sqs));
+				if (result == "1")
 				{
 					TextBox1.Text = "";
 					TextBox2.Text = "";
@@ -263,7 +263,7 @@ namespace gpscar
 				}
 				else
 				{
-					Module1.zmsg(ss);
+					Module1.zmsg(result);
 				}
 			}
 		}
@@ -282,8 +282,8 @@ namespace gpscar
 			if (Form2.Default.runsql("update site_class set ismen='0'") > 0)
 			{
 				string sss = "update site_class set ismen='1' where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
-				string ss = Convert.ToString(Form2.Default.runsql(sss));
-				if (ss == "1")
+				string result = Convert.ToString(Form2.Default.runsql(sss));
+				if (result == "1")
 				{
 					Module1.zmsg("修改成功");
 				}
