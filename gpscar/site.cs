@@ -35,12 +35,11 @@ namespace gpscar
         }
         public void site_Load(object sender, EventArgs e)
         {
-            string s;
-            s = "0";
+            string classFilter;
             // Returns the class a21 marked ismen, or 3 when none is marked or the table is empty;
             // it is then passed to fill_site as the class filter.
-            short z = fill_site_c();
-            s = z.ToString();
+            short defaultClass = fill_site_c();
+            classFilter = defaultClass.ToString();
             // Label4 starts as "-1". Any other value is a saved combo index; setting SelectedIndex
             // raises SelectedIndexChanged, which builds the buttons, so fill_site is called
             // directly only on the "-1" path.
@@ -49,13 +48,12 @@ namespace gpscar
                 this.ComboBox2.SelectedIndex = Int16.Parse(this.Label4.Text);
             }
             else
-                fill_site(s);
+                fill_site(classFilter);
 
         }
         public short fill_site_c()
         {
-            System.Data.DataTable tb = new System.Data.DataTable();
-            tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
+            System.Data.DataTable tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
             if (tb.Rows.Count < 1)
             {
                 Module1.zmsg("无项目信息！请添加！", "", 0);
@@ -90,7 +88,7 @@ namespace gpscar
         /// </summary>
         public short fill_site(string type)
         {
-            System.Data.DataTable tb = new System.Data.DataTable();
+            System.Data.DataTable tb;
             if (type == "0")
             {
                 tb = Form2.Default.runsqltb("select sitename as 名称,a0188 as 编号,b2  from site  order by a0188");
@@ -98,7 +96,7 @@ namespace gpscar
             else if (type == "")
                 return 0;
             else
-                tb = Form2.Default.runsqltb("select sitename as 名称,a0188 as 编号,b2  from site where b1 isnull or b1='" + Convert.ToString(type).Replace("'", "''") + "' order by a0188");
+                tb = Form2.Default.runsqltb("select sitename as 名称,a0188 as 编号,b2  from site where b1 isnull or b1='" + type.Replace("'", "''") + "' order by a0188");
             // Old buttons are disposed, which also takes them off the panel, once the query has
             // run, so a class with no sites leaves none of the previous class's buttons.
             while (Panel1.Controls.Count > 0)
@@ -162,7 +160,7 @@ namespace gpscar
         public void ComboBox2_SelectedIndexChanged_1(object sender, EventArgs e)
         {
             this.Label4.Text = System.Convert.ToString(this.ComboBox2.SelectedIndex);
-            this.fill_site(Microsoft.VisualBasic.Strings.Trim(Convert.ToString(this.ComboBox2.Text.Split('|')[0])));
+            this.fill_site(Microsoft.VisualBasic.Strings.Trim(this.ComboBox2.Text.Split('|')[0]));
         }
 
         [System.Diagnostics.DebuggerNonUserCode()]

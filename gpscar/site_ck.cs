@@ -36,8 +36,7 @@ namespace gpscar
 
 		public short fill_site_c()
 		{
-			DataTable tb = new DataTable();
-			tb = Form2.Default.runsqltb("select a21,c_name,isend,ismen  from site_class order by a21");
+			DataTable tb = Form2.Default.runsqltb("select a21,c_name,isend,ismen  from site_class order by a21");
 			// Old buttons are disposed, which also takes them off the panel, before refilling, so
 			// repeated calls neither stack duplicates nor keep their handles, and a deleted last
 			// category leaves no button.
@@ -87,7 +86,7 @@ namespace gpscar
 		{
 			TextBox2.Text = ((Button)sender).Text;
 			//{类别代码 启用 默认}
-			string[] shudut = (((object)((Button)sender).Tag)).ToString().Split('|');
+			string[] shudut = ((Button)sender).Tag.ToString().Split('|');
 			TextBox1.Text = shudut[0].Trim();
 			// Only "1" shows as enabled; any other stored value, including empty, shows as
 			// disabled.
@@ -110,18 +109,18 @@ namespace gpscar
 				Module1.zmsg("项目内容不能为空！");
 				return;
 			}
-			string a = null;
+			string found;
 			// The name is checked before the code, so a duplicate name is reported even when the
 			// code is also taken.
-			a = Convert.ToString(Form2.Default.runsql2("select c_name from site_class where c_name='" + sqlstr(TextBox2.Text.Trim()) + "'"));
-			if (!string.IsNullOrEmpty(a))
+			found = Convert.ToString(Form2.Default.runsql2("select c_name from site_class where c_name='" + sqlstr(TextBox2.Text.Trim()) + "'"));
+			if (!string.IsNullOrEmpty(found))
 			{
 				Module1.zmsg("名称重复");
 			}
 			else
 			{
-				a = Convert.ToString(Form2.Default.runsql2("select a21 from site_class where a21='" + sqlstr(TextBox1.Text.Trim()) + "'"));
-				if (! string.IsNullOrEmpty(a))
+				found = Convert.ToString(Form2.Default.runsql2("select a21 from site_class where a21='" + sqlstr(TextBox1.Text.Trim()) + "'"));
+				if (! string.IsNullOrEmpty(found))
 				{
 					Module1.zmsg("编号重复！");
 					try
@@ -136,20 +135,20 @@ namespace gpscar
 				}
 				else
 				{
-					string aa = "";
+					string isend;
 					if (ComboBox1.Text == "禁用")
 					{
-						aa = Convert.ToString(0);
+						isend = "0";
 					}
 					else
 					{
-						aa = Convert.ToString(1);
+						isend = "1";
 					}
 					string sql = "insert into site_class(a21,c_name,isend,ismen)values('" + sqlstr(TextBox1.Text.Trim()) + "','" + sqlstr(TextBox2.Text.Trim()) + "',";
 					// New categories are always inserted with ismen 0, not default.
-					sql = sql + "'" + aa.Trim() + "',0)";
-					string a1 = Convert.ToString(Form2.Default.runsql(sql));
-					if (a1 == "1")
+					sql = sql + "'" + isend.Trim() + "',0)";
+					string result = Convert.ToString(Form2.Default.runsql(sql));
+					if (result == "1")
 					{
 						Module1.zmsg("成功");
 						TextBox1.Text = "";
@@ -158,7 +157,7 @@ namespace gpscar
 					}
 					else
 					{
-						Module1.zmsg(a1, "失败");
+						Module1.zmsg(result, "失败");
 					}
 				}
 			}
@@ -208,10 +207,10 @@ namespace gpscar
 				Module1.zmsg("默认不可删！");
 				return;
 			}
-			string a = null;
+			string found;
 			// A category whose code appears in site.b1 still has stops and must not be deleted.
-			a = Convert.ToString(Form2.Default.runsql2("select sitename from site where b1='" + sqlstr(TextBox1.Text.Trim()) + "'"));
-			if (!string.IsNullOrEmpty(a))
+			found = Convert.ToString(Form2.Default.runsql2("select sitename from site where b1='" + sqlstr(TextBox1.Text.Trim()) + "'"));
+			if (!string.IsNullOrEmpty(found))
 			{
 				Module1.zmsg("此类下有站点，不能删除");
 				return;
@@ -219,8 +218,8 @@ namespace gpscar
 			if (Module1.zmsg("确实要删除！" + TextBox2.Text.Trim(), "", 1) == System.Windows.Forms.DialogResult.OK)
 			{
 				string sqs = "delete from site_class where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
-				string ss = Convert.ToString(Form2.Default.runsql(sqs));
-				if (ss == "1")
+				string result = Convert.ToString(Form2.Default.runsql(sqs));
+				if (result == "1")
 				{
 					TextBox1.Text = "";
 					TextBox2.Text = "";
@@ -228,7 +227,7 @@ namespace gpscar
 				}
 				else
 				{
-					Module1.zmsg(ss);
+					Module1.zmsg(result);
 				}
 			}
 		}
@@ -243,20 +242,20 @@ namespace gpscar
 			}
 			if (Module1.zmsg("确实要修改！" + TextBox2.Text.Trim(), "", 1) == System.Windows.Forms.DialogResult.OK)
 			{
-				string ssd = "";
+				string isend;
 				if (ComboBox1.Text == "禁用")
 				{
-					ssd = Convert.ToString(0);
+					isend = "0";
 				}
 				else
 				{
-					ssd = Convert.ToString(1);
+					isend = "1";
 				}
 				// Only the name and enabled state are updated; the code in TextBox1 selects the
 				// row and is not changed.
-				string sqs = "update site_class set c_name='" + sqlstr(TextBox2.Text.Trim()) + "' ,isend='" + ssd.Trim() + "' where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
-				string ss = Convert.ToString(Form2.Default.runsql(sqs));
-				if (ss == "1")
+				string sqs = "update site_class set c_name='" + sqlstr(TextBox2.Text.Trim()) + "' ,isend='" + isend.Trim() + "' where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
+				string result = Convert.ToString(Form2.Default.runsql(sqs));
+				if (result == "1")
 				{
 					TextBox1.Text = "";
 					TextBox2.Text = "";
@@ -264,7 +263,7 @@ namespace gpscar
 				}
 				else
 				{
-					Module1.zmsg(ss);
+					Module1.zmsg(result);
 				}
 			}
 		}
@@ -283,8 +282,8 @@ namespace gpscar
 			if (Form2.Default.runsql("update site_class set ismen='0'") > 0)
 			{
 				string sss = "update site_class set ismen='1' where a21='" + sqlstr(TextBox1.Text.Trim()) + "'";
-				string ss = Convert.ToString(Form2.Default.runsql(sss));
-				if (ss == "1")
+				string result = Convert.ToString(Form2.Default.runsql(sss));
+				if (result == "1")
 				{
 					Module1.zmsg("修改成功");
 				}
@@ -302,7 +301,7 @@ namespace gpscar
 		public void Button6_Click(object sender, System.EventArgs e)
 		{
 			//英文输入键盘
-			if (InputPanel1.Enabled == true)
+			if (InputPanel1.Enabled)
 			{
 				InputPanel1.Enabled = false;
 			}
@@ -315,7 +314,7 @@ namespace gpscar
 		public void Button5_Click_1(object sender, System.EventArgs e)
 		{
 			//汉字输入键盘
-			if (InputPanel1.Enabled == true)
+			if (InputPanel1.Enabled)
 			{
 				InputPanel1.Enabled = false;
 			}

@@ -76,7 +76,7 @@ namespace gpscar
         /// <summary>
         /// Current group number as text; it starts at "0" until a group is chosen.
         /// </summary>
-        private string fz = Conversions.ToString((short)0);
+        private string fz = "0";
 
         private IContainer components = null;
 
@@ -105,12 +105,11 @@ namespace gpscar
             TextBox5.Text = Conversions.ToString(int.Parse(TextBox5.Text) + 1);
             if (ListBox1.SelectedIndex > -1)
             {
-                var c_gpssite = default(Module1.c_gpssite);
-                c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
+                var c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                 c_gpssite.mm = short.Parse(TextBox5.Text);
                 // The row is found by stop code, route code, group and position. A result of -1 is
                 // treated as failure.
-                if (Conversions.ToLong(Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'")) == -1L)
+                if (Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
                     Module1.zmsg("失败" + c_gpssite.sitename);
                 }
@@ -125,10 +124,9 @@ namespace gpscar
                 TextBox5.Text = Conversions.ToString(int.Parse(TextBox5.Text) - 1);
                 if (ListBox1.SelectedIndex > -1)
                 {
-                    var c_gpssite = default(Module1.c_gpssite);
-                    c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
+                    var c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                     c_gpssite.mm = short.Parse(TextBox5.Text);
-                    if (Conversions.ToLong(Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'")) == -1L)
+                    if (Form2.Default.runsql("update site_time set mm='" + sqltext(TextBox5.Text) + "' where a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(c_gpssite.sitebh.Trim()) + "'  and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                     {
                         Module1.zmsg("失败" + c_gpssite.sitename);
                     }
@@ -138,40 +136,38 @@ namespace gpscar
 
         public void Button8_Click_1(object sender, EventArgs e)
         {
-            short num = 0;
-            num = (short)ListBox1.SelectedIndex;
-            if (num == -1)
+            short index = (short)ListBox1.SelectedIndex;
+            if (index == -1)
             {
                 return;
             }
             // The item is swapped with the one above it in the list only; nothing is saved until
             // the order is updated.
-            if (num > 0)
+            if (index > 0)
             {
                 object selectedItem = ListBox1.SelectedItem;
-                ListBox1.Items.RemoveAt((int)num);
-                ListBox1.Items.Insert((int)num, ListBox1.Items[num - 1]);
-                ListBox1.Items.RemoveAt(num - 1);
-                ListBox1.Items.Insert(num - 1, selectedItem);
-                ListBox1.SelectedIndex = num - 1;
+                ListBox1.Items.RemoveAt(index);
+                ListBox1.Items.Insert(index, ListBox1.Items[index - 1]);
+                ListBox1.Items.RemoveAt(index - 1);
+                ListBox1.Items.Insert(index - 1, selectedItem);
+                ListBox1.SelectedIndex = index - 1;
             }
         }
 
         public void Button9_Click_1(object sender, EventArgs e)
         {
-            short num = 0;
-            num = (short)ListBox1.SelectedIndex;
-            if (num == -1)
+            short index = (short)ListBox1.SelectedIndex;
+            if (index == -1)
             {
                 return;
             }
             // The last item cannot move further down.
-            if (num < ListBox1.Items.Count - 1)
+            if (index < ListBox1.Items.Count - 1)
             {
                 object selectedItem = ListBox1.SelectedItem;
-                ListBox1.Items.RemoveAt((int)num);
-                ListBox1.Items.Insert(num + 1, selectedItem);
-                ListBox1.SelectedIndex = num + 1;
+                ListBox1.Items.RemoveAt(index);
+                ListBox1.Items.Insert(index + 1, selectedItem);
+                ListBox1.SelectedIndex = index + 1;
             }
         }
 
@@ -189,14 +185,14 @@ namespace gpscar
             // If the stop dialog's Label1 still reads "站点", no stop was chosen there.
             if (site.Label1.Text != "站点")
             {
-                string text = "";
-                string text2 = "正常";
+                string name = "";
+                string mxType = "正常";
                 try
                 {
                     // Label19 holds "name|code"; part 0 must be non-empty, and part 1 is the route
                     // code written as a0188.
-                    text = Conversions.ToString(Label19.Text.Split('|')[0]);
-                    if (string.IsNullOrEmpty(text))
+                    name = Label19.Text.Split('|')[0];
+                    if (string.IsNullOrEmpty(name))
                     {
                         Module1.zmsg("路线未选中！");
                         return;
@@ -217,14 +213,14 @@ namespace gpscar
                 }
 
                 // The group number is the listBox2 index, so "灯光组1" is stored as b1 = 0.
-                fz = ((listBox2.SelectedIndex == -1) ? Conversions.ToString((short)0) : Conversions.ToString(listBox2.SelectedIndex));
+                fz = ((listBox2.SelectedIndex == -1) ? "0" : Conversions.ToString(listBox2.SelectedIndex));
 
 
                 // A new stop is written with l_index one after the highest shown, which places it
                 // after every row already shown, even when a deleted stop left a gap. A result below
                 // 1 counts as failure, and then the list is left unchanged.
                 short sitesx = (short)ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max();
-                if (Form2.Default.runsql("insert into site_time(a02,wav,mm,mx_type,b1,l_index,a0188)values('" + sqltext(site.Label1.Text.ToString().Trim()) + "','0','" + sqltext(TextBox5.Text.Trim()) + "','" + text2 + "','" + sqltext(fz.Trim()) + "','" + Conversions.ToString(sitesx) + "','" + sqltext(Label19.Text.Split('|')[1].Trim()) + "') ") < 1)
+                if (Form2.Default.runsql("insert into site_time(a02,wav,mm,mx_type,b1,l_index,a0188)values('" + sqltext(site.Label1.Text.Trim()) + "','0','" + sqltext(TextBox5.Text.Trim()) + "','" + mxType + "','" + sqltext(fz.Trim()) + "','" + Conversions.ToString(sitesx) + "','" + sqltext(Label19.Text.Split('|')[1].Trim()) + "') ") < 1)
                 {
                     Module1.zmsg("失败" + ((Button)sender).Text);
                     return;
@@ -234,7 +230,7 @@ namespace gpscar
                 // calls match it by the same four keys.
                 var c_gpssite = new Module1.c_gpssite();
                 c_gpssite.sitebh = Label19.Text.Split('|')[1].Trim();
-                c_gpssite.sitewav = site.Label1.Text.ToString().Trim();
+                c_gpssite.sitewav = site.Label1.Text.Trim();
                 c_gpssite.sitename = site.Label2.Text;
                 c_gpssite.sitesx = sitesx;
                 c_gpssite.mm = short.Parse(TextBox5.Text.Trim());
@@ -251,18 +247,17 @@ namespace gpscar
         {
             if (ListBox1.SelectedIndex >= 0)
             {
-                string text = Conversions.ToString(Label19.Text.Split('|')[1]);
-                if (string.IsNullOrEmpty(text))
+                string code = Label19.Text.Split('|')[1];
+                if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
                     return;
                 }
 
-                var c_gpssite = default(Module1.c_gpssite);
-                c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
+                var c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                 // A row is deleted only when group, position, stop and route code all match the
                 // selected item. The list item is removed only after the delete succeeds.
-                if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "' and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "'") < 1)
+                if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(code.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "' and b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "'") < 1)
                 {
                     Module1.zmsg(c_gpssite.sitename + "失败");
                 }
@@ -283,11 +278,11 @@ namespace gpscar
             {
                 return;
             }
-            string text = "";
+            string code = "";
             try
             {
-                text = Conversions.ToString(Label19.Text.Split('|')[1]);
-                if (string.IsNullOrEmpty(text))
+                code = Label19.Text.Split('|')[1];
+                if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
                     return;
@@ -307,28 +302,27 @@ namespace gpscar
 
             // Each item's l_index is set to its current list position. Rows are matched by group,
             // stop code, route code and the item's stored sitesx, so the moves made with the up
-            // and down buttons reach the database only here. Each row is first parked at -1-num,
+            // and down buttons reach the database only here. Each row is first parked at -1-position,
             // which no row still to be matched holds, even when the same stop is listed twice.
-            short num = 0;
+            short position = 0;
             do
             {
-                var c_gpssite = new Module1.c_gpssite();
-                c_gpssite = ListBox1.Items[(int)num] as Module1.c_gpssite;
+                var c_gpssite = ListBox1.Items[position] as Module1.c_gpssite;
                 // Items with a negative sitesx are skipped.
-                if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - num) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(text.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
+                if (c_gpssite.sitesx > -1 && Form2.Default.runsql("update site_time set l_index='" + Conversions.ToString(-1 - position) + "' where b1='" + Conversions.ToString(c_gpssite.fenzu) + "' and a02='" + sqltext(c_gpssite.sitewav.Trim()) + "' and a0188='" + sqltext(code.Trim()) + "' and l_index='" + Conversions.ToString(c_gpssite.sitesx) + "'") == -1L)
                 {
                     Module1.zmsg("失败" + c_gpssite.sitename);
                 }
                 else if (c_gpssite.sitesx > -1)
                 {
-                    c_gpssite.sitesx = num;
+                    c_gpssite.sitesx = position;
                 }
 
-                num = (short)unchecked(num + 1);
+                position = (short)unchecked(position + 1);
             }
-            while (num <= ListBox1.Items.Count - 1);
+            while (position <= ListBox1.Items.Count - 1);
             // The parked rows (all negative l_index values) take their list positions.
-            Form2.Default.runsql("update site_time set l_index=-1-l_index where a0188=? and l_index<0", text.Trim());
+            Form2.Default.runsql("update site_time set l_index=-1-l_index where a0188=? and l_index<0", code.Trim());
             Module1.zmsg("完成！");
         }
 
@@ -337,7 +331,7 @@ namespace gpscar
             // When label4 is "1", group 0 is shown directly and whole-group delete is hidden.
             if (label4.Text == "1")
             {
-                show_site(Conversions.ToString(0));
+                show_site("0");
                 Button3.Visible = false;
             }
             else if (Module1.lh_pbclass == 4)
@@ -356,7 +350,7 @@ namespace gpscar
 
         public void show_site(string fengz)
         {
-            var dataTable = new DataTable();
+            DataTable dataTable;
             // Only the night light screen filters by group; other screens show every group for the
             // route, ordered by l_index.
             if (this.Text == "夜间灯光设置")
@@ -369,30 +363,30 @@ namespace gpscar
             }
 
             // An empty result leaves the list cleared.
-            if (((InternalDataCollectionBase)dataTable.Rows).Count < 1)
+            if (dataTable.Rows.Count < 1)
             {
                 ListBox1.Items.Clear();
                 return;
             }
 
             ListBox1.Items.Clear();
-            short num = 0;
+            short row = 0;
             do
             {
                 var c_gpssite = new Module1.c_gpssite();
                 // Column indexes follow the SELECT list: 7 a02, 0 a0188, 1 sitename, 6 l_index, 2
                 // mm, 4 b1.
-                c_gpssite.sitewav = Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][7]));
-                c_gpssite.sitebh = Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][0]));
-                c_gpssite.sitename = Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][1]));
+                c_gpssite.sitewav = Strings.Trim(Convert.ToString(dataTable.Rows[row][7]));
+                c_gpssite.sitebh = Strings.Trim(Convert.ToString(dataTable.Rows[row][0]));
+                c_gpssite.sitename = Strings.Trim(Convert.ToString(dataTable.Rows[row][1]));
                 // short.Parse throws if a stored value is empty or not numeric.
-                c_gpssite.sitesx = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][6])));
-                c_gpssite.mm = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][2])));
-                c_gpssite.fenzu = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[(int)num][4])));
+                c_gpssite.sitesx = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[row][6])));
+                c_gpssite.mm = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[row][2])));
+                c_gpssite.fenzu = short.Parse(Strings.Trim(Convert.ToString(dataTable.Rows[row][4])));
                 ListBox1.Items.Add(c_gpssite);
-                num = (short)unchecked(num + 1);
+                row = (short)unchecked(row + 1);
             }
-            while (num <= ((InternalDataCollectionBase)dataTable.Rows).Count - 1);
+            while (row <= dataTable.Rows.Count - 1);
         }
 
         /// <summary>
@@ -403,8 +397,7 @@ namespace gpscar
         {
             try
             {
-                var c_gpssite = new Module1.c_gpssite();
-                c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
+                var c_gpssite = ListBox1.SelectedItem as Module1.c_gpssite;
                 // Only a stop named "随机" in class 4 offers the random setup button, and for it the
                 // number box means how many stops are chosen.
                 if (c_gpssite.sitename == "随机" & Module1.lh_pbclass == 4)
@@ -434,11 +427,11 @@ namespace gpscar
 
         public void Button3_Click(object sender, EventArgs e)
         {
-            string text = "";
+            string code = "";
             try
             {
-                text = Conversions.ToString(Label19.Text.Split('|')[1]);
-                if (string.IsNullOrEmpty(text))
+                code = Label19.Text.Split('|')[1];
+                if (string.IsNullOrEmpty(code))
                 {
                     Module1.zmsg("基础站点未选中！");
                     return;
@@ -456,11 +449,11 @@ namespace gpscar
                 return;
             }
 
-            fz = ((listBox2.SelectedIndex == -1) ? Conversions.ToString((short)0) : Conversions.ToString(listBox2.SelectedIndex));
+            fz = ((listBox2.SelectedIndex == -1) ? "0" : Conversions.ToString(listBox2.SelectedIndex));
             
             // Removes every row of the selected group for this route, then reloads the group from
             // the database.
-            if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(text.Trim()) + "'  and b1='" + sqltext(fz.Trim()) + "'") < 1)
+            if (Form2.Default.runsql("delete from site_time where a0188='" + sqltext(code.Trim()) + "'  and b1='" + sqltext(fz.Trim()) + "'") < 1)
             {
                 Module1.zmsg("失败");
             }
@@ -483,7 +476,7 @@ namespace gpscar
             }
             else
             {
-                fz = ((listBox2.SelectedIndex == -1) ? Conversions.ToString((short)0) : Conversions.ToString(listBox2.SelectedIndex));
+                fz = ((listBox2.SelectedIndex == -1) ? "0" : Conversions.ToString(listBox2.SelectedIndex));
 
                 show_site(fz);
             }
