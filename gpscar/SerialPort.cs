@@ -487,7 +487,7 @@ namespace gpscar
 
 			ComMode = Mode.Overlapped;
 
-			iAttrs = System.Convert.ToInt32((ComMode == Mode.Overlapped) ? FILE_FLAG_OVERLAPPED : 0);
+			iAttrs = (ComMode == Mode.Overlapped) ? FILE_FLAG_OVERLAPPED : 0;
 
 
 			if (this.ComNime > 0)
@@ -514,7 +514,7 @@ namespace gpscar
 						COMSTAT MyCStat = new COMSTAT();
 						RetVal = ClearCommError(hCom, ref ClearErrVal, ref MyCStat);
 						//Clear the buffers
-						RetVal = PurgeComm(hCom, Convert.ToInt32(PurgeBuffers.RXClear | PurgeBuffers.TxClear));
+						RetVal = PurgeComm(hCom, (int)(PurgeBuffers.RXClear | PurgeBuffers.TxClear));
 						// The current driver state is read first so that only the fields set below
 						// change. The enum values of StopBit and Parity are written to the DCB as
 						// raw bytes, so their numbers must stay 0–2 and 0–4.
@@ -617,7 +617,7 @@ namespace gpscar
 				// once and spin. If CloseHandle fails, a Win32Exception is thrown and hCom keeps
 				// its old value.
 				this.DisableEvents();
-				RetVal = System.Convert.ToBoolean(CloseHandle(hCom));
+				RetVal = CloseHandle(hCom);
 				if (!RetVal)
 				{
 					throw new Win32Exception();
@@ -657,7 +657,7 @@ namespace gpscar
 			}
 			else
 			{
-				Buffer = Convert.ToString(this.oEnc.GetString(bytBuffer, 0, bytBuffer.Length));
+				Buffer = this.oEnc.GetString(bytBuffer, 0, bytBuffer.Length);
 			}
 
 			return Buffer.Length;
@@ -1445,7 +1445,7 @@ namespace gpscar
 			set
 			{
 				// A value of 0 is stored as 500 ms. The default is 1500.
-				this.ComTimeout = System.Convert.ToInt32(value == 0 ? 500 : value);
+				this.ComTimeout = value == 0 ? 500 : value;
 				this.pSetTimeout();
 			}
 		}
