@@ -813,7 +813,7 @@ namespace gpscar
 
 				// A fresh array of Count bytes is always handed back through the ref parameter,
 				// replacing whatever the caller passed.
-				Buffer = new byte[Count - 1 + 1];
+				Buffer = new byte[Count];
 				//Read
 				retval = ReadFile(hCom, Buffer, Count, ref nBytes, ref ComuOvlR);
 
@@ -1168,7 +1168,7 @@ namespace gpscar
 						GCHandle gchStatusEvt = GCHandle.Alloc(StatusOvl, GCHandleType.Pinned);
 
 						//setup receive buffer and fill it.
-						this.CombtRxBuf = new byte[ClearComStat.cbInQue - 1 + 1];
+						this.CombtRxBuf = new byte[ClearComStat.cbInQue];
 
 						try
 						{
@@ -1193,7 +1193,7 @@ namespace gpscar
 										// handlers run, so InputStreamByte holds the whole batch
 										// during the callback. Between callbacks it may hold only
 										// the last partial read.
-										this.CombtRxBuf = new byte[iRxCount - 1 + 1];
+										this.CombtRxBuf = new byte[iRxCount];
 										bufferList.CopyTo(this.CombtRxBuf);
 										try
 										{
