@@ -676,7 +676,6 @@ namespace gpscar
 			// A zero Count returns 0 without touching the port.
 			if (Count == 0)
 			{
-				Count = 512;
 				return 0;
 			}
 
@@ -784,7 +783,6 @@ namespace gpscar
 
 			if (Count == 0)
 			{
-				Count = 512;
 				return 0;
 			}
 
@@ -902,7 +900,6 @@ namespace gpscar
 					if (ErrorReceivedEvent != null) ErrorReceivedEvent(this, "重复创建事件错误");
 				}
 
-				BytesWritten = 0;
 				RetVal = WriteFile(hCom, Buffer, Buffer.Length, ref BytesWritten, ComuOvlW);
 
 				if (RetVal == 0)
@@ -1048,8 +1045,6 @@ namespace gpscar
 			// emitted alone.
 			for (i = 0; i <= Ascii.Length - 1; i++)
 			{
-				byte rByte = Ascii[i];
-
 				if (Ascii[i] <= 0x7F)
 				{
 					//Ascii
@@ -1324,13 +1319,11 @@ namespace gpscar
 
 				int ClearErrVal = 0;
 
-				MyCStat.cbInQue = 0;
-
 				if (hCom.ToInt32() != 0 && hCom.ToInt32() != -1)
 				{
 					// ClearCommError also resets the port's error state as a side effect of
 					// reading the queue count.
-					int RetVal = ClearCommError(hCom, ref ClearErrVal, ref MyCStat);
+					ClearCommError(hCom, ref ClearErrVal, ref MyCStat);
 					return MyCStat.cbInQue;
 				}
 				else
