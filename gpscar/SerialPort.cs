@@ -51,7 +51,7 @@ namespace gpscar
 		{
 			PULSE = 1,
 			RESET = 2,
-			SET_1 = 3
+			SET = 3
 		}
 
 		[Flags()]
@@ -1022,7 +1022,7 @@ namespace gpscar
 		#region private Methods
 		private bool SetEvent(IntPtr hEvent)
 		{
-			return EventModify(this.ComuOvlE.hEvent, (int)EventFlags.SET_1);
+			return EventModify(this.ComuOvlE.hEvent, (int)EventFlags.SET);
 		}
 
 		private bool ResetEvent(IntPtr hEvent)
