@@ -285,7 +285,7 @@ namespace gpscar
             if (!this.CheckBox1.Checked)
             {
                 TextBox textBox = this.TextBox1;
-                textBox.Text = textBox.Text + Convert.ToString(this.SerialPort1.InputStreamString);
+                textBox.Text = textBox.Text + this.SerialPort1.InputStreamString;
                 return;
             }
             if (this.SerialPort1.InputStreamByte != null)
