@@ -284,8 +284,7 @@ namespace gpscar
             // In text mode each arrival is appended to whatever the receive box already holds.
             if (!this.CheckBox1.Checked)
             {
-                TextBox textBox = this.TextBox1;
-                textBox.Text = textBox.Text + this.SerialPort1.InputStreamString;
+                this.TextBox1.Text += this.SerialPort1.InputStreamString;
                 return;
             }
             if (this.SerialPort1.InputStreamByte != null)
@@ -293,8 +292,7 @@ namespace gpscar
                 for (int i = 0; i <= this.SerialPort1.InputStreamByte.Length - 1; i++)
                 {
                     // Each byte shows as two hex digits and a space, the form that hex send reads.
-                    TextBox textBox = this.TextBox1;
-                    textBox.Text = textBox.Text + this.SerialPort1.InputStreamByte[i].ToString("X2") + " ";
+                    this.TextBox1.Text += this.SerialPort1.InputStreamByte[i].ToString("X2") + " ";
                     Application.DoEvents();
                 }
             }
