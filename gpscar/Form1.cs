@@ -326,18 +326,18 @@ namespace gpscar
             }
             // Spaces, tabs and line breaks separate the bytes; a run of them, or one at either end,
             // leaves no empty token.
-            string[] array = this.TextBox2.Text.Split(new char[] { ' ', '\t', '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries);
-            if (array != null)
+            string[] tokens = this.TextBox2.Text.Split(new char[] { ' ', '\t', '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries);
+            if (tokens != null)
             {
-                byte[] array2 = new byte[array.Length];
-                int lastIndex = array.Length - 1;
+                byte[] bytes = new byte[tokens.Length];
+                int lastIndex = tokens.Length - 1;
                 for (int i = 0; i <= lastIndex; i++)
                 {
                     // Every token must be one hex byte from 00 to FF, so "53 45" sends 0x53, 0x45.
                     // A token above FF makes byte.Parse throw.
-                    array2[i] = byte.Parse(array[i], NumberStyles.HexNumber);
+                    bytes[i] = byte.Parse(tokens[i], NumberStyles.HexNumber);
                 }
-                this.SerialPort1.WriteData(array2);
+                this.SerialPort1.WriteData(bytes);
             }
         }
 
