@@ -51,7 +51,7 @@ namespace gpscar
 		{
 			PULSE = 1,
 			RESET = 2,
-			SET_1 = 3
+			SET = 3
 		}
 
 		[Flags()]
@@ -487,7 +487,7 @@ namespace gpscar
 
 			ComMode = Mode.Overlapped;
 
-			iAttrs = System.Convert.ToInt32((ComMode == Mode.Overlapped) ? FILE_FLAG_OVERLAPPED : 0);
+			iAttrs = (ComMode == Mode.Overlapped) ? FILE_FLAG_OVERLAPPED : 0;
 
 
 			if (this.ComNime > 0)
@@ -514,7 +514,7 @@ namespace gpscar
 						COMSTAT MyCStat = new COMSTAT();
 						RetVal = ClearCommError(hCom, ref ClearErrVal, ref MyCStat);
 						//Clear the buffers
-						RetVal = PurgeComm(hCom, Convert.ToInt32(PurgeBuffers.RXClear | PurgeBuffers.TxClear));
+						RetVal = PurgeComm(hCom, (int)(PurgeBuffers.RXClear | PurgeBuffers.TxClear));
 						// The current driver state is read first so that only the fields set below
 						// change. The enum values of StopBit and Parity are written to the DCB as
 						// raw bytes, so their numbers must stay 0–2 and 0–4.
@@ -617,7 +617,7 @@ namespace gpscar
 				// once and spin. If CloseHandle fails, a Win32Exception is thrown and hCom keeps
 				// its old value.
 				this.DisableEvents();
-				RetVal = System.Convert.ToBoolean(CloseHandle(hCom));
+				RetVal = CloseHandle(hCom);
 				if (!RetVal)
 				{
 					throw new Win32Exception();
@@ -657,7 +657,7 @@ namespace gpscar
 			}
 			else
 			{
-				Buffer = Convert.ToString(this.oEnc.GetString(bytBuffer, 0, bytBuffer.Length));
+				Buffer = this.oEnc.GetString(bytBuffer, 0, bytBuffer.Length);
 			}
 
 			return Buffer.Length;
@@ -676,7 +676,6 @@ namespace gpscar
 			// A zero Count returns 0 without touching the port.
 			if (Count == 0)
 			{
-				Count = 512;
 				return 0;
 			}
 
@@ -784,7 +783,6 @@ namespace gpscar
 
 			if (Count == 0)
 			{
-				Count = 512;
 				return 0;
 			}
 
@@ -813,7 +811,7 @@ namespace gpscar
 
 				// A fresh array of Count bytes is always handed back through the ref parameter,
 				// replacing whatever the caller passed.
-				Buffer = new byte[Count - 1 + 1];
+				Buffer = new byte[Count];
 				//Read
 				retval = ReadFile(hCom, Buffer, Count, ref nBytes, ref ComuOvlR);
 
@@ -902,7 +900,6 @@ namespace gpscar
 					if (ErrorReceivedEvent != null) ErrorReceivedEvent(this, "重复创建事件错误");
 				}
 
-				BytesWritten = 0;
 				RetVal = WriteFile(hCom, Buffer, Buffer.Length, ref BytesWritten, ComuOvlW);
 
 				if (RetVal == 0)
@@ -1025,7 +1022,7 @@ namespace gpscar
 		#region private Methods
 		private bool SetEvent(IntPtr hEvent)
 		{
-			return EventModify(this.ComuOvlE.hEvent, (int)EventFlags.SET_1);
+			return EventModify(this.ComuOvlE.hEvent, (int)EventFlags.SET);
 		}
 
 		private bool ResetEvent(IntPtr hEvent)
@@ -1048,8 +1045,6 @@ namespace gpscar
 			// emitted alone.
 			for (i = 0; i <= Ascii.Length - 1; i++)
 			{
-				byte rByte = Ascii[i];
-
 				if (Ascii[i] <= 0x7F)
 				{
 					//Ascii
@@ -1168,7 +1163,7 @@ namespace gpscar
 						GCHandle gchStatusEvt = GCHandle.Alloc(StatusOvl, GCHandleType.Pinned);
 
 						//setup receive buffer and fill it.
-						this.CombtRxBuf = new byte[ClearComStat.cbInQue - 1 + 1];
+						this.CombtRxBuf = new byte[ClearComStat.cbInQue];
 
 						try
 						{
@@ -1193,7 +1188,7 @@ namespace gpscar
 										// handlers run, so InputStreamByte holds the whole batch
 										// during the callback. Between callbacks it may hold only
 										// the last partial read.
-										this.CombtRxBuf = new byte[iRxCount - 1 + 1];
+										this.CombtRxBuf = new byte[iRxCount];
 										bufferList.CopyTo(this.CombtRxBuf);
 										try
 										{
@@ -1324,13 +1319,11 @@ namespace gpscar
 
 				int ClearErrVal = 0;
 
-				MyCStat.cbInQue = 0;
-
 				if (hCom.ToInt32() != 0 && hCom.ToInt32() != -1)
 				{
 					// ClearCommError also resets the port's error state as a side effect of
 					// reading the queue count.
-					int RetVal = ClearCommError(hCom, ref ClearErrVal, ref MyCStat);
+					ClearCommError(hCom, ref ClearErrVal, ref MyCStat);
 					return MyCStat.cbInQue;
 				}
 				else
@@ -1445,7 +1438,7 @@ namespace gpscar
 			set
 			{
 				// A value of 0 is stored as 500 ms. The default is 1500.
-				this.ComTimeout = System.Convert.ToInt32(value == 0 ? 500 : value);
+				this.ComTimeout = value == 0 ? 500 : value;
 				this.pSetTimeout();
 			}
 		}
