@@ -357,9 +357,6 @@ namespace gpscar
 
 				int Bswei = 3;
 
-				Font f = new System.Drawing.Font("", 14, FontStyle.Bold);
-				List<System.Windows.Forms.Button> btl = new List<System.Windows.Forms.Button>();
-
 				for (short i = 0; i <= SQ.Rows.Count - 1; i += 1)
 				{
 

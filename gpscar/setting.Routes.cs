@@ -123,7 +123,6 @@ namespace gpscar
 
         public void chickline_click(Object sender, EventArgs e)
         {
-            string linestr = ((Button)sender).Text;
             // Label14 keeps "a01|name" for the selected route. Later handlers split it and take
             // [0] as the route key.
             Label14.Text = ((Button)sender).Tag + "|" + ((Button)sender).Text;

@@ -339,7 +339,6 @@ namespace gpscar {
             short jj = 0;
             short wi = 0;
             short cgi = 0;
-            int wik = bt_w;
             wi = (short)(panl.Width / (bt_w + (jx_w * 2)));
             for (short i = 0; (i <= (buton.Count - 1)); i++) {
                 panl.Controls.Add(buton[i]);
@@ -374,7 +373,6 @@ namespace gpscar {
             int jj = 0;
             int wi = 0;
             int cgi = 0;
-            int wik = bt_w;
             cgi = panl.Controls.Count;
             wi = (panl.Width / (bt_w + (jx_w * 2)));
             i1 = (cgi * (bt_w + jx_w));
