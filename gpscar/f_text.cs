@@ -37,7 +37,7 @@ namespace gpscar
         {
            
             carname= gpscar.My.Resources.Resources.carname; //读取程序名称
-            apppath = Convert.ToString(Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)); //程序目录
+            apppath = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location); //程序目录
             InitializeComponent();
         
         }

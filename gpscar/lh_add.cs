@@ -47,7 +47,7 @@ namespace gpscar
         public lh_add()
 		{
 			carname = My.Resources.Resources.carname;
-			apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
+			apppath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location);
 			InitializeComponent();
 		}
 
@@ -374,7 +374,7 @@ namespace gpscar
 				if (!string.IsNullOrEmpty(site_name)) {
 					// Only the text before the first '.' is kept. For example, "stop3.wav" gives
 					// "stop3" for both the name and the sound key.
-					string site = Convert.ToString(site_name.Split('.')[0]);
+					string site = site_name.Split('.')[0];
 					TextBox6.Text = site;
 					TextBox4.Text = site;
 				} else {
@@ -483,7 +483,7 @@ namespace gpscar
 
 					// Combo items have the form "a21|c_name", so the part before the first '|' is
 					// stored in b1.
-					string indexg = Strings.Trim(Convert.ToString((ComboBox3.Text.Split('|')[0])));
+					string indexg = Strings.Trim(ComboBox3.Text.Split('|')[0]);
 
 					string a10;
 					a10 = "insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + sql_text(TextBox6.Text.Trim()) + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(indexg.Trim()) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";

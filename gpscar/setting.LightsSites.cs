@@ -76,7 +76,7 @@ namespace gpscar
 				{
 					// Label15 holds "name|bh". With no '|' the index lookup throws, and the
 					// handler treats that as "no group selected".
-					lh = Convert.ToString(Label15.Text.Split('|')[1]);
+					lh = Label15.Text.Split('|')[1];
 				}
 				catch (Exception ex)
 				{
@@ -174,7 +174,7 @@ namespace gpscar
 
 			try
 			{
-				bh = Convert.ToString(Label15.Text.Split('|')[1]);
+				bh = Label15.Text.Split('|')[1];
 			}
 			catch (Exception ex)
 			{
@@ -220,7 +220,7 @@ namespace gpscar
 
 			try
 			{
-				bh = Convert.ToString(Label17.Text.Split('|')[0]);
+				bh = Label17.Text.Split('|')[0];
 
 				// The label can show "夜间灯光" as its first part, and that value counts as nothing
 				// selected.
@@ -506,21 +506,21 @@ namespace gpscar
 		{
 			Label19.Text = ((System.Windows.Forms.Button)sender).Text + "|" + ((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[1];
 
-			if (Strings.Trim(Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2])) == "1")
+			if (Strings.Trim(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2]) == "1")
 			{
 				ComboBox2.SelectedIndex = 1;
 			}
 
-			else if (Strings.Trim(Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2])) == "2")
+			else if (Strings.Trim(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2]) == "2")
 			{
 				ComboBox2.SelectedIndex = 2;
 
 			}
-			else if (Strings.Trim(Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2])) == "3")
+			else if (Strings.Trim(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2]) == "3")
 			{
 				ComboBox2.SelectedIndex = 3;
 			}
-			else if (Strings.Trim(Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2])) == "4")
+			else if (Strings.Trim(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2]) == "4")
 			{
 				ComboBox2.SelectedIndex = 4;
 			}
@@ -529,7 +529,7 @@ namespace gpscar
 				ComboBox2.SelectedIndex = 0;
 			}
 
-			string fl = Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[0]);
+			string fl = ((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[0];
 
 			if (string.IsNullOrEmpty(fl))
 			{
@@ -578,7 +578,7 @@ namespace gpscar
 
 			if (lh.DialogResult == DialogResult.OK)
 			{
-				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+				fill_addsite(ComboBox3.Text.Split('|')[0]);
 			}
 		}
 
@@ -615,7 +615,7 @@ namespace gpscar
 
 					Form2.Default.runsql("delete from site_judge where site_bh='" + Label19.Text.Split('|')[1].Trim().Replace("'", "''") + "'");
 					Form2.Default.runsql("delete from site_time where a0188='" + Label19.Text.Split('|')[1].Trim().Replace("'", "''") + "'");
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 				else
 				{
@@ -658,7 +658,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 
 
@@ -684,7 +684,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 			}
 
@@ -699,7 +699,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 
 
@@ -714,7 +714,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 
 			}
@@ -729,7 +729,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 
 
@@ -776,7 +776,7 @@ namespace gpscar
 				using site_zdwc zdw = new site_zdwc();
 				zdw.label4.Text = Label19.Text;
 				zdw.ShowDialog();
-				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+				fill_addsite(ComboBox3.Text.Split('|')[0]);
 
 
 			}
@@ -805,7 +805,7 @@ namespace gpscar
 				}
 
 				st.ShowDialog();
-				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+				fill_addsite(ComboBox3.Text.Split('|')[0]);
 
 			}
 		}
@@ -839,9 +839,9 @@ namespace gpscar
 			// then not refreshed.
 			try
 			{
-				sc.Label3.Text = Convert.ToString(Label19.Text.Split('|')[1]);
+				sc.Label3.Text = Label19.Text.Split('|')[1];
 				sc.ShowDialog();
-				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+				fill_addsite(ComboBox3.Text.Split('|')[0]);
 			}
 			catch (Exception)
 			{

@@ -30,7 +30,7 @@ namespace gpscar
             {
                 // Label15 holds "text|bh". With no '|' the [1] index throws, which is caught below
                 // and treated as no group selected.
-                lhbh = Convert.ToString(Label15.Text.Split(new[] { '|' })[1]);
+                lhbh = Label15.Text.Split(new[] { '|' })[1];
             }
             catch (Exception e)
             {
@@ -276,7 +276,7 @@ namespace gpscar
         {
             string linestr = this.Label11.Text;
             string linestr2 = "";
-            linestr2 = Convert.ToString(linestr.Split(new[] { '|' })[0]);
+            linestr2 = linestr.Split(new[] { '|' })[0];
             if ((string.IsNullOrEmpty(linestr2)==true)) { Module1.zmsg("路线未选中！"); return; }
             // Only a fix flagged "A" with a nonzero g3 is written. Otherwise the stored
             // coordinates stay unchanged.
@@ -355,7 +355,7 @@ namespace gpscar
         {
             //线路项目删除
             if ((this.ListBox1.SelectedIndex >= 0) == false) { Module1.zmsg("未选中！"); return; }
-            string linestr2 = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
+            string linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
             if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
             Module1.c_gpssite gpsite = new Module1.c_gpssite();
             gpsite =this.ListBox1.SelectedItem as Module1.c_gpssite;
@@ -368,7 +368,7 @@ namespace gpscar
                 return;
             }
             this.ListBox1.Items.RemoveAt(this.ListBox1.SelectedIndex);
-            this.changlindeshow(Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]));
+            this.changlindeshow(this.Label14.Text.Split(new[] { '|' })[0]);
         }
 
         public void Button11_Click(Object sender, EventArgs e)
@@ -429,7 +429,7 @@ namespace gpscar
                 string linestr2 = "";
                 try
                 {
-                    linestr2 = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
+                    linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
                     if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
                 }
                 catch (Exception )
@@ -465,7 +465,7 @@ namespace gpscar
                 // The parked rows (all negative l_index values) take their list positions.
                 Form2.Default.runsql("update line_mx set l_index=-1-l_index where a01=? and l_index<0", linestr2.Trim());
                 // The list is reloaded so each item shows the order the database now holds.
-                this.changlindeshow( Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]));
+                this.changlindeshow( this.Label14.Text.Split(new[] { '|' })[0]);
                 Module1.zmsg("完成！");
 
             }
@@ -485,7 +485,7 @@ namespace gpscar
             {
                 string  linestr2 = "";
                 try { 
-                linestr2 = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
+                linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
                 if ((string.IsNullOrEmpty (linestr2)==true)) {Module1.zmsg("路线未选中！");return; }
                 }
 
@@ -519,7 +519,7 @@ namespace gpscar
                 this.ListBox1.Items.Add(site);
                 // The list is reloaded so the new item gets its real a0188 instead of the empty
                 // sitebh set above.
-                this.changlindeshow( Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]));
+                this.changlindeshow( this.Label14.Text.Split(new[] { '|' })[0]);
             }
             else
             {
@@ -531,7 +531,7 @@ namespace gpscar
         {
             //线路项目修改
             if ((this.ListBox1.SelectedIndex >= 0) == false) { Module1.zmsg("未选中！"); return; }
-            string linestr2 = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
+            string linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
             if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
             // All three values are parsed before anything is written, so bad input leaves both the
             // row and the list item unchanged.
@@ -580,8 +580,8 @@ namespace gpscar
             if ((this.Label14.Text == "路线") == true){ Module1.zmsg("未选中");return;}
             f_text fft = new f_text();
             fft.Text = "请输入新的路线名称";
-            string linestr = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
-            fft.TextBox1.Text = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[1]);
+            string linestr = this.Label14.Text.Split(new[] { '|' })[0];
+            fft.TextBox1.Text = this.Label14.Text.Split(new[] { '|' })[1];
             fft.ShowDialog();
 
             // An empty name or a cancelled dialog leaves the route unchanged.
@@ -636,7 +636,7 @@ namespace gpscar
             string lhbh = "";
             try
             {
-                lhbh = Convert.ToString(Label15.Text.Split(new[] { '|' })[1]);
+                lhbh = Label15.Text.Split(new[] { '|' })[1];
             }
             catch (Exception e1)
             {

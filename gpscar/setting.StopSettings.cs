@@ -26,7 +26,7 @@ namespace gpscar
 			string linename = "";
 			try
 			{
-				linename = Convert.ToString(this.Label17.Text.Split('|')[0]);
+				linename = this.Label17.Text.Split('|')[0];
 				// The "夜间灯光" entry counts as no light selected, the same as a failed split below.
 				if (linename==(string)"夜间灯光")
 				{
@@ -53,7 +53,7 @@ namespace gpscar
 			this.TextBox1.Enabled = true;
 			try
 			{
-				site_c.Label3.Text = Convert.ToString(this.Label17.Text.Split('|')[0]);
+				site_c.Label3.Text = this.Label17.Text.Split('|')[0];
 				site_c.ShowDialog();
 
 			}
@@ -157,11 +157,11 @@ namespace gpscar
 		/// </summary>
 		public void ComboBox3_SelectedIndexChanged(object sender, EventArgs e)
 		{
-			this.fill_addsite(Strings.Trim(Convert.ToString(this.ComboBox3.Text.Split('|')[0])));
+			this.fill_addsite(Strings.Trim(this.ComboBox3.Text.Split('|')[0]));
 			if (Form2.Default.runsql("update site_class set ismen='0'") > 1)
 			{
 			}
-			string edit = "update site_class set ismen='1' where a21='" + SqlText(Strings.Trim(Convert.ToString(this.ComboBox3.Text.Split('|')[0]))) + "'";
+			string edit = "update site_class set ismen='1' where a21='" + SqlText(Strings.Trim(this.ComboBox3.Text.Split('|')[0])) + "'";
 			string okstr = Convert.ToString(Form2.Default.runsql(edit));
 			// Success means exactly one row changed. Zero, or several rows with the same a21, both
 			// show the failure message.
@@ -176,11 +176,11 @@ namespace gpscar
 
 		public void ComboBox4_SelectedIndexChanged(object sender, EventArgs e)
 		{
-			this.fill_site(Strings.Trim(Convert.ToString(this.ComboBox4.Text.Split('|')[0])), false);
+			this.fill_site(Strings.Trim(this.ComboBox4.Text.Split('|')[0]), false);
 			if (Form2.Default.runsql("update site_class set ismen='0'") > 1)
 			{
 			}
-			string edit = "update site_class set ismen='1' where a21='" + SqlText(Strings.Trim(Convert.ToString(this.ComboBox4.Text.Split('|')[0]))) + "'";
+			string edit = "update site_class set ismen='1' where a21='" + SqlText(Strings.Trim(this.ComboBox4.Text.Split('|')[0])) + "'";
 
 			string okstr = Convert.ToString(Form2.Default.runsql(edit));
 			if (okstr == "1")
@@ -211,7 +211,7 @@ namespace gpscar
 				}
 				else
 				{
-					SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
+					SiteCode = this.Label14.Text.Split('|')[0];
 					if (string.IsNullOrEmpty(SiteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
@@ -251,7 +251,7 @@ namespace gpscar
 				}
 				else
 				{
-					SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
+					SiteCode = this.Label14.Text.Split('|')[0];
 					if (string.IsNullOrEmpty(SiteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
@@ -287,7 +287,7 @@ namespace gpscar
 			}
 			else
 			{
-				string SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
+				string SiteCode = this.Label14.Text.Split('|')[0];
 				if (string.IsNullOrEmpty(SiteCode))
 				{
 					Module1.zmsg("路线未选中！", "", 0);
@@ -333,7 +333,7 @@ namespace gpscar
 			{
 				return;
 			}
-			string mx = Convert.ToString(this.Label14.Text.Split('|')[0]);
+			string mx = this.Label14.Text.Split('|')[0];
 			if (string.IsNullOrEmpty(mx))
 			{
 				Module1.zmsg("路线未选中！", "", 0);
@@ -390,7 +390,7 @@ namespace gpscar
 			{
 				return;
 			}
-			string mx = Convert.ToString(this.Label14.Text.Split('|')[0]);
+			string mx = this.Label14.Text.Split('|')[0];
 			if (string.IsNullOrEmpty(mx))
 			{
 				Module1.zmsg("路线未选中！", "", 0);
@@ -417,7 +417,7 @@ namespace gpscar
 			}
 			else
 			{
-				string SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
+				string SiteCode = this.Label14.Text.Split('|')[0];
 				if (string.IsNullOrEmpty(SiteCode))
 				{
 					Module1.zmsg("路线未选中！", "", 0);
@@ -501,7 +501,7 @@ namespace gpscar
 				}
 				else
 				{
-					SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
+					SiteCode = this.Label14.Text.Split('|')[0];
 					if (string.IsNullOrEmpty(SiteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
@@ -554,7 +554,7 @@ namespace gpscar
 					string SiteCode = "";
 					try
 					{
-						SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
+						SiteCode = this.Label14.Text.Split('|')[0];
 						if (string.IsNullOrEmpty(SiteCode))
 						{
 							Module1.zmsg("路线未选中！", "", 0);
@@ -574,7 +574,7 @@ namespace gpscar
 					}
 					else
 					{
-						this.changlindeshow(Convert.ToString(this.Label14.Text.Split('|')[0]));
+						this.changlindeshow(this.Label14.Text.Split('|')[0]);
 					}
 				}
 				else

@@ -128,7 +128,7 @@ namespace gpscar {
         private decimal yxkm = new decimal(0);
 
         public setting() {
-            this.apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
+            this.apppath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location);
             
             //This call is required by the Windows Form Designer.
             this.InitializeComponent();
@@ -292,7 +292,7 @@ namespace gpscar {
                                             + (Microsoft.VisualBasic.Strings.Trim(System.Convert.ToString(this.Panel2.Controls.Count)) + ("','" 
                                                 + (Module1.newgps.g3.ToString() + ("','" 
                                                     + (sqlstr(this.Label28.Text.Trim()) + "',0,0,1) "))))))))))))));
-                if ((System.Convert.ToString(((System.Windows.Forms.Button)(sender)).Text) == "夜间行驶")) {
+                if ((((System.Windows.Forms.Button)(sender)).Text == "夜间行驶")) {
                     sqlr = ("insert into line_mx(a01,a0188,gps1,gps2,mood,type,l_index,gps3,bz1,bz2,bz5,bz4)values('" 
                                 + (sqlstr(linec.Trim()) + ("','" 
                                     + (sqlstr(Microsoft.VisualBasic.Strings.Trim(System.Convert.ToString(((System.Windows.Forms.Button)(sender)).Tag))) + ("',0,0,1,'正常','" 
@@ -527,7 +527,7 @@ namespace gpscar {
         
         public void lh_z_click(object sender, System.EventArgs e) {
             string bh = System.Convert.ToString(((System.Windows.Forms.Button)(sender)).Tag);
-            Label15.Text = (System.Convert.ToString((((System.Windows.Forms.Button)(sender)).Text) + ("|" + bh)));
+            Label15.Text = (((System.Windows.Forms.Button)(sender)).Text + ("|" + bh));
             this.filldata_lh(bh);
         }
         
@@ -588,7 +588,7 @@ namespace gpscar {
             }
             else {
                 
-                this.add_lhz(System.Convert.ToString(((System.Windows.Forms.Button)(sender)).Text), a02);
+                this.add_lhz(((System.Windows.Forms.Button)(sender)).Text, a02);
             }
             
         }
