@@ -21,22 +21,22 @@ namespace gpscar
 		/// </summary>
 		public void Button22_Click(System.Object sender, System.EventArgs e)
 		{
-			short D = 0;
-			D = (short)ListBox2.SelectedIndex;
+			short index = 0;
+			index = (short)ListBox2.SelectedIndex;
 
-			if (D > 0)
+			if (index > 0)
 			{
-				object LS16 = null;
-				LS16 = ListBox2.SelectedItem;
-				// The selected item is removed first, so the item above still sits at D-1.
-				// Re-inserting it at D and then removing index D-1 leaves the selected item's old
-				// slot filled and index D-1 free for it.
-				ListBox2.Items.RemoveAt(D);
-				ListBox2.Items.Insert(D, ListBox2.Items[D - 1]);
-				ListBox2.Items.RemoveAt(D - 1);
-				ListBox2.Items.Insert(D - 1, LS16);
+				object item = null;
+				item = ListBox2.SelectedItem;
+				// The selected item is removed first, so the item above still sits at index-1.
+				// Re-inserting it at index and then removing position index-1 leaves the selected
+				// item's old slot filled and position index-1 free for it.
+				ListBox2.Items.RemoveAt(index);
+				ListBox2.Items.Insert(index, ListBox2.Items[index - 1]);
+				ListBox2.Items.RemoveAt(index - 1);
+				ListBox2.Items.Insert(index - 1, item);
 				// Selection follows the moved item, so repeated clicks keep moving the same light.
-				ListBox2.SelectedIndex = D - 1;
+				ListBox2.SelectedIndex = index - 1;
 			}
 		}
 
@@ -46,19 +46,19 @@ namespace gpscar
 		/// </summary>
 		public void Button21_Click(System.Object sender, System.EventArgs e)
 		{
-			short D = 0;
+			short index = 0;
 
-			D = (short)ListBox2.SelectedIndex;
+			index = (short)ListBox2.SelectedIndex;
 
-			if (D > -1 && D < ListBox2.Items.Count - 1)
+			if (index > -1 && index < ListBox2.Items.Count - 1)
 			{
-				object LS16 = null;
-				LS16 = ListBox2.SelectedItem;
-				ListBox2.Items.RemoveAt(D);
-				// After the removal the list is one shorter, so inserting at D+1 lands the item
+				object item = null;
+				item = ListBox2.SelectedItem;
+				ListBox2.Items.RemoveAt(index);
+				// After the removal the list is one shorter, so inserting at index+1 lands the item
 				// just after its former neighbour.
-				ListBox2.Items.Insert(D + 1, LS16);
-				ListBox2.SelectedIndex = D + 1;
+				ListBox2.Items.Insert(index + 1, item);
+				ListBox2.SelectedIndex = index + 1;
 			}
 		}
 
@@ -130,23 +130,23 @@ namespace gpscar
 			using f_text F5 = new f_text();
 			F5.Text = "请输入灯光组名称";
 
-			string T = "";
+			string name = "";
 
 			try
 			{
 				// Suggests the next default name from max(bh)+1. With max(bh)=4 it proposes
 				// "灯光组5". An empty table or a non-numeric result throws, and the name falls back
 				// to "灯光组1".
-				T = "灯光组" + (Convert.ToInt32(Form2.Default.runsql2("select max(bh) from n_light")) + 1).ToString();
+				name = "灯光组" + (Convert.ToInt32(Form2.Default.runsql2("select max(bh) from n_light")) + 1).ToString();
 			}
 			catch (Exception)
 			{
 
-				T = "灯光组1";
+				name = "灯光组1";
 
 			}
 
-			F5.TextBox1.Text = T;
+			F5.TextBox1.Text = name;
 			F5.ShowDialog();
 
 
