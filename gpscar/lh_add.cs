@@ -440,11 +440,11 @@ namespace gpscar
 							int_a02 = int_a02 + 1;
 						}
 
-						string runsql2 = "1";
+						string bh = "1";
 						string a10;
 						// The same number goes into both a02 and l_index. A numeric value is
 						// placed unquoted only for is_txt.
-						a10 = "insert into n_light_mx(a02,bh,wav,mm,mx_type,l_name,l_index,lhtype,lhbz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + runsql2.Trim() + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(TextBox5.Text.Trim()) + "','正常','" + sql_text(TextBox6.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(int_a02)) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
+						a10 = "insert into n_light_mx(a02,bh,wav,mm,mx_type,l_name,l_index,lhtype,lhbz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + bh.Trim() + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(TextBox5.Text.Trim()) + "','正常','" + sql_text(TextBox6.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(int_a02)) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
 						string exc_result = Convert.ToString(Form2.Default.runsql(a10));
 						// runsql returns "1" on success. Any other value is shown to the user as
 						// the failure text.
@@ -462,14 +462,14 @@ namespace gpscar
 					Module1.zmsg("项目内容不能为空！", "", 0);
 				} else {
 
-					int int_a02 = 0;
+					int int_a0188 = 0;
 					// The next a0188 is derived the same way as a02 above: it is 1 on an empty
 					// table, otherwise max + 1.
 					if (Information.IsDBNull(Form2.Default.runsql2("select max(a0188) from site"))) {
-						int_a02 = 1;
+						int_a0188 = 1;
 					} else {
-						int_a02 = Convert.ToInt32((Form2.Default.runsql2("select max(a0188) from site")));
-						int_a02 = int_a02 + 1;
+						int_a0188 = Convert.ToInt32((Form2.Default.runsql2("select max(a0188) from site")));
+						int_a0188 = int_a0188 + 1;
 					}
 
 
@@ -486,7 +486,7 @@ namespace gpscar
 					string indexg = Strings.Trim(ComboBox3.Text.Split('|')[0]);
 
 					string a10;
-					a10 = "insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + sql_text(TextBox6.Text.Trim()) + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(indexg.Trim()) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
+					a10 = "insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz)values('" + Strings.Trim(Convert.ToString(int_a0188)) + "','" + sql_text(TextBox6.Text.Trim()) + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(indexg.Trim()) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
 					string exc_result = Convert.ToString(Form2.Default.runsql(a10));
 					if (exc_result == "1") {
 						Module1.zmsg("成功", "", 0);
