@@ -80,24 +80,24 @@ namespace gpscar
                           Module1.zmsg("名称不能为空！","",0);
                       }  else if(this.TextBox1.Text !="")
                        {
-                           int num;
-                           num = 0;
+                           int bh;
+                           bh = 0;
                            // max(bh) is DBNull when n_light has no rows, so numbering starts at 1;
                            // otherwise it continues from the highest, e.g. 4 gives 5.
                            if(  (Microsoft.VisualBasic.Information.IsDBNull( Form2.Default.runsql2("select max(bh) from n_light")) == true))
                            {
                             
-                               num = 1;
+                               bh = 1;
                             
                            }else
                            {
-                               num =System.Convert.ToInt32(Form2.Default.runsql2("select max(bh) from n_light"));
-                               num= num +1 ;
+                               bh =System.Convert.ToInt32(Form2.Default.runsql2("select max(bh) from n_light"));
+                               bh= bh +1 ;
                                
                            }
                            string numgt;
                            string  str;
-                           str ="insert into n_light(bh,lh_name,lh_mood,lh_type)values('" + Microsoft.VisualBasic.Strings.Trim(System.Convert.ToString(num)) + "','" + this.TextBox1.Text.Trim().Replace("'", "''") + "',";
+                           str ="insert into n_light(bh,lh_name,lh_mood,lh_type)values('" + Microsoft.VisualBasic.Strings.Trim(System.Convert.ToString(bh)) + "','" + this.TextBox1.Text.Trim().Replace("'", "''") + "',";
                            str = str +"'正常',1)";
                            numgt = System.Convert.ToString(Form2.Default.runsql(str));
                            // Only the result "1" counts as success; any other text is shown to the
@@ -108,7 +108,7 @@ namespace gpscar
                            Module1.zmsg("成功！","",0);
                            // The hidden label carries "name|number", e.g. "组A|5", so the new
                            // group's bh can be read after the dialog returns.
-                           this.Label1.Text = this.TextBox1.Text + "|" + num.ToString();
+                           this.Label1.Text = this.TextBox1.Text + "|" + bh.ToString();
                            this.DialogResult = System.Windows.Forms.DialogResult.OK; 
                            }else
                            {
