@@ -23,12 +23,12 @@ namespace gpscar
 		/// </summary>
 		public void Button37_Click(object sender, EventArgs e)
 		{
-			string linename = "";
+			string a02 = "";
 			try
 			{
-				linename = this.Label17.Text.Split('|')[0];
+				a02 = this.Label17.Text.Split('|')[0];
 				// The "夜间灯光" entry counts as no light selected, the same as a failed split below.
-				if (linename==(string)"夜间灯光")
+				if (a02==(string)"夜间灯光")
 				{
 					Module1.zmsg("灯光未选中！", "", 0);
 					return;
