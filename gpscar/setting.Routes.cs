@@ -298,7 +298,7 @@ namespace gpscar
             this.Label13.Text = ((Button)sender).Text + "更新成功！" ;
         }
 
-        public DataTable fill_site_mx(string a01)
+        public DataTable fill_site_mx(string condition)
         {
             string strsql = "SELECT   line.a01, line.linename, line.mood, site.sitename, site.sitewav, line_mx.gps1, line_mx.gps2, ";
             strsql = strsql + "  line_mx.mood AS mx_mood, line_mx.type,line_mx.l_index,site.a0188,line_mx.gps3 ";
@@ -307,12 +307,12 @@ namespace gpscar
             strsql = strsql + "    site ON line_mx.a0188 = site.a0188 ";
 
             DataTable mdt;
-            if ((a01 != "")==true)
+            if ((condition != "")==true)
             {
                 // The argument is a raw SQL condition appended after "where", and callers must
                 // escape any values in it. An empty argument returns every joined row with no
                 // ORDER BY.
-                strsql = strsql + "where " + a01 + " order by line_mx.l_index";
+                strsql = strsql + "where " + condition + " order by line_mx.l_index";
             }
             mdt = Form2. Default.runsqltb(strsql);
 
