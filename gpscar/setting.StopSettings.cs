@@ -85,8 +85,8 @@ namespace gpscar
 				Module1.zmsg("未选中！", "", 0);
 				return;
 			}
-			string SiteCode = this.Label14.Text.Split('|')[0];
-			if (string.IsNullOrEmpty(SiteCode))
+			string RouteCode = this.Label14.Text.Split('|')[0];
+			if (string.IsNullOrEmpty(RouteCode))
 			{
 				Module1.zmsg("路线未选中！", "", 0);
 				return;
@@ -101,7 +101,7 @@ namespace gpscar
 			C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 			// A stop row is keyed by route code (a01), l_index and a0188. A result below 1 means
 			// no row matched, and the text box keeps its old value.
-			if (Form2.Default.runsql("update  line_mx set stgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+			if (Form2.Default.runsql("update  line_mx set stgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 			{
 				Module1.zmsg(C.sitename + "失败", "", 0);
 				return;
@@ -119,8 +119,8 @@ namespace gpscar
 				Module1.zmsg("未选中！", "", 0);
 				return;
 			}
-			string SiteCode = this.Label14.Text.Split('|')[0];
-			if (string.IsNullOrEmpty(SiteCode))
+			string RouteCode = this.Label14.Text.Split('|')[0];
+			if (string.IsNullOrEmpty(RouteCode))
 			{
 				Module1.zmsg("路线未选中！", "", 0);
 				return;
@@ -132,7 +132,7 @@ namespace gpscar
 			}
 			Module1.c_gpssite C = new Module1.c_gpssite();
 			C = this.ListBox1.SelectedItem as Module1.c_gpssite;
-			if (Form2.Default.runsql("update  line_mx set endgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+			if (Form2.Default.runsql("update  line_mx set endgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 			{
 				Module1.zmsg(C.sitename + "失败", "", 0);
 				return;
@@ -204,15 +204,15 @@ namespace gpscar
 
 				TextBox7.Text = Convert.ToString(double.Parse(TextBox7.Text) + 0.005);
 
-				string SiteCode = "";
+				string RouteCode = "";
 				if (this.ListBox1.SelectedIndex < 0)
 				{
 					Module1.zmsg("未选中！", "", 0);
 				}
 				else
 				{
-					SiteCode = this.Label14.Text.Split('|')[0];
-					if (string.IsNullOrEmpty(SiteCode))
+					RouteCode = this.Label14.Text.Split('|')[0];
+					if (string.IsNullOrEmpty(RouteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
@@ -220,7 +220,7 @@ namespace gpscar
 					Module1.c_gpssite C = new Module1.c_gpssite();
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
-					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg(C.sitename + "更新失败", "", 0);
 					}
@@ -244,15 +244,15 @@ namespace gpscar
 
 				TextBox7.Text = Convert.ToString(double.Parse(TextBox7.Text) - 0.005);
 
-				string SiteCode = "";
+				string RouteCode = "";
 				if (this.ListBox1.SelectedIndex < 0)
 				{
 					Module1.zmsg("未选中！", "", 0);
 				}
 				else
 				{
-					SiteCode = this.Label14.Text.Split('|')[0];
-					if (string.IsNullOrEmpty(SiteCode))
+					RouteCode = this.Label14.Text.Split('|')[0];
+					if (string.IsNullOrEmpty(RouteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
@@ -260,7 +260,7 @@ namespace gpscar
 					Module1.c_gpssite C = new Module1.c_gpssite();
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
-					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg(C.sitename + "更新失败", "", 0);
 					}
@@ -287,8 +287,8 @@ namespace gpscar
 			}
 			else
 			{
-				string SiteCode = this.Label14.Text.Split('|')[0];
-				if (string.IsNullOrEmpty(SiteCode))
+				string RouteCode = this.Label14.Text.Split('|')[0];
+				if (string.IsNullOrEmpty(RouteCode))
 				{
 					Module1.zmsg("路线未选中！", "", 0);
 					return;
@@ -313,7 +313,7 @@ namespace gpscar
 				Module1.c_gpssite C = new Module1.c_gpssite();
 				C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
-				if (Form2.Default.runsql("update line_mx set bz5='" + yz_smood + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+				if (Form2.Default.runsql("update line_mx set bz5='" + yz_smood + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 				{
 					Module1.zmsg(C.sitename + "更新失败", "", 0);
 				}
@@ -417,8 +417,8 @@ namespace gpscar
 			}
 			else
 			{
-				string SiteCode = this.Label14.Text.Split('|')[0];
-				if (string.IsNullOrEmpty(SiteCode))
+				string RouteCode = this.Label14.Text.Split('|')[0];
+				if (string.IsNullOrEmpty(RouteCode))
 				{
 					Module1.zmsg("路线未选中！", "", 0);
 					return;
@@ -437,7 +437,7 @@ namespace gpscar
 
 				Module1.c_gpssite C = new Module1.c_gpssite();
 				C = this.ListBox1.SelectedItem as Module1.c_gpssite;
-				if (Form2.Default.runsql("update line_mx set bz4='" + yz_fx + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+				if (Form2.Default.runsql("update line_mx set bz4='" + yz_fx + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 				{
 					Module1.zmsg(C.sitename + "更新失败", "", 0);
 				}
@@ -494,15 +494,15 @@ namespace gpscar
 		{
 			try
 			{
-				string SiteCode = "";
+				string RouteCode = "";
 				if (this.ListBox1.SelectedIndex < 0)
 				{
 					Module1.zmsg("未选中！", "", 0);
 				}
 				else
 				{
-					SiteCode = this.Label14.Text.Split('|')[0];
-					if (string.IsNullOrEmpty(SiteCode))
+					RouteCode = this.Label14.Text.Split('|')[0];
+					if (string.IsNullOrEmpty(RouteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
@@ -511,7 +511,7 @@ namespace gpscar
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 					// bz1 is saved as the text box holds it. Parsing into s1 happens only after a
 					// successful update; if it throws, the catch leaves s1 unchanged.
-					if (Form2.Default.runsql("update line_mx set bz1='" + SqlText(TextBox6.Text.Trim()) + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set bz1='" + SqlText(TextBox6.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg(C.sitename + "更新失败", "", 0);
 					}
@@ -551,11 +551,11 @@ namespace gpscar
 				// If Label1 still reads "站点", no stop was picked in the dialog.
 				if (site.Label1.Text != (string)"站点")
 				{
-					string SiteCode = "";
+					string RouteCode = "";
 					try
 					{
-						SiteCode = this.Label14.Text.Split('|')[0];
-						if (string.IsNullOrEmpty(SiteCode))
+						RouteCode = this.Label14.Text.Split('|')[0];
+						if (string.IsNullOrEmpty(RouteCode))
 						{
 							Module1.zmsg("路线未选中！", "", 0);
 							return;
@@ -568,7 +568,7 @@ namespace gpscar
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 					// a0188 is part of the row key and is changed here, so the list is rebuilt
 					// from the route to pick up the new value.
-					if (Form2.Default.runsql("update line_mx set a0188='" + SqlText(site.Label1.Text.ToString().Trim()) + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set a0188='" + SqlText(site.Label1.Text.ToString().Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg("失败" + ((Button)sender).Text + "", "", 0);
 					}
