@@ -408,7 +408,7 @@ namespace gpscar
 			}
 			else
 			{
-				SQ = Form2.Default.runsqltb("select sitename as 名称,sitegps as 经度,sitegps2 as 纬度,sitewav as 声音,a0188,b2,sitewavtype from site where b1 isnull or b1='" + type.ToString().Replace("'", "''") + "' order by a0188");
+				SQ = Form2.Default.runsqltb("select sitename as 名称,sitegps as 经度,sitegps2 as 纬度,sitewav as 声音,a0188,b2,sitewavtype from site where b1 isnull or b1='" + type.Replace("'", "''") + "' order by a0188");
 
 			}
 

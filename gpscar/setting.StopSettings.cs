@@ -28,7 +28,7 @@ namespace gpscar
 			{
 				a02 = this.Label17.Text.Split('|')[0];
 				// The "夜间灯光" entry counts as no light selected, the same as a failed split below.
-				if (a02==(string)"夜间灯光")
+				if (a02=="夜间灯光")
 				{
 					Module1.zmsg("灯光未选中！", "", 0);
 					return;
@@ -294,17 +294,17 @@ namespace gpscar
 					return;
 				}
 				short yz_smood = 0;
-				if (this.Button42.Text == (string)"按点")
+				if (this.Button42.Text == "按点")
 				{
 					yz_smood = 1;
 					this.Button42.Text = "点加距";
 				}
-				else if (this.Button42.Text == (string)"点加距")
+				else if (this.Button42.Text == "点加距")
 				{
 					yz_smood = 2;
 					this.Button42.Text = "按距";
 				}
-				else if (this.Button42.Text == (string)"按距")
+				else if (this.Button42.Text == "按距")
 				{
 					yz_smood = 0;
 					this.Button42.Text = "按点";
@@ -424,12 +424,12 @@ namespace gpscar
 					return;
 				}
 				short yz_fx = 1;
-				if (this.Button46.Text == (string)"有方向")
+				if (this.Button46.Text == "有方向")
 				{
 					yz_fx = 0;
 					this.Button46.Text = "无方向";
 				}
-				else if (this.Button46.Text == (string)"无方向")
+				else if (this.Button46.Text == "无方向")
 				{
 					yz_fx = 1;
 					this.Button46.Text = "有方向";
@@ -531,7 +531,7 @@ namespace gpscar
 		/// </summary>
 		private void TextBox3_TextChanged(object sender, EventArgs e)
 		{
-			if (this.TextBox3.Text == (string)"china")
+			if (this.TextBox3.Text == "china")
 			{
 				this.TextBox1.Visible = true;
 				this.TextBox2.Visible = true;
@@ -549,7 +549,7 @@ namespace gpscar
 				site site = new site();
 				site.ShowDialog();
 				// If Label1 still reads "站点", no stop was picked in the dialog.
-				if (site.Label1.Text != (string)"站点")
+				if (site.Label1.Text != "站点")
 				{
 					string RouteCode = "";
 					try
@@ -568,7 +568,7 @@ namespace gpscar
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 					// a0188 is part of the row key and is changed here, so the list is rebuilt
 					// from the route to pick up the new value.
-					if (Form2.Default.runsql("update line_mx set a0188='" + SqlText(site.Label1.Text.ToString().Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set a0188='" + SqlText(site.Label1.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg("失败" + ((Button)sender).Text + "", "", 0);
 					}
