@@ -571,8 +571,7 @@ namespace gpscar
 
 			short fill_site_break = 0;
 
-			DataTable tb = new DataTable();
-			tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
+			DataTable tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
 
 			if (tb.Rows.Count < 1) {
 				Module1.zmsg("无项目信息！请添加！", "", 0);

@@ -348,8 +348,7 @@ namespace gpscar
 		public static short fill_site_c(ComboBox ac)
 		{
 
-			DataTable SQ = new DataTable();
-			SQ = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
+			DataTable SQ = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
 
 			if (SQ.Rows.Count >= 1)
 			{

@@ -140,10 +140,9 @@ namespace gpscar
             if ((linestr!="")==true)
             {
 
-                DataTable mdt = new DataTable();
                 // The filter is spliced into a WHERE clause as raw SQL, so the key must be escaped
                 // here.
-                mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) +"' ");
+                DataTable mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) +"' ");
                 if ((mdt.Rows.Count < 1) == true)
                 {
                     Module1.zmsg("此路线无项目信息！请添加！");
@@ -238,8 +237,7 @@ namespace gpscar
             if ((string.IsNullOrEmpty(linestr) == false))
             {
 
-                DataTable mdt = new DataTable();
-                mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) + "' ");
+                DataTable mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) + "' ");
                 if ((mdt.Rows.Count < 1) == true)
                 {
                     Module1.zmsg("此路线无项目信息！请添加！");

@@ -422,8 +422,7 @@ namespace gpscar {
         }
         
         public short fill_line(short type) {
-            System.Data.DataTable tbn = new System.Data.DataTable();
-            tbn = Form2.Default.runsqltb("select a01,linename  from line order by a01 ");
+            System.Data.DataTable tbn = Form2.Default.runsqltb("select a01,linename  from line order by a01 ");
             if ((tbn.Rows.Count < 1)) {
                 Module1.zmsg("无路线信息！请添加！", "", 0);
                 return 0;
