@@ -569,8 +569,6 @@ namespace gpscar
 		public short fill_site_c()
 		{
 
-			short fill_site_break = 0;
-
 			DataTable tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
 
 			if (tb.Rows.Count < 1) {
@@ -596,10 +594,7 @@ namespace gpscar
 				}
 
 			}
-			fill_site_break = (short)def_index;
-
-
-			return fill_site_break;
+			return (short)def_index;
 
 
 		}
