@@ -553,9 +553,9 @@ namespace gpscar
                 return;
             }
             // The list item is changed only after the database update succeeds.
-            gpsite.sitegps1 = Decimal.Parse(Strings.Trim(Convert.ToString(gvalues[0])));
-            gpsite.sitegps2 = Decimal.Parse(Strings.Trim(Convert.ToString(gvalues[1])));
-            gpsite.sitegps3 = Decimal.Parse(Strings.Trim(Convert.ToString(gvalues[2])));
+            gpsite.sitegps1 = gvalues[0];
+            gpsite.sitegps2 = gvalues[1];
+            gpsite.sitegps3 = gvalues[2];
             Module1.zmsg(gpsite.sitename + "更新成功，重新点击路线查看！");
         }
 
