@@ -441,11 +441,11 @@ namespace gpscar
 						}
 
 						string bh = "1";
-						string a10;
+						string sql;
 						// The same number goes into both a02 and l_index. A numeric value is
 						// placed unquoted only for is_txt.
-						a10 = "insert into n_light_mx(a02,bh,wav,mm,mx_type,l_name,l_index,lhtype,lhbz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + bh.Trim() + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(TextBox5.Text.Trim()) + "','正常','" + sql_text(TextBox6.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(int_a02)) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
-						string exc_result = Convert.ToString(Form2.Default.runsql(a10));
+						sql = "insert into n_light_mx(a02,bh,wav,mm,mx_type,l_name,l_index,lhtype,lhbz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + bh.Trim() + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(TextBox5.Text.Trim()) + "','正常','" + sql_text(TextBox6.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(int_a02)) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
+						string exc_result = Convert.ToString(Form2.Default.runsql(sql));
 						// runsql returns "1" on success. Any other value is shown to the user as
 						// the failure text.
 						if (exc_result == "1") {
@@ -485,9 +485,9 @@ namespace gpscar
 					// stored in b1.
 					string indexg = Strings.Trim(ComboBox3.Text.Split('|')[0]);
 
-					string a10;
-					a10 = "insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz)values('" + Strings.Trim(Convert.ToString(int_a0188)) + "','" + sql_text(TextBox6.Text.Trim()) + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(indexg.Trim()) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
-					string exc_result = Convert.ToString(Form2.Default.runsql(a10));
+					string sql;
+					sql = "insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz)values('" + Strings.Trim(Convert.ToString(int_a0188)) + "','" + sql_text(TextBox6.Text.Trim()) + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(indexg.Trim()) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
+					string exc_result = Convert.ToString(Form2.Default.runsql(sql));
 					if (exc_result == "1") {
 						Module1.zmsg("成功", "", 0);
 						TextBox4.Text = "";
