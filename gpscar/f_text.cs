@@ -54,7 +54,7 @@ namespace gpscar
                  numgt =System.Convert.ToString( Form2.Default.runsql2("select a01 from line where linename='" + this.TextBox1.Text.Trim().Replace("'", "''") + "'"));
                 // Convert.ToString turns null or DBNull into an empty string, so an empty result
                 // means no route has this name yet.
-                if(string.IsNullOrEmpty(numgt) == true)
+                if(string.IsNullOrEmpty(numgt))
                 {
                     
                  
@@ -84,7 +84,7 @@ namespace gpscar
                            bh = 0;
                            // max(bh) is DBNull when n_light has no rows, so numbering starts at 1;
                            // otherwise it continues from the highest, e.g. 4 gives 5.
-                           if(  (Microsoft.VisualBasic.Information.IsDBNull( Form2.Default.runsql2("select max(bh) from n_light")) == true))
+                           if(  Microsoft.VisualBasic.Information.IsDBNull( Form2.Default.runsql2("select max(bh) from n_light")))
                            {
                             
                                bh = 1;
@@ -128,7 +128,7 @@ namespace gpscar
                           string numgt;
 
                  numgt =System.Convert.ToString( Form2.Default.runsql2("select xh from judge_group where name='" + this.TextBox1.Text.Trim().Replace("'", "''") + "'"));
-                if(string.IsNullOrEmpty(numgt) == true)
+                if(string.IsNullOrEmpty(numgt))
                 {
                     
                  

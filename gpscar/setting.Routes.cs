@@ -44,7 +44,7 @@ namespace gpscar
             // the end of the list even when a light taken out left a gap. The same value is
             // stored in lhsx below, so the list item matches its row.
             short lhsx = (short)this.ListBox2.Items.Cast<Module1.n_lh>().Select(l => l.lhsx + 1).DefaultIfEmpty(0).Max();
-            if ((Form2.Default.runsql("insert into n_light_mx2(bh,a02,l_index)values('" + sqlq(lhbh.Trim()) + "','" + sqlq(lha02.Trim()) + "','" + lhsx.ToString() + "') ")  >= 1) == false) { Module1.zmsg("失败" + lhname); return; }
+            if (Form2.Default.runsql("insert into n_light_mx2(bh,a02,l_index)values('" + sqlq(lhbh.Trim()) + "','" + sqlq(lha02.Trim()) + "','" + lhsx.ToString() + "') ")  < 1) { Module1.zmsg("失败" + lhname); return; }
             Module1.n_lh lh = new Module1.n_lh();
             lh.lhbh = lhbh;
             lh.lhname = lhname.Trim();
@@ -132,18 +132,18 @@ namespace gpscar
         public void changlindeshow(string linestr)
         {
             try {
-                if ((linestr=="")==true) {Module1.zmsg("未选中！");return;}
+                if (linestr=="") {Module1.zmsg("未选中！");return;}
             } catch (Exception) {
                 Module1.zmsg("未选中！");
                 return;
             }
-            if ((linestr!="")==true)
+            if (linestr!="")
             {
 
                 // The filter is spliced into a WHERE clause as raw SQL, so the key must be escaped
                 // here.
                 DataTable mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) +"' ");
-                if ((mdt.Rows.Count < 1) == true)
+                if (mdt.Rows.Count < 1)
                 {
                     Module1.zmsg("此路线无项目信息！请添加！");
                     ListBox1.Items.Clear();
@@ -167,7 +167,7 @@ namespace gpscar
                         site.sitegps3 = Decimal.Parse(Strings.Trim(Convert.ToString(mdt.Rows[i][11])));
                         // Optional columns default when NULL: stgps and endgps to "", bz1, bz2 and
                         // bz5 to 0, and bz4 (Direction) to 1.
-                        if ((Information.IsDBNull(mdt.Rows[i]["stgps"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["stgps"]))
                         {
                             site.stgps = "";
                         }
@@ -175,7 +175,7 @@ namespace gpscar
                         {
                             site.stgps = Strings.Trim(Convert.ToString(mdt.Rows[i]["stgps"]));
                         }
-                        if ((Information.IsDBNull(mdt.Rows[i]["endgps"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["endgps"]))
                         {
                             site.endgps = "";
                         }
@@ -183,7 +183,7 @@ namespace gpscar
                         {
                             site.endgps = Strings.Trim(Convert.ToString(mdt.Rows[i]["endgps"]));
                         }
-                        if ((Information.IsDBNull(mdt.Rows[i]["bz1"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["bz1"]))
                         {
                             site.s1 = 0;
                         }
@@ -192,7 +192,7 @@ namespace gpscar
                             site.s1 = Decimal.Parse(Strings.Trim(Convert.ToString(mdt.Rows[i]["bz1"])));
                         }
 
-                        if ((Information.IsDBNull(mdt.Rows[i]["bz2"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["bz2"]))
                         {
                             site.s2 = 0;
                         }
@@ -200,7 +200,7 @@ namespace gpscar
                         {
                             site.s2 = Decimal.Parse(Strings.Trim(Convert.ToString(mdt.Rows[i]["bz2"])));
                         }
-                        if ((Information.IsDBNull(mdt.Rows[i]["bz5"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["bz5"]))
                         {
                             site.smood = 0;
                         }
@@ -209,7 +209,7 @@ namespace gpscar
                             site.smood = (Int16)Decimal.Parse(Strings.Trim(Convert.ToString(mdt.Rows[i]["bz5"])));
                         }
 
-                        if ((Information.IsDBNull(mdt.Rows[i]["bz4"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["bz4"]))
                         {
                             site.Direction = 1;
                         }
@@ -305,7 +305,7 @@ namespace gpscar
             strsql = strsql + "    site ON line_mx.a0188 = site.a0188 ";
 
             DataTable mdt;
-            if ((condition != "")==true)
+            if (condition != "")
             {
                 // The argument is a raw SQL condition appended after "where", and callers must
                 // escape any values in it. An empty argument returns every joined row with no
@@ -334,12 +334,12 @@ namespace gpscar
                 this.TextBox7.Text = Convert.ToString(gpsite.s2);
                 // smood 1 shows "点加距", 2 shows "按距", and any other value shows "按点". Direction 1
                 // shows "有方向", and any other value shows "无方向".
-                if ((gpsite.smood == 1)==true) {  this.Button42.Text = "点加距";
-                } else if((gpsite.smood == 2)==true) {  this.Button42.Text = "按距";
+                if (gpsite.smood == 1) {  this.Button42.Text = "点加距";
+                } else if(gpsite.smood == 2) {  this.Button42.Text = "按距";
               } else{ 
                     this.Button42.Text = "按点";
                 }
-                if ((gpsite.Direction == 1) == true) { 
+                if (gpsite.Direction == 1) { 
                     this.Button46.Text = "有方向";
                 } else {
                 this.Button46.Text = "无方向";
@@ -446,7 +446,7 @@ namespace gpscar
                         // Each row is found by its old l_index and parked at -1-i, which no row
                         // still to be found holds, even when the same site is listed twice. Only a
                         // result of -1 counts as failure here.
-                        if ((Form2.Default.runsql("update line_mx set l_index='" + (-1 - i) + "' where a0188='" + sqlq(gpsite.sitebh.Trim()) + "' and a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "'") == -1)==true)
+                        if (Form2.Default.runsql("update line_mx set l_index='" + (-1 - i) + "' where a0188='" + sqlq(gpsite.sitebh.Trim()) + "' and a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "'") == -1)
                         {
                             Module1.zmsg("失败" + gpsite.sitename);
                         }
@@ -501,7 +501,7 @@ namespace gpscar
 
                 // The new stop takes the l_index after the highest one listed, which puts it last
                 // even when a deleted stop left a gap. bz2 and bz5 are stored as 0 and bz4 as 1.
-                if ((Form2.Default.runsql("insert into line_mx(a01,a0188,gps1,gps2,mood,type,l_index,gps3,bz1,bz2,bz5,bz4)values('" + sqlq(linestr2.Trim()) + "','" + sqlq(site2.Label1.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g1)) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g2)) + "',1,'正常','" + this.ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max() + "','" + Module1.newgps.g3 + "','" + sqlq(Label28.Text.Trim()) + "',0,0,1) ") >= 1) == false)
+                if (Form2.Default.runsql("insert into line_mx(a01,a0188,gps1,gps2,mood,type,l_index,gps3,bz1,bz2,bz5,bz4)values('" + sqlq(linestr2.Trim()) + "','" + sqlq(site2.Label1.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g1)) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g2)) + "',1,'正常','" + this.ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max() + "','" + Module1.newgps.g3 + "','" + sqlq(Label28.Text.Trim()) + "',0,0,1) ") < 1)
                 {
                     Module1.zmsg("失败" + ((Button)sender).Text);
                     return;

@@ -223,7 +223,7 @@ namespace gpscar {
             while ((Panel1.Controls.Count > 0)) {
                 Panel1.Controls[0].Dispose();
             }
-            if ((panl2c == true)) {
+            if (panl2c) {
                 while ((Panel2.Controls.Count > 0)) {
                     Panel2.Controls[0].Dispose();
                 }
@@ -266,7 +266,7 @@ namespace gpscar {
                                 + (sqlstr(Label2.Text.Trim()) + "'"))));
                 if (string.IsNullOrEmpty(linec)) {
                     int linea;
-                    if ((Microsoft.VisualBasic.Information.IsDBNull(Form2.Default.runsql2("select max(a01) from line")) == true)) {
+                    if (Microsoft.VisualBasic.Information.IsDBNull(Form2.Default.runsql2("select max(a01) from line"))) {
                         linea = 1;
                     }
                     else {
