@@ -47,7 +47,7 @@ namespace gpscar
         public lh_add()
 		{
 			carname = My.Resources.Resources.carname;
-			apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
+			apppath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location);
 			InitializeComponent();
 		}
 
@@ -374,7 +374,7 @@ namespace gpscar
 				if (!string.IsNullOrEmpty(site_name)) {
 					// Only the text before the first '.' is kept. For example, "stop3.wav" gives
 					// "stop3" for both the name and the sound key.
-					string site = Convert.ToString(site_name.Split('.')[0]);
+					string site = site_name.Split('.')[0];
 					TextBox6.Text = site;
 					TextBox4.Text = site;
 				} else {
@@ -440,12 +440,12 @@ namespace gpscar
 							int_a02 = int_a02 + 1;
 						}
 
-						string runsql2 = "1";
-						string a10;
+						string bh = "1";
+						string sql;
 						// The same number goes into both a02 and l_index. A numeric value is
 						// placed unquoted only for is_txt.
-						a10 = "insert into n_light_mx(a02,bh,wav,mm,mx_type,l_name,l_index,lhtype,lhbz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + runsql2.Trim() + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(TextBox5.Text.Trim()) + "','正常','" + sql_text(TextBox6.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(int_a02)) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
-						string exc_result = Convert.ToString(Form2.Default.runsql(a10));
+						sql = "insert into n_light_mx(a02,bh,wav,mm,mx_type,l_name,l_index,lhtype,lhbz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + bh.Trim() + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(TextBox5.Text.Trim()) + "','正常','" + sql_text(TextBox6.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(int_a02)) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
+						string exc_result = Convert.ToString(Form2.Default.runsql(sql));
 						// runsql returns "1" on success. Any other value is shown to the user as
 						// the failure text.
 						if (exc_result == "1") {
@@ -462,14 +462,14 @@ namespace gpscar
 					Module1.zmsg("项目内容不能为空！", "", 0);
 				} else {
 
-					int int_a02 = 0;
+					int int_a0188 = 0;
 					// The next a0188 is derived the same way as a02 above: it is 1 on an empty
 					// table, otherwise max + 1.
 					if (Information.IsDBNull(Form2.Default.runsql2("select max(a0188) from site"))) {
-						int_a02 = 1;
+						int_a0188 = 1;
 					} else {
-						int_a02 = Convert.ToInt32((Form2.Default.runsql2("select max(a0188) from site")));
-						int_a02 = int_a02 + 1;
+						int_a0188 = Convert.ToInt32((Form2.Default.runsql2("select max(a0188) from site")));
+						int_a0188 = int_a0188 + 1;
 					}
 
 
@@ -483,11 +483,11 @@ namespace gpscar
 
 					// Combo items have the form "a21|c_name", so the part before the first '|' is
 					// stored in b1.
-					string indexg = Strings.Trim(Convert.ToString((ComboBox3.Text.Split('|')[0])));
+					string indexg = Strings.Trim(ComboBox3.Text.Split('|')[0]);
 
-					string a10;
-					a10 = "insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz)values('" + Strings.Trim(Convert.ToString(int_a02)) + "','" + sql_text(TextBox6.Text.Trim()) + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(indexg.Trim()) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
-					string exc_result = Convert.ToString(Form2.Default.runsql(a10));
+					string sql;
+					sql = "insert into site(a0188,sitename,sitewav,b1,sitewavtype,sitebz)values('" + Strings.Trim(Convert.ToString(int_a0188)) + "','" + sql_text(TextBox6.Text.Trim()) + "','" + sql_text(TextBox4.Text.Trim()) + "','" + sql_text(indexg.Trim()) + "'," + is_txt + ",'" + sql_text(TextBox2.Text.Trim()) + "')";
+					string exc_result = Convert.ToString(Form2.Default.runsql(sql));
 					if (exc_result == "1") {
 						Module1.zmsg("成功", "", 0);
 						TextBox4.Text = "";
@@ -569,10 +569,7 @@ namespace gpscar
 		public short fill_site_c()
 		{
 
-			short fill_site_break = 0;
-
-			DataTable tb = new DataTable();
-			tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
+			DataTable tb = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
 
 			if (tb.Rows.Count < 1) {
 				Module1.zmsg("无项目信息！请添加！", "", 0);
@@ -597,10 +594,7 @@ namespace gpscar
 				}
 
 			}
-			fill_site_break = (short)def_index;
-
-
-			return fill_site_break;
+			return (short)def_index;
 
 
 		}

@@ -21,22 +21,22 @@ namespace gpscar
 		/// </summary>
 		public void Button22_Click(System.Object sender, System.EventArgs e)
 		{
-			short D = 0;
-			D = (short)ListBox2.SelectedIndex;
+			short index = 0;
+			index = (short)ListBox2.SelectedIndex;
 
-			if (D > 0)
+			if (index > 0)
 			{
-				object LS16 = null;
-				LS16 = ListBox2.SelectedItem;
-				// The selected item is removed first, so the item above still sits at D-1.
-				// Re-inserting it at D and then removing index D-1 leaves the selected item's old
-				// slot filled and index D-1 free for it.
-				ListBox2.Items.RemoveAt(D);
-				ListBox2.Items.Insert(D, ListBox2.Items[D - 1]);
-				ListBox2.Items.RemoveAt(D - 1);
-				ListBox2.Items.Insert(D - 1, LS16);
+				object item = null;
+				item = ListBox2.SelectedItem;
+				// The selected item is removed first, so the item above still sits at index-1.
+				// Re-inserting it at index and then removing position index-1 leaves the selected
+				// item's old slot filled and position index-1 free for it.
+				ListBox2.Items.RemoveAt(index);
+				ListBox2.Items.Insert(index, ListBox2.Items[index - 1]);
+				ListBox2.Items.RemoveAt(index - 1);
+				ListBox2.Items.Insert(index - 1, item);
 				// Selection follows the moved item, so repeated clicks keep moving the same light.
-				ListBox2.SelectedIndex = D - 1;
+				ListBox2.SelectedIndex = index - 1;
 			}
 		}
 
@@ -46,19 +46,19 @@ namespace gpscar
 		/// </summary>
 		public void Button21_Click(System.Object sender, System.EventArgs e)
 		{
-			short D = 0;
+			short index = 0;
 
-			D = (short)ListBox2.SelectedIndex;
+			index = (short)ListBox2.SelectedIndex;
 
-			if (D > -1 && D < ListBox2.Items.Count - 1)
+			if (index > -1 && index < ListBox2.Items.Count - 1)
 			{
-				object LS16 = null;
-				LS16 = ListBox2.SelectedItem;
-				ListBox2.Items.RemoveAt(D);
-				// After the removal the list is one shorter, so inserting at D+1 lands the item
+				object item = null;
+				item = ListBox2.SelectedItem;
+				ListBox2.Items.RemoveAt(index);
+				// After the removal the list is one shorter, so inserting at index+1 lands the item
 				// just after its former neighbour.
-				ListBox2.Items.Insert(D + 1, LS16);
-				ListBox2.SelectedIndex = D + 1;
+				ListBox2.Items.Insert(index + 1, item);
+				ListBox2.SelectedIndex = index + 1;
 			}
 		}
 
@@ -76,7 +76,7 @@ namespace gpscar
 				{
 					// Label15 holds "name|bh". With no '|' the index lookup throws, and the
 					// handler treats that as "no group selected".
-					lh = Convert.ToString(Label15.Text.Split('|')[1]);
+					lh = Label15.Text.Split('|')[1];
 				}
 				catch (Exception ex)
 				{
@@ -130,23 +130,23 @@ namespace gpscar
 			using f_text F5 = new f_text();
 			F5.Text = "请输入灯光组名称";
 
-			string T = "";
+			string name = "";
 
 			try
 			{
 				// Suggests the next default name from max(bh)+1. With max(bh)=4 it proposes
 				// "灯光组5". An empty table or a non-numeric result throws, and the name falls back
 				// to "灯光组1".
-				T = "灯光组" + (Convert.ToInt32(Form2.Default.runsql2("select max(bh) from n_light")) + 1).ToString();
+				name = "灯光组" + (Convert.ToInt32(Form2.Default.runsql2("select max(bh) from n_light")) + 1).ToString();
 			}
 			catch (Exception)
 			{
 
-				T = "灯光组1";
+				name = "灯光组1";
 
 			}
 
-			F5.TextBox1.Text = T;
+			F5.TextBox1.Text = name;
 			F5.ShowDialog();
 
 
@@ -174,7 +174,7 @@ namespace gpscar
 
 			try
 			{
-				bh = Convert.ToString(Label15.Text.Split('|')[1]);
+				bh = Label15.Text.Split('|')[1];
 			}
 			catch (Exception ex)
 			{
@@ -220,7 +220,7 @@ namespace gpscar
 
 			try
 			{
-				bh = Convert.ToString(Label17.Text.Split('|')[0]);
+				bh = Label17.Text.Split('|')[0];
 
 				// The label can show "夜间灯光" as its first part, and that value counts as nothing
 				// selected.
@@ -348,17 +348,13 @@ namespace gpscar
 		public static short fill_site_c(ComboBox ac)
 		{
 
-			DataTable SQ = new DataTable();
-			SQ = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
+			DataTable SQ = Form2.Default.runsqltb("select a21,c_name,ismen  from site_class where isend=1 order by a21");
 
 			if (SQ.Rows.Count >= 1)
 			{
 				ac.Items.Clear();
 
 				int Bswei = 3;
-
-				Font f = new System.Drawing.Font("", 14, FontStyle.Bold);
-				List<System.Windows.Forms.Button> btl = new List<System.Windows.Forms.Button>();
 
 				for (short i = 0; i <= SQ.Rows.Count - 1; i += 1)
 				{
@@ -411,7 +407,7 @@ namespace gpscar
 			}
 			else
 			{
-				SQ = Form2.Default.runsqltb("select sitename as 名称,sitegps as 经度,sitegps2 as 纬度,sitewav as 声音,a0188,b2,sitewavtype from site where b1 isnull or b1='" + type.ToString().Replace("'", "''") + "' order by a0188");
+				SQ = Form2.Default.runsqltb("select sitename as 名称,sitegps as 经度,sitegps2 as 纬度,sitewav as 声音,a0188,b2,sitewavtype from site where b1 isnull or b1='" + type.Replace("'", "''") + "' order by a0188");
 
 			}
 
@@ -509,21 +505,21 @@ namespace gpscar
 		{
 			Label19.Text = ((System.Windows.Forms.Button)sender).Text + "|" + ((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[1];
 
-			if (Strings.Trim(Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2])) == "1")
+			if (Strings.Trim(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2]) == "1")
 			{
 				ComboBox2.SelectedIndex = 1;
 			}
 
-			else if (Strings.Trim(Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2])) == "2")
+			else if (Strings.Trim(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2]) == "2")
 			{
 				ComboBox2.SelectedIndex = 2;
 
 			}
-			else if (Strings.Trim(Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2])) == "3")
+			else if (Strings.Trim(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2]) == "3")
 			{
 				ComboBox2.SelectedIndex = 3;
 			}
-			else if (Strings.Trim(Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2])) == "4")
+			else if (Strings.Trim(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[2]) == "4")
 			{
 				ComboBox2.SelectedIndex = 4;
 			}
@@ -532,7 +528,7 @@ namespace gpscar
 				ComboBox2.SelectedIndex = 0;
 			}
 
-			string fl = Convert.ToString(((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[0]);
+			string fl = ((System.Windows.Forms.Button)sender).Tag.ToString().Split('|')[0];
 
 			if (string.IsNullOrEmpty(fl))
 			{
@@ -581,7 +577,7 @@ namespace gpscar
 
 			if (lh.DialogResult == DialogResult.OK)
 			{
-				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+				fill_addsite(ComboBox3.Text.Split('|')[0]);
 			}
 		}
 
@@ -618,7 +614,7 @@ namespace gpscar
 
 					Form2.Default.runsql("delete from site_judge where site_bh='" + Label19.Text.Split('|')[1].Trim().Replace("'", "''") + "'");
 					Form2.Default.runsql("delete from site_time where a0188='" + Label19.Text.Split('|')[1].Trim().Replace("'", "''") + "'");
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 				else
 				{
@@ -661,7 +657,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 
 
@@ -687,7 +683,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 			}
 
@@ -702,7 +698,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 
 
@@ -717,7 +713,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 
 			}
@@ -732,7 +728,7 @@ namespace gpscar
 				}
 				else
 				{
-					fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+					fill_addsite(ComboBox3.Text.Split('|')[0]);
 				}
 
 
@@ -779,7 +775,7 @@ namespace gpscar
 				using site_zdwc zdw = new site_zdwc();
 				zdw.label4.Text = Label19.Text;
 				zdw.ShowDialog();
-				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+				fill_addsite(ComboBox3.Text.Split('|')[0]);
 
 
 			}
@@ -808,7 +804,7 @@ namespace gpscar
 				}
 
 				st.ShowDialog();
-				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+				fill_addsite(ComboBox3.Text.Split('|')[0]);
 
 			}
 		}
@@ -842,9 +838,9 @@ namespace gpscar
 			// then not refreshed.
 			try
 			{
-				sc.Label3.Text = Convert.ToString(Label19.Text.Split('|')[1]);
+				sc.Label3.Text = Label19.Text.Split('|')[1];
 				sc.ShowDialog();
-				fill_addsite(Convert.ToString(ComboBox3.Text.Split('|')[0]));
+				fill_addsite(ComboBox3.Text.Split('|')[0]);
 			}
 			catch (Exception)
 			{

@@ -30,7 +30,7 @@ namespace gpscar
             {
                 // Label15 holds "text|bh". With no '|' the [1] index throws, which is caught below
                 // and treated as no group selected.
-                lhbh = Convert.ToString(Label15.Text.Split(new[] { '|' })[1]);
+                lhbh = Label15.Text.Split(new[] { '|' })[1];
             }
             catch (Exception e)
             {
@@ -44,7 +44,7 @@ namespace gpscar
             // the end of the list even when a light taken out left a gap. The same value is
             // stored in lhsx below, so the list item matches its row.
             short lhsx = (short)this.ListBox2.Items.Cast<Module1.n_lh>().Select(l => l.lhsx + 1).DefaultIfEmpty(0).Max();
-            if ((Form2.Default.runsql("insert into n_light_mx2(bh,a02,l_index)values('" + sqlq(lhbh.Trim()) + "','" + sqlq(lha02.Trim()) + "','" + lhsx.ToString() + "') ")  >= 1) == false) { Module1.zmsg("失败" + lhname); return; }
+            if (Form2.Default.runsql("insert into n_light_mx2(bh,a02,l_index)values('" + sqlq(lhbh.Trim()) + "','" + sqlq(lha02.Trim()) + "','" + lhsx.ToString() + "') ")  < 1) { Module1.zmsg("失败" + lhname); return; }
             Module1.n_lh lh = new Module1.n_lh();
             lh.lhbh = lhbh;
             lh.lhname = lhname.Trim();
@@ -123,7 +123,6 @@ namespace gpscar
 
         public void chickline_click(Object sender, EventArgs e)
         {
-            string linestr = ((Button)sender).Text;
             // Label14 keeps "a01|name" for the selected route. Later handlers split it and take
             // [0] as the route key.
             Label14.Text = ((Button)sender).Tag + "|" + ((Button)sender).Text;
@@ -133,19 +132,18 @@ namespace gpscar
         public void changlindeshow(string linestr)
         {
             try {
-                if ((linestr=="")==true) {Module1.zmsg("未选中！");return;}
+                if (linestr=="") {Module1.zmsg("未选中！");return;}
             } catch (Exception) {
                 Module1.zmsg("未选中！");
                 return;
             }
-            if ((linestr!="")==true)
+            if (linestr!="")
             {
 
-                DataTable mdt = new DataTable();
                 // The filter is spliced into a WHERE clause as raw SQL, so the key must be escaped
                 // here.
-                mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) +"' ");
-                if ((mdt.Rows.Count < 1) == true)
+                DataTable mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) +"' ");
+                if (mdt.Rows.Count < 1)
                 {
                     Module1.zmsg("此路线无项目信息！请添加！");
                     ListBox1.Items.Clear();
@@ -169,7 +167,7 @@ namespace gpscar
                         site.sitegps3 = Decimal.Parse(Strings.Trim(Convert.ToString(mdt.Rows[i][11])));
                         // Optional columns default when NULL: stgps and endgps to "", bz1, bz2 and
                         // bz5 to 0, and bz4 (Direction) to 1.
-                        if ((Information.IsDBNull(mdt.Rows[i]["stgps"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["stgps"]))
                         {
                             site.stgps = "";
                         }
@@ -177,7 +175,7 @@ namespace gpscar
                         {
                             site.stgps = Strings.Trim(Convert.ToString(mdt.Rows[i]["stgps"]));
                         }
-                        if ((Information.IsDBNull(mdt.Rows[i]["endgps"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["endgps"]))
                         {
                             site.endgps = "";
                         }
@@ -185,7 +183,7 @@ namespace gpscar
                         {
                             site.endgps = Strings.Trim(Convert.ToString(mdt.Rows[i]["endgps"]));
                         }
-                        if ((Information.IsDBNull(mdt.Rows[i]["bz1"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["bz1"]))
                         {
                             site.s1 = 0;
                         }
@@ -194,7 +192,7 @@ namespace gpscar
                             site.s1 = Decimal.Parse(Strings.Trim(Convert.ToString(mdt.Rows[i]["bz1"])));
                         }
 
-                        if ((Information.IsDBNull(mdt.Rows[i]["bz2"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["bz2"]))
                         {
                             site.s2 = 0;
                         }
@@ -202,7 +200,7 @@ namespace gpscar
                         {
                             site.s2 = Decimal.Parse(Strings.Trim(Convert.ToString(mdt.Rows[i]["bz2"])));
                         }
-                        if ((Information.IsDBNull(mdt.Rows[i]["bz5"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["bz5"]))
                         {
                             site.smood = 0;
                         }
@@ -211,7 +209,7 @@ namespace gpscar
                             site.smood = (Int16)Decimal.Parse(Strings.Trim(Convert.ToString(mdt.Rows[i]["bz5"])));
                         }
 
-                        if ((Information.IsDBNull(mdt.Rows[i]["bz4"])) == true)
+                        if (Information.IsDBNull(mdt.Rows[i]["bz4"]))
                         {
                             site.Direction = 1;
                         }
@@ -239,8 +237,7 @@ namespace gpscar
             if ((string.IsNullOrEmpty(linestr) == false))
             {
 
-                DataTable mdt = new DataTable();
-                mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) + "' ");
+                DataTable mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) + "' ");
                 if ((mdt.Rows.Count < 1) == true)
                 {
                     Module1.zmsg("此路线无项目信息！请添加！");
@@ -277,7 +274,7 @@ namespace gpscar
         {
             string linestr = this.Label11.Text;
             string linestr2 = "";
-            linestr2 = Convert.ToString(linestr.Split(new[] { '|' })[0]);
+            linestr2 = linestr.Split(new[] { '|' })[0];
             if ((string.IsNullOrEmpty(linestr2)==true)) { Module1.zmsg("路线未选中！"); return; }
             // Only a fix flagged "A" with a nonzero g3 is written. Otherwise the stored
             // coordinates stay unchanged.
@@ -299,7 +296,7 @@ namespace gpscar
             this.Label13.Text = ((Button)sender).Text + "更新成功！" ;
         }
 
-        public DataTable fill_site_mx(string a01)
+        public DataTable fill_site_mx(string condition)
         {
             string strsql = "SELECT   line.a01, line.linename, line.mood, site.sitename, site.sitewav, line_mx.gps1, line_mx.gps2, ";
             strsql = strsql + "  line_mx.mood AS mx_mood, line_mx.type,line_mx.l_index,site.a0188,line_mx.gps3 ";
@@ -308,12 +305,12 @@ namespace gpscar
             strsql = strsql + "    site ON line_mx.a0188 = site.a0188 ";
 
             DataTable mdt;
-            if ((a01 != "")==true)
+            if (condition != "")
             {
                 // The argument is a raw SQL condition appended after "where", and callers must
                 // escape any values in it. An empty argument returns every joined row with no
                 // ORDER BY.
-                strsql = strsql + "where " + a01 + " order by line_mx.l_index";
+                strsql = strsql + "where " + condition + " order by line_mx.l_index";
             }
             mdt = Form2. Default.runsqltb(strsql);
 
@@ -337,12 +334,12 @@ namespace gpscar
                 this.TextBox7.Text = Convert.ToString(gpsite.s2);
                 // smood 1 shows "点加距", 2 shows "按距", and any other value shows "按点". Direction 1
                 // shows "有方向", and any other value shows "无方向".
-                if ((gpsite.smood == 1)==true) {  this.Button42.Text = "点加距";
-                } else if((gpsite.smood == 2)==true) {  this.Button42.Text = "按距";
+                if (gpsite.smood == 1) {  this.Button42.Text = "点加距";
+                } else if(gpsite.smood == 2) {  this.Button42.Text = "按距";
               } else{ 
                     this.Button42.Text = "按点";
                 }
-                if ((gpsite.Direction == 1) == true) { 
+                if (gpsite.Direction == 1) { 
                     this.Button46.Text = "有方向";
                 } else {
                 this.Button46.Text = "无方向";
@@ -356,7 +353,7 @@ namespace gpscar
         {
             //线路项目删除
             if ((this.ListBox1.SelectedIndex >= 0) == false) { Module1.zmsg("未选中！"); return; }
-            string linestr2 = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
+            string linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
             if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
             Module1.c_gpssite gpsite = new Module1.c_gpssite();
             gpsite =this.ListBox1.SelectedItem as Module1.c_gpssite;
@@ -369,7 +366,7 @@ namespace gpscar
                 return;
             }
             this.ListBox1.Items.RemoveAt(this.ListBox1.SelectedIndex);
-            this.changlindeshow(Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]));
+            this.changlindeshow(this.Label14.Text.Split(new[] { '|' })[0]);
         }
 
         public void Button11_Click(Object sender, EventArgs e)
@@ -430,7 +427,7 @@ namespace gpscar
                 string linestr2 = "";
                 try
                 {
-                    linestr2 = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
+                    linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
                     if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
                 }
                 catch (Exception )
@@ -449,7 +446,7 @@ namespace gpscar
                         // Each row is found by its old l_index and parked at -1-i, which no row
                         // still to be found holds, even when the same site is listed twice. Only a
                         // result of -1 counts as failure here.
-                        if ((Form2.Default.runsql("update line_mx set l_index='" + (-1 - i) + "' where a0188='" + sqlq(gpsite.sitebh.Trim()) + "' and a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "'") == -1)==true)
+                        if (Form2.Default.runsql("update line_mx set l_index='" + (-1 - i) + "' where a0188='" + sqlq(gpsite.sitebh.Trim()) + "' and a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "'") == -1)
                         {
                             Module1.zmsg("失败" + gpsite.sitename);
                         }
@@ -466,7 +463,7 @@ namespace gpscar
                 // The parked rows (all negative l_index values) take their list positions.
                 Form2.Default.runsql("update line_mx set l_index=-1-l_index where a01=? and l_index<0", linestr2.Trim());
                 // The list is reloaded so each item shows the order the database now holds.
-                this.changlindeshow( Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]));
+                this.changlindeshow( this.Label14.Text.Split(new[] { '|' })[0]);
                 Module1.zmsg("完成！");
 
             }
@@ -486,7 +483,7 @@ namespace gpscar
             {
                 string  linestr2 = "";
                 try { 
-                linestr2 = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
+                linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
                 if ((string.IsNullOrEmpty (linestr2)==true)) {Module1.zmsg("路线未选中！");return; }
                 }
 
@@ -504,7 +501,7 @@ namespace gpscar
 
                 // The new stop takes the l_index after the highest one listed, which puts it last
                 // even when a deleted stop left a gap. bz2 and bz5 are stored as 0 and bz4 as 1.
-                if ((Form2.Default.runsql("insert into line_mx(a01,a0188,gps1,gps2,mood,type,l_index,gps3,bz1,bz2,bz5,bz4)values('" + sqlq(linestr2.Trim()) + "','" + sqlq(site2.Label1.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g1)) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g2)) + "',1,'正常','" + this.ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max() + "','" + Module1.newgps.g3 + "','" + sqlq(Label28.Text.Trim()) + "',0,0,1) ") >= 1) == false)
+                if (Form2.Default.runsql("insert into line_mx(a01,a0188,gps1,gps2,mood,type,l_index,gps3,bz1,bz2,bz5,bz4)values('" + sqlq(linestr2.Trim()) + "','" + sqlq(site2.Label1.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g1)) + "','" + Strings.Trim(Convert.ToString(Module1.newgps.g2)) + "',1,'正常','" + this.ListBox1.Items.Cast<Module1.c_gpssite>().Select(c => c.sitesx + 1).DefaultIfEmpty(0).Max() + "','" + Module1.newgps.g3 + "','" + sqlq(Label28.Text.Trim()) + "',0,0,1) ") < 1)
                 {
                     Module1.zmsg("失败" + ((Button)sender).Text);
                     return;
@@ -520,7 +517,7 @@ namespace gpscar
                 this.ListBox1.Items.Add(site);
                 // The list is reloaded so the new item gets its real a0188 instead of the empty
                 // sitebh set above.
-                this.changlindeshow( Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]));
+                this.changlindeshow( this.Label14.Text.Split(new[] { '|' })[0]);
             }
             else
             {
@@ -532,7 +529,7 @@ namespace gpscar
         {
             //线路项目修改
             if ((this.ListBox1.SelectedIndex >= 0) == false) { Module1.zmsg("未选中！"); return; }
-            string linestr2 = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
+            string linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
             if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
             // All three values are parsed before anything is written, so bad input leaves both the
             // row and the list item unchanged.
@@ -556,9 +553,9 @@ namespace gpscar
                 return;
             }
             // The list item is changed only after the database update succeeds.
-            gpsite.sitegps1 = Decimal.Parse(Strings.Trim(Convert.ToString(gvalues[0])));
-            gpsite.sitegps2 = Decimal.Parse(Strings.Trim(Convert.ToString(gvalues[1])));
-            gpsite.sitegps3 = Decimal.Parse(Strings.Trim(Convert.ToString(gvalues[2])));
+            gpsite.sitegps1 = gvalues[0];
+            gpsite.sitegps2 = gvalues[1];
+            gpsite.sitegps3 = gvalues[2];
             Module1.zmsg(gpsite.sitename + "更新成功，重新点击路线查看！");
         }
 
@@ -581,8 +578,8 @@ namespace gpscar
             if ((this.Label14.Text == "路线") == true){ Module1.zmsg("未选中");return;}
             f_text fft = new f_text();
             fft.Text = "请输入新的路线名称";
-            string linestr = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[0]);
-            fft.TextBox1.Text = Convert.ToString(this.Label14.Text.Split(new[] { '|' })[1]);
+            string linestr = this.Label14.Text.Split(new[] { '|' })[0];
+            fft.TextBox1.Text = this.Label14.Text.Split(new[] { '|' })[1];
             fft.ShowDialog();
 
             // An empty name or a cancelled dialog leaves the route unchanged.
@@ -637,7 +634,7 @@ namespace gpscar
             string lhbh = "";
             try
             {
-                lhbh = Convert.ToString(Label15.Text.Split(new[] { '|' })[1]);
+                lhbh = Label15.Text.Split(new[] { '|' })[1];
             }
             catch (Exception e1)
             {

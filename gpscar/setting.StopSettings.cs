@@ -23,12 +23,12 @@ namespace gpscar
 		/// </summary>
 		public void Button37_Click(object sender, EventArgs e)
 		{
-			string linename = "";
+			string a02 = "";
 			try
 			{
-				linename = Convert.ToString(this.Label17.Text.Split('|')[0]);
+				a02 = this.Label17.Text.Split('|')[0];
 				// The "夜间灯光" entry counts as no light selected, the same as a failed split below.
-				if (linename==(string)"夜间灯光")
+				if (a02=="夜间灯光")
 				{
 					Module1.zmsg("灯光未选中！", "", 0);
 					return;
@@ -53,7 +53,7 @@ namespace gpscar
 			this.TextBox1.Enabled = true;
 			try
 			{
-				site_c.Label3.Text = Convert.ToString(this.Label17.Text.Split('|')[0]);
+				site_c.Label3.Text = this.Label17.Text.Split('|')[0];
 				site_c.ShowDialog();
 
 			}
@@ -85,8 +85,8 @@ namespace gpscar
 				Module1.zmsg("未选中！", "", 0);
 				return;
 			}
-			string SiteCode = this.Label14.Text.Split('|')[0];
-			if (string.IsNullOrEmpty(SiteCode))
+			string RouteCode = this.Label14.Text.Split('|')[0];
+			if (string.IsNullOrEmpty(RouteCode))
 			{
 				Module1.zmsg("路线未选中！", "", 0);
 				return;
@@ -101,7 +101,7 @@ namespace gpscar
 			C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 			// A stop row is keyed by route code (a01), l_index and a0188. A result below 1 means
 			// no row matched, and the text box keeps its old value.
-			if (Form2.Default.runsql("update  line_mx set stgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+			if (Form2.Default.runsql("update  line_mx set stgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 			{
 				Module1.zmsg(C.sitename + "失败", "", 0);
 				return;
@@ -119,8 +119,8 @@ namespace gpscar
 				Module1.zmsg("未选中！", "", 0);
 				return;
 			}
-			string SiteCode = this.Label14.Text.Split('|')[0];
-			if (string.IsNullOrEmpty(SiteCode))
+			string RouteCode = this.Label14.Text.Split('|')[0];
+			if (string.IsNullOrEmpty(RouteCode))
 			{
 				Module1.zmsg("路线未选中！", "", 0);
 				return;
@@ -132,7 +132,7 @@ namespace gpscar
 			}
 			Module1.c_gpssite C = new Module1.c_gpssite();
 			C = this.ListBox1.SelectedItem as Module1.c_gpssite;
-			if (Form2.Default.runsql("update  line_mx set endgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+			if (Form2.Default.runsql("update  line_mx set endgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 			{
 				Module1.zmsg(C.sitename + "失败", "", 0);
 				return;
@@ -157,11 +157,11 @@ namespace gpscar
 		/// </summary>
 		public void ComboBox3_SelectedIndexChanged(object sender, EventArgs e)
 		{
-			this.fill_addsite(Strings.Trim(Convert.ToString(this.ComboBox3.Text.Split('|')[0])));
+			this.fill_addsite(Strings.Trim(this.ComboBox3.Text.Split('|')[0]));
 			if (Form2.Default.runsql("update site_class set ismen='0'") > 1)
 			{
 			}
-			string edit = "update site_class set ismen='1' where a21='" + SqlText(Strings.Trim(Convert.ToString(this.ComboBox3.Text.Split('|')[0]))) + "'";
+			string edit = "update site_class set ismen='1' where a21='" + SqlText(Strings.Trim(this.ComboBox3.Text.Split('|')[0])) + "'";
 			string okstr = Convert.ToString(Form2.Default.runsql(edit));
 			// Success means exactly one row changed. Zero, or several rows with the same a21, both
 			// show the failure message.
@@ -176,11 +176,11 @@ namespace gpscar
 
 		public void ComboBox4_SelectedIndexChanged(object sender, EventArgs e)
 		{
-			this.fill_site(Strings.Trim(Convert.ToString(this.ComboBox4.Text.Split('|')[0])), false);
+			this.fill_site(Strings.Trim(this.ComboBox4.Text.Split('|')[0]), false);
 			if (Form2.Default.runsql("update site_class set ismen='0'") > 1)
 			{
 			}
-			string edit = "update site_class set ismen='1' where a21='" + SqlText(Strings.Trim(Convert.ToString(this.ComboBox4.Text.Split('|')[0]))) + "'";
+			string edit = "update site_class set ismen='1' where a21='" + SqlText(Strings.Trim(this.ComboBox4.Text.Split('|')[0])) + "'";
 
 			string okstr = Convert.ToString(Form2.Default.runsql(edit));
 			if (okstr == "1")
@@ -204,15 +204,15 @@ namespace gpscar
 
 				TextBox7.Text = Convert.ToString(double.Parse(TextBox7.Text) + 0.005);
 
-				string SiteCode = "";
+				string RouteCode = "";
 				if (this.ListBox1.SelectedIndex < 0)
 				{
 					Module1.zmsg("未选中！", "", 0);
 				}
 				else
 				{
-					SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
-					if (string.IsNullOrEmpty(SiteCode))
+					RouteCode = this.Label14.Text.Split('|')[0];
+					if (string.IsNullOrEmpty(RouteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
@@ -220,7 +220,7 @@ namespace gpscar
 					Module1.c_gpssite C = new Module1.c_gpssite();
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
-					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg(C.sitename + "更新失败", "", 0);
 					}
@@ -244,15 +244,15 @@ namespace gpscar
 
 				TextBox7.Text = Convert.ToString(double.Parse(TextBox7.Text) - 0.005);
 
-				string SiteCode = "";
+				string RouteCode = "";
 				if (this.ListBox1.SelectedIndex < 0)
 				{
 					Module1.zmsg("未选中！", "", 0);
 				}
 				else
 				{
-					SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
-					if (string.IsNullOrEmpty(SiteCode))
+					RouteCode = this.Label14.Text.Split('|')[0];
+					if (string.IsNullOrEmpty(RouteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
@@ -260,7 +260,7 @@ namespace gpscar
 					Module1.c_gpssite C = new Module1.c_gpssite();
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
-					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg(C.sitename + "更新失败", "", 0);
 					}
@@ -287,24 +287,24 @@ namespace gpscar
 			}
 			else
 			{
-				string SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
-				if (string.IsNullOrEmpty(SiteCode))
+				string RouteCode = this.Label14.Text.Split('|')[0];
+				if (string.IsNullOrEmpty(RouteCode))
 				{
 					Module1.zmsg("路线未选中！", "", 0);
 					return;
 				}
 				short yz_smood = 0;
-				if (this.Button42.Text == (string)"按点")
+				if (this.Button42.Text == "按点")
 				{
 					yz_smood = 1;
 					this.Button42.Text = "点加距";
 				}
-				else if (this.Button42.Text == (string)"点加距")
+				else if (this.Button42.Text == "点加距")
 				{
 					yz_smood = 2;
 					this.Button42.Text = "按距";
 				}
-				else if (this.Button42.Text == (string)"按距")
+				else if (this.Button42.Text == "按距")
 				{
 					yz_smood = 0;
 					this.Button42.Text = "按点";
@@ -313,7 +313,7 @@ namespace gpscar
 				Module1.c_gpssite C = new Module1.c_gpssite();
 				C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
-				if (Form2.Default.runsql("update line_mx set bz5='" + yz_smood + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+				if (Form2.Default.runsql("update line_mx set bz5='" + yz_smood + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 				{
 					Module1.zmsg(C.sitename + "更新失败", "", 0);
 				}
@@ -333,7 +333,7 @@ namespace gpscar
 			{
 				return;
 			}
-			string mx = Convert.ToString(this.Label14.Text.Split('|')[0]);
+			string mx = this.Label14.Text.Split('|')[0];
 			if (string.IsNullOrEmpty(mx))
 			{
 				Module1.zmsg("路线未选中！", "", 0);
@@ -390,7 +390,7 @@ namespace gpscar
 			{
 				return;
 			}
-			string mx = Convert.ToString(this.Label14.Text.Split('|')[0]);
+			string mx = this.Label14.Text.Split('|')[0];
 			if (string.IsNullOrEmpty(mx))
 			{
 				Module1.zmsg("路线未选中！", "", 0);
@@ -417,19 +417,19 @@ namespace gpscar
 			}
 			else
 			{
-				string SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
-				if (string.IsNullOrEmpty(SiteCode))
+				string RouteCode = this.Label14.Text.Split('|')[0];
+				if (string.IsNullOrEmpty(RouteCode))
 				{
 					Module1.zmsg("路线未选中！", "", 0);
 					return;
 				}
 				short yz_fx = 1;
-				if (this.Button46.Text == (string)"有方向")
+				if (this.Button46.Text == "有方向")
 				{
 					yz_fx = 0;
 					this.Button46.Text = "无方向";
 				}
-				else if (this.Button46.Text == (string)"无方向")
+				else if (this.Button46.Text == "无方向")
 				{
 					yz_fx = 1;
 					this.Button46.Text = "有方向";
@@ -437,7 +437,7 @@ namespace gpscar
 
 				Module1.c_gpssite C = new Module1.c_gpssite();
 				C = this.ListBox1.SelectedItem as Module1.c_gpssite;
-				if (Form2.Default.runsql("update line_mx set bz4='" + yz_fx + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+				if (Form2.Default.runsql("update line_mx set bz4='" + yz_fx + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 				{
 					Module1.zmsg(C.sitename + "更新失败", "", 0);
 				}
@@ -494,15 +494,15 @@ namespace gpscar
 		{
 			try
 			{
-				string SiteCode = "";
+				string RouteCode = "";
 				if (this.ListBox1.SelectedIndex < 0)
 				{
 					Module1.zmsg("未选中！", "", 0);
 				}
 				else
 				{
-					SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
-					if (string.IsNullOrEmpty(SiteCode))
+					RouteCode = this.Label14.Text.Split('|')[0];
+					if (string.IsNullOrEmpty(RouteCode))
 					{
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
@@ -511,7 +511,7 @@ namespace gpscar
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 					// bz1 is saved as the text box holds it. Parsing into s1 happens only after a
 					// successful update; if it throws, the catch leaves s1 unchanged.
-					if (Form2.Default.runsql("update line_mx set bz1='" + SqlText(TextBox6.Text.Trim()) + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set bz1='" + SqlText(TextBox6.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg(C.sitename + "更新失败", "", 0);
 					}
@@ -531,7 +531,7 @@ namespace gpscar
 		/// </summary>
 		private void TextBox3_TextChanged(object sender, EventArgs e)
 		{
-			if (this.TextBox3.Text == (string)"china")
+			if (this.TextBox3.Text == "china")
 			{
 				this.TextBox1.Visible = true;
 				this.TextBox2.Visible = true;
@@ -549,13 +549,13 @@ namespace gpscar
 				site site = new site();
 				site.ShowDialog();
 				// If Label1 still reads "站点", no stop was picked in the dialog.
-				if (site.Label1.Text != (string)"站点")
+				if (site.Label1.Text != "站点")
 				{
-					string SiteCode = "";
+					string RouteCode = "";
 					try
 					{
-						SiteCode = Convert.ToString(this.Label14.Text.Split('|')[0]);
-						if (string.IsNullOrEmpty(SiteCode))
+						RouteCode = this.Label14.Text.Split('|')[0];
+						if (string.IsNullOrEmpty(RouteCode))
 						{
 							Module1.zmsg("路线未选中！", "", 0);
 							return;
@@ -568,13 +568,13 @@ namespace gpscar
 					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 					// a0188 is part of the row key and is changed here, so the list is rebuilt
 					// from the route to pick up the new value.
-					if (Form2.Default.runsql("update line_mx set a0188='" + SqlText(site.Label1.Text.ToString().Trim()) + "' where a01='" + SqlText(SiteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
+					if (Form2.Default.runsql("update line_mx set a0188='" + SqlText(site.Label1.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
 						Module1.zmsg("失败" + ((Button)sender).Text + "", "", 0);
 					}
 					else
 					{
-						this.changlindeshow(Convert.ToString(this.Label14.Text.Split('|')[0]));
+						this.changlindeshow(this.Label14.Text.Split('|')[0]);
 					}
 				}
 				else

@@ -128,7 +128,7 @@ namespace gpscar {
         private decimal yxkm = new decimal(0);
 
         public setting() {
-            this.apppath = System.Convert.ToString(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location));
+            this.apppath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location);
             
             //This call is required by the Windows Form Designer.
             this.InitializeComponent();
@@ -223,7 +223,7 @@ namespace gpscar {
             while ((Panel1.Controls.Count > 0)) {
                 Panel1.Controls[0].Dispose();
             }
-            if ((panl2c == true)) {
+            if (panl2c) {
                 while ((Panel2.Controls.Count > 0)) {
                     Panel2.Controls[0].Dispose();
                 }
@@ -266,7 +266,7 @@ namespace gpscar {
                                 + (sqlstr(Label2.Text.Trim()) + "'"))));
                 if (string.IsNullOrEmpty(linec)) {
                     int linea;
-                    if ((Microsoft.VisualBasic.Information.IsDBNull(Form2.Default.runsql2("select max(a01) from line")) == true)) {
+                    if (Microsoft.VisualBasic.Information.IsDBNull(Form2.Default.runsql2("select max(a01) from line"))) {
                         linea = 1;
                     }
                     else {
@@ -292,7 +292,7 @@ namespace gpscar {
                                             + (Microsoft.VisualBasic.Strings.Trim(System.Convert.ToString(this.Panel2.Controls.Count)) + ("','" 
                                                 + (Module1.newgps.g3.ToString() + ("','" 
                                                     + (sqlstr(this.Label28.Text.Trim()) + "',0,0,1) "))))))))))))));
-                if ((System.Convert.ToString(((System.Windows.Forms.Button)(sender)).Text) == "夜间行驶")) {
+                if ((((System.Windows.Forms.Button)(sender)).Text == "夜间行驶")) {
                     sqlr = ("insert into line_mx(a01,a0188,gps1,gps2,mood,type,l_index,gps3,bz1,bz2,bz5,bz4)values('" 
                                 + (sqlstr(linec.Trim()) + ("','" 
                                     + (sqlstr(Microsoft.VisualBasic.Strings.Trim(System.Convert.ToString(((System.Windows.Forms.Button)(sender)).Tag))) + ("',0,0,1,'正常','" 
@@ -339,10 +339,6 @@ namespace gpscar {
             short jj = 0;
             short wi = 0;
             short cgi = 0;
-            jj = 0;
-            i1 = 0;
-            cgi = 0;
-            int wik = bt_w;
             wi = (short)(panl.Width / (bt_w + (jx_w * 2)));
             for (short i = 0; (i <= (buton.Count - 1)); i++) {
                 panl.Controls.Add(buton[i]);
@@ -377,10 +373,6 @@ namespace gpscar {
             int jj = 0;
             int wi = 0;
             int cgi = 0;
-            jj = 0;
-            i1 = 0;
-            cgi = 0;
-            int wik = bt_w;
             cgi = panl.Controls.Count;
             wi = (panl.Width / (bt_w + (jx_w * 2)));
             i1 = (cgi * (bt_w + jx_w));
@@ -430,8 +422,7 @@ namespace gpscar {
         }
         
         public short fill_line(short type) {
-            System.Data.DataTable tbn = new System.Data.DataTable();
-            tbn = Form2.Default.runsqltb("select a01,linename  from line order by a01 ");
+            System.Data.DataTable tbn = Form2.Default.runsqltb("select a01,linename  from line order by a01 ");
             if ((tbn.Rows.Count < 1)) {
                 Module1.zmsg("无路线信息！请添加！", "", 0);
                 return 0;
@@ -535,7 +526,7 @@ namespace gpscar {
         
         public void lh_z_click(object sender, System.EventArgs e) {
             string bh = System.Convert.ToString(((System.Windows.Forms.Button)(sender)).Tag);
-            Label15.Text = (System.Convert.ToString((((System.Windows.Forms.Button)(sender)).Text) + ("|" + bh)));
+            Label15.Text = (((System.Windows.Forms.Button)(sender)).Text + ("|" + bh));
             this.filldata_lh(bh);
         }
         
@@ -596,7 +587,7 @@ namespace gpscar {
             }
             else {
                 
-                this.add_lhz(System.Convert.ToString(((System.Windows.Forms.Button)(sender)).Text), a02);
+                this.add_lhz(((System.Windows.Forms.Button)(sender)).Text, a02);
             }
             
         }
