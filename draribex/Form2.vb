@@ -376,7 +376,7 @@ Public Class Form2
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
-        test_st("2", e)
+        test_st(2, e)
 
 
     End Sub
@@ -385,8 +385,8 @@ Public Class Form2
             Case 1
 
 
-            ' Case 2 is subject one and Case 4 is subject four. Button8 passes "2", which is
-            ' converted to Int16. A new test starts only while testms is 0, so the two subjects
+            ' Case 2 is subject one and Case 4 is subject four. Button8 passes 2 and Button10
+            ' passes 4. A new test starts only while testms is 0, so the two subjects
             ' never run at once.
             Case 2
                 ' The button caption holds the state: it shows the end caption while a test is
