@@ -757,7 +757,7 @@ ByVal FunctionName As String) As Object
         If km = 1 Then
             Label8.Text = fen.ToString & "分"
         ElseIf km = 4 Then
-            Label8.Text = fen * CType(2.ToString, Double) & "分"
+            Label8.Text = fen * 2 & "分"
         End If
     End Sub
     Public Sub showphoto(ByVal src As String, ByVal ptype As Int16, Optional ByVal pd() As Byte = Nothing)

@@ -750,9 +750,9 @@ Public Class Form2
         If km = 1 Then
             Label8.Text = score.ToString & "分"
         ElseIf km = 4 Then
-            ' "2" is converted back to a number before multiplying, so 45 correct answers show
+            ' Each correct answer counts two points, so 45 correct answers show
             ' "90分". Fifty questions at two points each give a hundred.
-            Label8.Text = score * (2).ToString & "分"
+            Label8.Text = score * 2 & "分"
         End If
     End Sub
     ''' <summary>
