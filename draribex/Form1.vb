@@ -154,8 +154,7 @@ Public Class Form1
         End Try
     End Function
     Public Sub showphoto(ByVal showphoto As String)
-        Dim tb As DataTable = New DataTable
-        tb = runsqltb(showphoto)
+        Dim tb As DataTable = runsqltb(showphoto)
         Dim pic2 As Bitmap
         Try
             pic2 = BytesToBitmap(tb.Rows(0).Item("Pic"))
@@ -173,8 +172,7 @@ Public Class Form1
         Try
             m = New System.IO.MemoryStream
             Bitmap.Save(m, System.Drawing.Imaging.ImageFormat.Jpeg)
-            Dim _data() As Byte = New Byte((m.Length - 1)) {}
-            _data = m.ToArray()
+            Dim _data() As Byte = m.ToArray()
             Return _data
         Catch ex As ArgumentNullException
             Throw ex
@@ -482,7 +480,7 @@ ByVal FunctionName As String) As Object
     End Sub
 
     Public Sub gettk(ByVal km As String, ByVal tx As Int16)
-        Dim tb As New DataTable
+        Dim tb As DataTable
         Select Case km
             Case "km1"
                 If tx = 1 Then
@@ -510,8 +508,7 @@ ByVal FunctionName As String) As Object
 
     Public Sub ShowMsgkm41(ByVal tb As DataTable)
         Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 25)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 25)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -532,8 +529,7 @@ ByVal FunctionName As String) As Object
         Panel3.Controls.Clear()
         tklist.Clear()
         Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 20)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 20)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -546,8 +542,7 @@ ByVal FunctionName As String) As Object
     End Sub
     Public Sub ShowMsgkm42(ByVal tb As DataTable)
         Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 5)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 5)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -563,8 +558,7 @@ ByVal FunctionName As String) As Object
         Panel3.Controls.Clear()
         tklist.Clear()
         Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 60)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 60)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -577,8 +571,7 @@ ByVal FunctionName As String) As Object
     End Sub
     Public Sub ShowMsg3(ByVal tb As DataTable)
         Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 40)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 40)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -589,7 +582,7 @@ ByVal FunctionName As String) As Object
         Next
     End Sub
     Public Sub addtklist(ByVal i As List(Of Int16))
-        Dim tb As New DataTable
+        Dim tb As DataTable
         Dim bh As String = ""
         For j As Int16 = 0 To i.Count - 1
             If j = i.Count - 1 Then

@@ -268,8 +268,7 @@ Public Class Form2
     ''' message box.
     ''' </summary>
     Public Sub showphoto(ByVal showphoto As String)
-        Dim tb As New DataTable
-        tb = runsqltb(showphoto)
+        Dim tb As DataTable = runsqltb(showphoto)
         Dim bmp As Bitmap
         Try
             bmp = BytesToBitmap(tb.Rows(0)("Pic"))
@@ -287,8 +286,7 @@ Public Class Form2
             ms = New MemoryStream
             ' Saving re-encodes the picture as JPEG, which can lose detail.
             Bitmap.Save(ms, ImageFormat.Jpeg)
-            Dim byteImage As Byte() = New Byte(CInt(ms.Length - 1)) {}
-            byteImage = ms.ToArray()
+            Dim byteImage As Byte() = ms.ToArray()
             Return byteImage
         Catch ex As ArgumentNullException
             Throw ex
@@ -483,7 +481,7 @@ Public Class Form2
     ''' the question numbering.
     ''' </summary>
     Sub gettk(ByVal km As String, ByVal tx As Int16)
-        Dim tb As New DataTable
+        Dim tb As DataTable
         Select Case km
             Case "km1"
                 If tx = 1 Then
@@ -510,8 +508,7 @@ Public Class Form2
     Sub ShowMsgkm41(ByVal tb As DataTable)
 
         Dim r As New Random
-        Dim randlist As New List(Of Int16)
-        randlist = getrand(0, tb.Rows.Count - 1, 25)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 25)
         ' Row numbers go to addtklist five at a time. The inner loop stays in range only when
         ' randlist has a multiple of five entries.
         For i As Int16 = 0 To randlist.Count - 1 Step 5
@@ -528,10 +525,9 @@ Public Class Form2
         tklist.Clear()
 
         Dim r As New Random
-        Dim randlist As New List(Of Int16)
         ' Twenty true/false, then twenty-five single-choice and five multiple-choice make the
         ' fifty questions of subject four.
-        randlist = getrand(0, tb.Rows.Count - 1, 20)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 20)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
             For ii As Int16 = 0 To 4
@@ -544,8 +540,7 @@ Public Class Form2
     Sub ShowMsgkm42(ByVal tb As DataTable)
 
         Dim r As New Random
-        Dim randlist As New List(Of Int16)
-        randlist = getrand(0, tb.Rows.Count - 1, 5)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 5)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
             For ii As Int16 = 0 To 4
@@ -563,10 +558,9 @@ Public Class Form2
         tklist.Clear()
 
         Dim r As New Random
-        Dim randlist As New List(Of Int16)
         ' Sixty single-choice questions here plus forty true/false from ShowMsg3 make the hundred
         ' that subject one navigation and scoring expect.
-        randlist = getrand(0, tb.Rows.Count - 1, 60)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 60)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
             For ii As Int16 = 0 To 4
@@ -579,8 +573,7 @@ Public Class Form2
     Sub ShowMsg3(ByVal tb As DataTable)
 
         Dim r As New Random
-        Dim randlist As New List(Of Int16)
-        randlist = getrand(0, tb.Rows.Count - 1, 40)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 40)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
             For ii As Int16 = 0 To 4
@@ -591,7 +584,7 @@ Public Class Form2
     End Sub
     Sub addtklist(ByVal i As List(Of Int16))
         Dim strtijiao As String = ""
-        Dim tb As New DataTable
+        Dim tb As DataTable
         For ii As Int16 = 0 To i.Count - 1
             If ii = i.Count - 1 Then
                 strtijiao += i(ii).ToString
