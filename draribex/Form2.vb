@@ -167,7 +167,6 @@ Public Class Form2
         Dim colcount As Int16
         Dim ytop As Int16 = 0
         Dim xleft As Int16 = 0
-        colcount = 0
         Dim wid As Integer = bt_w
         ' "/" yields a Double that is rounded, not truncated, when assigned to Int16.
         rowmax = panl.Width / (bt_w + jx_w * 2)
@@ -198,7 +197,6 @@ Public Class Form2
         Dim colcount As Int16
         Dim rownum As Int16 = 0
         Dim xleft As Int16 = 0
-        colcount = 0
         Dim wid As Integer = bt_w
         colcount = panl.Controls.Count
         rowmax = panl.Width / (bt_w + jx_w * 2)
@@ -679,7 +677,6 @@ Public Class Form2
         Dim isin As Boolean
         Dim maxn As Int16 = r_max
         Dim num As Int16 = 0
-        isin = False
         Do While randlist.Count <= maxn - r_min
             num = r.Next(r_min, maxn + 1)
             For j As Int16 = 0 To randlist.Count - 1
