@@ -507,7 +507,6 @@ ByVal FunctionName As String) As Object
     End Sub
 
     Public Sub ShowMsgkm41(ByVal tb As DataTable)
-        Dim rand As New Random()
         Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 25)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
@@ -528,7 +527,6 @@ ByVal FunctionName As String) As Object
         ' index by that.
         Panel3.Controls.Clear()
         tklist.Clear()
-        Dim rand As New Random()
         Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 20)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
@@ -541,7 +539,6 @@ ByVal FunctionName As String) As Object
         gettk("km4", 1)
     End Sub
     Public Sub ShowMsgkm42(ByVal tb As DataTable)
-        Dim rand As New Random()
         Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 5)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
@@ -557,7 +554,6 @@ ByVal FunctionName As String) As Object
         ' without clearing.
         Panel3.Controls.Clear()
         tklist.Clear()
-        Dim rand As New Random()
         Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 60)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
@@ -570,7 +566,6 @@ ByVal FunctionName As String) As Object
         gettk("km1", 3)
     End Sub
     Public Sub ShowMsg3(ByVal tb As DataTable)
-        Dim rand As New Random()
         Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 40)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5

@@ -167,7 +167,6 @@ Public Class Form2
         Dim colcount As Int16
         Dim ytop As Int16 = 0
         Dim xleft As Int16 = 0
-        Dim wid As Integer = bt_w
         ' "/" yields a Double that is rounded, not truncated, when assigned to Int16.
         rowmax = panl.Width / (bt_w + jx_w * 2)
         For g As Int16 = 0 To buton.Count - 1
@@ -197,7 +196,6 @@ Public Class Form2
         Dim colcount As Int16
         Dim rownum As Int16 = 0
         Dim xleft As Int16 = 0
-        Dim wid As Integer = bt_w
         colcount = panl.Controls.Count
         rowmax = panl.Width / (bt_w + jx_w * 2)
         xleft = colcount * bt_w + colcount * jx_w
@@ -505,7 +503,6 @@ Public Class Form2
     End Sub
     Sub ShowMsgkm41(ByVal tb As DataTable)
 
-        Dim r As New Random
         Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 25)
         ' Row numbers go to addtklist five at a time. The inner loop stays in range only when
         ' randlist has a multiple of five entries.
@@ -522,7 +519,6 @@ Public Class Form2
         Panel3.Controls.Clear()
         tklist.Clear()
 
-        Dim r As New Random
         ' Twenty true/false, then twenty-five single-choice and five multiple-choice make the
         ' fifty questions of subject four.
         Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 20)
@@ -537,7 +533,6 @@ Public Class Form2
     End Sub
     Sub ShowMsgkm42(ByVal tb As DataTable)
 
-        Dim r As New Random
         Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 5)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
@@ -555,7 +550,6 @@ Public Class Form2
         Panel3.Controls.Clear()
         tklist.Clear()
 
-        Dim r As New Random
         ' Sixty single-choice questions here plus forty true/false from ShowMsg3 make the hundred
         ' that subject one navigation and scoring expect.
         Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 60)
@@ -570,7 +564,6 @@ Public Class Form2
     End Sub
     Sub ShowMsg3(ByVal tb As DataTable)
 
-        Dim r As New Random
         Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 40)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
