@@ -195,7 +195,7 @@ Public Class Form1
             ' The decoded image is copied into a second Bitmap so the result stays usable after
             ' the stream is closed in Finally.
             Using decoded As New Bitmap(m)
-                Dim _bmp As Bitmap = New Bitmap(CType(decoded, Image))
+                Dim _bmp As Bitmap = New Bitmap(decoded)
                 Return _bmp
             End Using
         Catch ex As ArgumentNullException
