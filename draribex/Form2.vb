@@ -481,22 +481,22 @@ Public Class Form2
         Select Case km
             Case "km1"
                 If tx = 1 Then
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 1 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='1'")
                     ShowMsg(tb)
                 Else
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 3 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='3'")
 
                     ShowMsg3(tb)
                 End If
             Case "km4"
                 If tx = 1 Then
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 1 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='1'")
                     ShowMsgkm41(tb)
                 ElseIf tx = 2 Then
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 2 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='2'")
                     ShowMsgkm42(tb)
                 ElseIf tx = 3 Then
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 3 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='3'")
                     ShowMsgkm43(tb)
                 End If
         End Select
