@@ -679,7 +679,7 @@ ByVal FunctionName As String) As Object
                     f = True
                 End If
             Next
-            If f = False Then '不重复
+            If Not f Then '不重复
                 r_list.Add(idx)
             Else
 
@@ -880,7 +880,7 @@ ByVal FunctionName As String) As Object
             Case 0
                 t_yida.Text = tklist(k - 1).b2
                 t_daan.Text = tklist(k - 1).answer
-                If testend = True Then
+                If testend Then
                     clshow(tklist(k - 1).answer, tklist(k - 1).b2)
                 End If
             Case 4
@@ -992,7 +992,7 @@ ByVal FunctionName As String) As Object
                 If tklist(t_dangqan.Text - 1).t_class = 1 Then
                     tklist(t_dangqan.Text - 1).b2 = s
                     t_yida.Text = s
-                    If ismn = True Then
+                    If ismn Then
                         t_daan.Text = tklist(t_dangqan.Text - 1).answer
                         isdan(t_dangqan.Text - 1)
                     Else
@@ -1016,7 +1016,7 @@ ByVal FunctionName As String) As Object
                     t_yida.Text = ouderstr(t_yida.Text)
                     tklist(t_dangqan.Text - 1).b2 = ouderstr(t_yida.Text)
                     pustbu(s, 2)
-                    If ismn = True Then
+                    If ismn Then
                         ' For multi-choice, the sound plays and the key is shown only once the
                         ' selection equals the key exactly; a partial or wrong selection gives no
                         ' feedback.
@@ -1037,7 +1037,7 @@ ByVal FunctionName As String) As Object
                     st = IIf(s = "A", "对", "错")
                     tklist(t_dangqan.Text - 1).b2 = st
                     t_yida.Text = st
-                    If ismn = True Then
+                    If ismn Then
                         t_daan.Text = tklist(t_dangqan.Text - 1).answer
                         isdan(t_dangqan.Text - 1)
                     Else
@@ -1057,7 +1057,7 @@ ByVal FunctionName As String) As Object
                 ' true/false answer before the last question has moved t_dangqan on from dq, so
                 ' the answered button is then at t_dangqan - 2. When no move happened (a
                 ' multi-choice answer or the last question) it is at t_dangqan - 1.
-                If ismn = False Then
+                If Not ismn Then
                     If t_dangqan.Text = dq Then
                         CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button).BackColor = Color.Red
                     Else
