@@ -153,8 +153,8 @@ Public Class Form1
             Return ex.Message
         End Try
     End Function
-    Public Sub showphoto(ByVal showphoto As String)
-        Dim tb As DataTable = runsqltb(showphoto)
+    Public Sub showphoto(ByVal sql As String)
+        Dim tb As DataTable = runsqltb(sql)
         Dim pic2 As Bitmap
         Try
             pic2 = BytesToBitmap(tb.Rows(0).Item("Pic"))

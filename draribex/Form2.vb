@@ -263,8 +263,8 @@ Public Class Form2
     ''' Shows the Pic column of the first row. With no rows or bad data, the error text appears in a
     ''' message box.
     ''' </summary>
-    Public Sub showphoto(ByVal showphoto As String)
-        Dim tb As DataTable = runsqltb(showphoto)
+    Public Sub showphoto(ByVal sql As String)
+        Dim tb As DataTable = runsqltb(sql)
         Dim bmp As Bitmap
         Try
             bmp = BytesToBitmap(tb.Rows(0)("Pic"))
