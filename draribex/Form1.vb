@@ -576,14 +576,14 @@ ByVal FunctionName As String) As Object
             addtklist(t_list)
         Next
     End Sub
-    Public Sub addtklist(ByVal i As List(Of Int16))
+    Public Sub addtklist(ByVal bhlist As List(Of Int16))
         Dim tb As DataTable
         Dim bh As String = ""
-        For j As Int16 = 0 To i.Count - 1
-            If j = i.Count - 1 Then
-                bh = bh & i(j).ToString
+        For j As Int16 = 0 To bhlist.Count - 1
+            If j = bhlist.Count - 1 Then
+                bh = bh & bhlist(j).ToString
             Else
-                bh = bh & i(j).ToString & ","
+                bh = bh & bhlist(j).ToString & ","
             End If
         Next
         ' The IN query has no ORDER BY, so the five rows come back in whatever order SQLite

@@ -573,14 +573,14 @@ Public Class Form2
             addtklist(tijiao)
         Next
     End Sub
-    Sub addtklist(ByVal i As List(Of Int16))
+    Sub addtklist(ByVal bhlist As List(Of Int16))
         Dim strtijiao As String = ""
         Dim tb As DataTable
-        For ii As Int16 = 0 To i.Count - 1
-            If ii = i.Count - 1 Then
-                strtijiao += i(ii).ToString
+        For ii As Int16 = 0 To bhlist.Count - 1
+            If ii = bhlist.Count - 1 Then
+                strtijiao += bhlist(ii).ToString
             Else
-                strtijiao += i(ii).ToString + ","
+                strtijiao += bhlist(ii).ToString + ","
             End If
 
         Next
