@@ -669,21 +669,21 @@ ByVal FunctionName As String) As Object
     Public Function getrand(ByVal r_min As Int16, ByVal r_max As Int16, ByVal r_c As Int16) As List(Of Int16) '产生
         Dim rand As New Random()
         Dim r_list As New List(Of Int16) '存储已经产生的数
-        Dim ii As Int16 = r_max
+        Dim maxn As Int16 = r_max
         Dim idx As Int16 = 0
-        Dim f As Boolean = False
-        Do While r_list.Count <= ii - r_min
-            idx = rand.Next(r_min, ii + 1)
+        Dim isin As Boolean = False
+        Do While r_list.Count <= maxn - r_min
+            idx = rand.Next(r_min, maxn + 1)
             For j As Int16 = 0 To r_list.Count - 1
                 If idx = r_list.Item(j) Then
-                    f = True
+                    isin = True
                 End If
             Next
-            If Not f Then '不重复
+            If Not isin Then '不重复
                 r_list.Add(idx)
             Else
 
-                f = False
+                isin = False
 
             End If
             If r_list.Count = r_c Then

@@ -669,14 +669,14 @@ Public Class Form2
         randlist = New List(Of Int16)
         Dim isin As Boolean
         Dim maxn As Int16 = r_max
-        Dim num As Int16 = 0
+        Dim drawn As Int16 = 0
         Do While randlist.Count <= maxn - r_min
-            num = r.Next(r_min, maxn + 1)
+            drawn = r.Next(r_min, maxn + 1)
             For j As Int16 = 0 To randlist.Count - 1
-                If num = randlist(j) Then isin = True
+                If drawn = randlist(j) Then isin = True
             Next
             If Not isin Then
-                randlist.Add(num)
+                randlist.Add(drawn)
             Else
                 isin = False
             End If
