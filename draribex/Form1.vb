@@ -50,64 +50,64 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Lays out buttons left to right with jx_w gaps, starting a new row jx_h lower once y buttons
-    ''' fill one; y is worked out as in putbuton_one.
+    ''' Lays out buttons left to right with jx_w gaps, starting a new row jx_h lower once rowmax
+    ''' buttons fill one; rowmax is worked out as in putbuton_one.
     ''' </summary>
     Public Sub putbuton(ByVal panl As Panel, ByVal buton As List(Of Button), ByVal bt_w As Int16, ByVal bt_h As Int16, ByVal jx_w As Int16, ByVal jx_h As Int16)
         Dim t_left As Int16 = 0
         Dim t_top As Int16 = 0
-        Dim x As Int16 = 0
-        Dim y As Int16 = 0
-        y = panl.Width / (bt_w + jx_w * 2)
+        Dim colcount As Int16 = 0
+        Dim rowmax As Int16 = 0
+        rowmax = panl.Width / (bt_w + jx_w * 2)
         For i As Int16 = 0 To buton.Count - 1
             panl.Controls.Add(buton(i))
             If t_left > 0 Then
-                If x = y Then
+                If colcount = rowmax Then
                     t_top = t_top + buton(i).Height + jx_h
                     buton(i).Top = t_top
-                    x = 1
+                    colcount = 1
                     buton(i).Left = 0
                     t_left = buton(i).Width + jx_w
                 Else
                     buton(i).Top = t_top
                     buton(i).Left = t_left
                     t_left = t_left + buton(i).Width + jx_w
-                    x = x + 1
+                    colcount = colcount + 1
                 End If
             Else
                 buton(i).Left = t_left
                 t_left = t_left + buton(i).Width + jx_w
-                x = x + 1
+                colcount = colcount + 1
             End If
         Next
     End Sub
     ''' <summary>
-    ''' Places one button by its position in panl.Controls. There are y buttons per row, y = width /
-    ''' (bt_w + 2 * jx_w), and each slot is bt_w + jx_w wide and bt_h + jx_h high. For Panel3 (352
-    ''' wide, 32x23 buttons, gaps 1 and 2), y = 352 / 34 ≈ 10.35, which rounds to 10. The button at
-    ''' index 23 then goes in row 2, column 3, at Left 99, Top 50. A panel narrower than one slot
-    ''' gives y = 0, and x \ y then throws.
+    ''' Places one button by its position in panl.Controls. There are rowmax buttons per row, rowmax =
+    ''' width / (bt_w + 2 * jx_w), and each slot is bt_w + jx_w wide and bt_h + jx_h high. For Panel3
+    ''' (352 wide, 32x23 buttons, gaps 1 and 2), rowmax = 352 / 34 ≈ 10.35, which rounds to 10. The
+    ''' button at index 23 then goes in row 2, column 3, at Left 99, Top 50. A panel narrower than one
+    ''' slot gives rowmax = 0, and colcount \ rowmax then throws.
     ''' </summary>
     Public Sub putbuton_one(ByVal panl As Panel, ByVal buton As Button, ByVal bt_w As Int16, ByVal bt_h As Int16, ByVal jx_w As Int16, ByVal jx_h As Int16)
         Dim w_top As Int16 = 0
-        Dim y_k As Int16 = 0
-        Dim x As Int16 = 0
-        Dim y As Int16 = 0
-        Dim w As Int16 = 0
-        x = panl.Controls.Count
-        y = panl.Width / (bt_w + jx_w * 2) 'panL可放置的按钮数
-        y_k = x * bt_w + x * jx_w
-        If y_k > 0 Then
-            If x >= y Then
-                w = x \ y
-                buton.Left = (x - w * y) * bt_w + (x - w * y) * jx_w
-                buton.Top = w * bt_h + jx_h * w
+        Dim xleft As Int16 = 0
+        Dim colcount As Int16 = 0
+        Dim rowmax As Int16 = 0
+        Dim rownum As Int16 = 0
+        colcount = panl.Controls.Count
+        rowmax = panl.Width / (bt_w + jx_w * 2) 'panL可放置的按钮数
+        xleft = colcount * bt_w + colcount * jx_w
+        If xleft > 0 Then
+            If colcount >= rowmax Then
+                rownum = colcount \ rowmax
+                buton.Left = (colcount - rownum * rowmax) * bt_w + (colcount - rownum * rowmax) * jx_w
+                buton.Top = rownum * bt_h + jx_h * rownum
             Else
                 buton.Top = w_top
-                buton.Left = y_k
+                buton.Left = xleft
             End If
         Else
-            buton.Left = y_k
+            buton.Left = xleft
         End If
         panl.Controls.Add(buton)
     End Sub
