@@ -717,7 +717,7 @@ ByVal FunctionName As String) As Object
     ''' Setting testend makes st_click colour the key when questions are reviewed afterwards with
     ''' testms 0.
     ''' </summary>
-    Sub inittestend(ByVal type As Int16)
+    Sub inittestend(ByVal km As Int16)
         st_bt.Text = "标题栏显示题目"
         st_t1.Text = "答案A"
         st_t2.Text = "答案B"
@@ -727,7 +727,7 @@ ByVal FunctionName As String) As Object
         testms = 0
         testend = True
         newtime.Enabled = False
-        sumtest(type)
+        sumtest(km)
         Label7.Text = "45分钟"
     End Sub
     Sub sumtest(ByVal km As Int16)

@@ -704,7 +704,7 @@ Public Class Form2
         Label8.Text = "100分"
         t_dangqan.Text = 1
     End Sub
-    Public Sub inittestend(ByVal [type] As Int16)
+    Public Sub inittestend(ByVal km As Int16)
         st_bt.Text = "标题栏显示题目"
         st_t1.Text = "答案A"
         st_t2.Text = "答案B"
@@ -716,7 +716,7 @@ Public Class Form2
         testms = 0
         testend = True
         newtime.Enabled = False
-        sumtest([type])
+        sumtest(km)
         Label7.Text = "45分钟"
     End Sub
     Public Sub sumtest(ByVal km As Int16)
