@@ -736,7 +736,7 @@ ByVal FunctionName As String) As Object
             ' Answered but wrong questions turn blue; unanswered ones keep their colour.
             If tklist(i).b2 = tklist(i).answer Then
                 fen = fen + 1
-            ElseIf tklist(i).b2 = tklist(i).answer = False And tklist(i).b2 <> "" Then
+            ElseIf tklist(i).b2 <> tklist(i).answer And tklist(i).b2 <> "" Then
                 CType(Panel3.Controls(i), Button).BackColor = Color.Blue
             End If
         Next
