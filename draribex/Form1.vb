@@ -50,64 +50,64 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Lays out buttons left to right with jx_w gaps, starting a new row jx_h lower once y buttons
-    ''' fill one; y is worked out as in putbuton_one.
+    ''' Lays out buttons left to right with jx_w gaps, starting a new row jx_h lower once rowmax
+    ''' buttons fill one; rowmax is worked out as in putbuton_one.
     ''' </summary>
     Public Sub putbuton(ByVal panl As Panel, ByVal buton As List(Of Button), ByVal bt_w As Int16, ByVal bt_h As Int16, ByVal jx_w As Int16, ByVal jx_h As Int16)
         Dim t_left As Int16 = 0
         Dim t_top As Int16 = 0
-        Dim x As Int16 = 0
-        Dim y As Int16 = 0
-        y = panl.Width / (bt_w + jx_w * 2)
+        Dim colcount As Int16 = 0
+        Dim rowmax As Int16 = 0
+        rowmax = panl.Width / (bt_w + jx_w * 2)
         For i As Int16 = 0 To buton.Count - 1
             panl.Controls.Add(buton(i))
             If t_left > 0 Then
-                If x = y Then
+                If colcount = rowmax Then
                     t_top = t_top + buton(i).Height + jx_h
                     buton(i).Top = t_top
-                    x = 1
+                    colcount = 1
                     buton(i).Left = 0
                     t_left = buton(i).Width + jx_w
                 Else
                     buton(i).Top = t_top
                     buton(i).Left = t_left
                     t_left = t_left + buton(i).Width + jx_w
-                    x = x + 1
+                    colcount = colcount + 1
                 End If
             Else
                 buton(i).Left = t_left
                 t_left = t_left + buton(i).Width + jx_w
-                x = x + 1
+                colcount = colcount + 1
             End If
         Next
     End Sub
     ''' <summary>
-    ''' Places one button by its position in panl.Controls. There are y buttons per row, y = width /
-    ''' (bt_w + 2 * jx_w), and each slot is bt_w + jx_w wide and bt_h + jx_h high. For Panel3 (352
-    ''' wide, 32x23 buttons, gaps 1 and 2), y = 352 / 34 ≈ 10.35, which rounds to 10. The button at
-    ''' index 23 then goes in row 2, column 3, at Left 99, Top 50. A panel narrower than one slot
-    ''' gives y = 0, and x \ y then throws.
+    ''' Places one button by its position in panl.Controls. There are rowmax buttons per row, rowmax =
+    ''' width / (bt_w + 2 * jx_w), and each slot is bt_w + jx_w wide and bt_h + jx_h high. For Panel3
+    ''' (352 wide, 32x23 buttons, gaps 1 and 2), rowmax = 352 / 34 ≈ 10.35, which rounds to 10. The
+    ''' button at index 23 then goes in row 2, column 3, at Left 99, Top 50. A panel narrower than one
+    ''' slot gives rowmax = 0, and colcount \ rowmax then throws.
     ''' </summary>
     Public Sub putbuton_one(ByVal panl As Panel, ByVal buton As Button, ByVal bt_w As Int16, ByVal bt_h As Int16, ByVal jx_w As Int16, ByVal jx_h As Int16)
         Dim w_top As Int16 = 0
-        Dim y_k As Int16 = 0
-        Dim x As Int16 = 0
-        Dim y As Int16 = 0
-        Dim w As Int16 = 0
-        x = panl.Controls.Count
-        y = panl.Width / (bt_w + jx_w * 2) 'panL可放置的按钮数
-        y_k = x * bt_w + x * jx_w
-        If y_k > 0 Then
-            If x >= y Then
-                w = x \ y
-                buton.Left = (x - w * y) * bt_w + (x - w * y) * jx_w
-                buton.Top = w * bt_h + jx_h * w
+        Dim xleft As Int16 = 0
+        Dim colcount As Int16 = 0
+        Dim rowmax As Int16 = 0
+        Dim rownum As Int16 = 0
+        colcount = panl.Controls.Count
+        rowmax = panl.Width / (bt_w + jx_w * 2) 'panL可放置的按钮数
+        xleft = colcount * bt_w + colcount * jx_w
+        If xleft > 0 Then
+            If colcount >= rowmax Then
+                rownum = colcount \ rowmax
+                buton.Left = (colcount - rownum * rowmax) * bt_w + (colcount - rownum * rowmax) * jx_w
+                buton.Top = rownum * bt_h + jx_h * rownum
             Else
                 buton.Top = w_top
-                buton.Left = y_k
+                buton.Left = xleft
             End If
         Else
-            buton.Left = y_k
+            buton.Left = xleft
         End If
         panl.Controls.Add(buton)
     End Sub
@@ -153,9 +153,8 @@ Public Class Form1
             Return ex.Message
         End Try
     End Function
-    Public Sub showphoto(ByVal showphoto As String)
-        Dim tb As DataTable = New DataTable
-        tb = runsqltb(showphoto)
+    Public Sub showphoto(ByVal sql As String)
+        Dim tb As DataTable = runsqltb(sql)
         Dim pic2 As Bitmap
         Try
             pic2 = BytesToBitmap(tb.Rows(0).Item("Pic"))
@@ -173,8 +172,7 @@ Public Class Form1
         Try
             m = New System.IO.MemoryStream
             Bitmap.Save(m, System.Drawing.Imaging.ImageFormat.Jpeg)
-            Dim _data() As Byte = New Byte((m.Length - 1)) {}
-            _data = m.ToArray()
+            Dim _data() As Byte = m.ToArray()
             Return _data
         Catch ex As ArgumentNullException
             Throw ex
@@ -197,7 +195,7 @@ Public Class Form1
             ' The decoded image is copied into a second Bitmap so the result stays usable after
             ' the stream is closed in Finally.
             Using decoded As New Bitmap(m)
-                Dim _bmp As Bitmap = New Bitmap(CType(decoded, Image))
+                Dim _bmp As Bitmap = New Bitmap(decoded)
                 Return _bmp
             End Using
         Catch ex As ArgumentNullException
@@ -482,7 +480,7 @@ ByVal FunctionName As String) As Object
     End Sub
 
     Public Sub gettk(ByVal km As String, ByVal tx As Int16)
-        Dim tb As New DataTable
+        Dim tb As DataTable
         Select Case km
             Case "km1"
                 If tx = 1 Then
@@ -509,9 +507,7 @@ ByVal FunctionName As String) As Object
     End Sub
 
     Public Sub ShowMsgkm41(ByVal tb As DataTable)
-        Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 25)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 25)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -531,9 +527,7 @@ ByVal FunctionName As String) As Object
         ' index by that.
         Panel3.Controls.Clear()
         tklist.Clear()
-        Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 20)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 20)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -545,9 +539,7 @@ ByVal FunctionName As String) As Object
         gettk("km4", 1)
     End Sub
     Public Sub ShowMsgkm42(ByVal tb As DataTable)
-        Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 5)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 5)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -562,9 +554,7 @@ ByVal FunctionName As String) As Object
         ' without clearing.
         Panel3.Controls.Clear()
         tklist.Clear()
-        Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 60)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 60)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -576,9 +566,7 @@ ByVal FunctionName As String) As Object
         gettk("km1", 3)
     End Sub
     Public Sub ShowMsg3(ByVal tb As DataTable)
-        Dim rand As New Random()
-        Dim my_rand As New List(Of Int16)
-        my_rand = getrand(0, tb.Rows.Count - 1, 40)
+        Dim my_rand As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 40)
         Dim t_list As List(Of Int16)
         For i As Int16 = 0 To my_rand.Count - 1 Step 5
             t_list = New List(Of Int16)
@@ -588,14 +576,14 @@ ByVal FunctionName As String) As Object
             addtklist(t_list)
         Next
     End Sub
-    Public Sub addtklist(ByVal i As List(Of Int16))
-        Dim tb As New DataTable
+    Public Sub addtklist(ByVal bhlist As List(Of Int16))
+        Dim tb As DataTable
         Dim bh As String = ""
-        For j As Int16 = 0 To i.Count - 1
-            If j = i.Count - 1 Then
-                bh = bh & i(j).ToString
+        For j As Int16 = 0 To bhlist.Count - 1
+            If j = bhlist.Count - 1 Then
+                bh = bh & bhlist(j).ToString
             Else
-                bh = bh & i(j).ToString & ","
+                bh = bh & bhlist(j).ToString & ","
             End If
         Next
         ' The IN query has no ORDER BY, so the five rows come back in whatever order SQLite
@@ -681,21 +669,21 @@ ByVal FunctionName As String) As Object
     Public Function getrand(ByVal r_min As Int16, ByVal r_max As Int16, ByVal r_c As Int16) As List(Of Int16) '产生
         Dim rand As New Random()
         Dim r_list As New List(Of Int16) '存储已经产生的数
-        Dim ii As Int16 = r_max
+        Dim maxn As Int16 = r_max
         Dim idx As Int16 = 0
-        Dim f As Boolean = False
-        Do While r_list.Count <= ii - r_min
-            idx = rand.Next(r_min, ii + 1)
+        Dim isin As Boolean = False
+        Do While r_list.Count <= maxn - r_min
+            idx = rand.Next(r_min, maxn + 1)
             For j As Int16 = 0 To r_list.Count - 1
                 If idx = r_list.Item(j) Then
-                    f = True
+                    isin = True
                 End If
             Next
-            If f = False Then '不重复
+            If Not isin Then '不重复
                 r_list.Add(idx)
             Else
 
-                f = False
+                isin = False
 
             End If
             If r_list.Count = r_c Then
@@ -729,7 +717,7 @@ ByVal FunctionName As String) As Object
     ''' Setting testend makes st_click colour the key when questions are reviewed afterwards with
     ''' testms 0.
     ''' </summary>
-    Sub inittestend(ByVal type As Int16)
+    Sub inittestend(ByVal km As Int16)
         st_bt.Text = "标题栏显示题目"
         st_t1.Text = "答案A"
         st_t2.Text = "答案B"
@@ -739,7 +727,7 @@ ByVal FunctionName As String) As Object
         testms = 0
         testend = True
         newtime.Enabled = False
-        sumtest(type)
+        sumtest(km)
         Label7.Text = "45分钟"
     End Sub
     Sub sumtest(ByVal km As Int16)
@@ -748,7 +736,7 @@ ByVal FunctionName As String) As Object
             ' Answered but wrong questions turn blue; unanswered ones keep their colour.
             If tklist(i).b2 = tklist(i).answer Then
                 fen = fen + 1
-            ElseIf tklist(i).b2 = tklist(i).answer = False And tklist(i).b2 <> "" Then
+            ElseIf tklist(i).b2 <> tklist(i).answer And tklist(i).b2 <> "" Then
                 CType(Panel3.Controls(i), Button).BackColor = Color.Blue
             End If
         Next
@@ -757,7 +745,7 @@ ByVal FunctionName As String) As Object
         If km = 1 Then
             Label8.Text = fen.ToString & "分"
         ElseIf km = 4 Then
-            Label8.Text = fen * CType(2.ToString, Double) & "分"
+            Label8.Text = fen * 2 & "分"
         End If
     End Sub
     Public Sub showphoto(ByVal src As String, ByVal ptype As Int16, Optional ByVal pd() As Byte = Nothing)
@@ -892,7 +880,7 @@ ByVal FunctionName As String) As Object
             Case 0
                 t_yida.Text = tklist(k - 1).b2
                 t_daan.Text = tklist(k - 1).answer
-                If testend = True Then
+                If testend Then
                     clshow(tklist(k - 1).answer, tklist(k - 1).b2)
                 End If
             Case 4
@@ -1004,7 +992,7 @@ ByVal FunctionName As String) As Object
                 If tklist(t_dangqan.Text - 1).t_class = 1 Then
                     tklist(t_dangqan.Text - 1).b2 = s
                     t_yida.Text = s
-                    If ismn = True Then
+                    If ismn Then
                         t_daan.Text = tklist(t_dangqan.Text - 1).answer
                         isdan(t_dangqan.Text - 1)
                     Else
@@ -1028,7 +1016,7 @@ ByVal FunctionName As String) As Object
                     t_yida.Text = ouderstr(t_yida.Text)
                     tklist(t_dangqan.Text - 1).b2 = ouderstr(t_yida.Text)
                     pustbu(s, 2)
-                    If ismn = True Then
+                    If ismn Then
                         ' For multi-choice, the sound plays and the key is shown only once the
                         ' selection equals the key exactly; a partial or wrong selection gives no
                         ' feedback.
@@ -1049,7 +1037,7 @@ ByVal FunctionName As String) As Object
                     st = IIf(s = "A", "对", "错")
                     tklist(t_dangqan.Text - 1).b2 = st
                     t_yida.Text = st
-                    If ismn = True Then
+                    If ismn Then
                         t_daan.Text = tklist(t_dangqan.Text - 1).answer
                         isdan(t_dangqan.Text - 1)
                     Else
@@ -1069,7 +1057,7 @@ ByVal FunctionName As String) As Object
                 ' true/false answer before the last question has moved t_dangqan on from dq, so
                 ' the answered button is then at t_dangqan - 2. When no move happened (a
                 ' multi-choice answer or the last question) it is at t_dangqan - 1.
-                If ismn = False Then
+                If Not ismn Then
                     If t_dangqan.Text = dq Then
                         CType(Panel3.Controls(CInt(t_dangqan.Text - 1)), Button).BackColor = Color.Red
                     Else

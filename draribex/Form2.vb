@@ -167,8 +167,6 @@ Public Class Form2
         Dim colcount As Int16
         Dim ytop As Int16 = 0
         Dim xleft As Int16 = 0
-        colcount = 0
-        Dim wid As Integer = bt_w
         ' "/" yields a Double that is rounded, not truncated, when assigned to Int16.
         rowmax = panl.Width / (bt_w + jx_w * 2)
         For g As Int16 = 0 To buton.Count - 1
@@ -198,8 +196,6 @@ Public Class Form2
         Dim colcount As Int16
         Dim rownum As Int16 = 0
         Dim xleft As Int16 = 0
-        colcount = 0
-        Dim wid As Integer = bt_w
         colcount = panl.Controls.Count
         rowmax = panl.Width / (bt_w + jx_w * 2)
         xleft = colcount * bt_w + colcount * jx_w
@@ -267,9 +263,8 @@ Public Class Form2
     ''' Shows the Pic column of the first row. With no rows or bad data, the error text appears in a
     ''' message box.
     ''' </summary>
-    Public Sub showphoto(ByVal showphoto As String)
-        Dim tb As New DataTable
-        tb = runsqltb(showphoto)
+    Public Sub showphoto(ByVal sql As String)
+        Dim tb As DataTable = runsqltb(sql)
         Dim bmp As Bitmap
         Try
             bmp = BytesToBitmap(tb.Rows(0)("Pic"))
@@ -287,8 +282,7 @@ Public Class Form2
             ms = New MemoryStream
             ' Saving re-encodes the picture as JPEG, which can lose detail.
             Bitmap.Save(ms, ImageFormat.Jpeg)
-            Dim byteImage As Byte() = New Byte(CInt(ms.Length - 1)) {}
-            byteImage = ms.ToArray()
+            Dim byteImage As Byte() = ms.ToArray()
             Return byteImage
         Catch ex As ArgumentNullException
             Throw ex
@@ -376,7 +370,7 @@ Public Class Form2
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
-        test_st("2", e)
+        test_st(2, e)
 
 
     End Sub
@@ -385,8 +379,8 @@ Public Class Form2
             Case 1
 
 
-            ' Case 2 is subject one and Case 4 is subject four. Button8 passes "2", which is
-            ' converted to Int16. A new test starts only while testms is 0, so the two subjects
+            ' Case 2 is subject one and Case 4 is subject four. Button8 passes 2 and Button10
+            ' passes 4. A new test starts only while testms is 0, so the two subjects
             ' never run at once.
             Case 2
                 ' The button caption holds the state: it shows the end caption while a test is
@@ -483,35 +477,33 @@ Public Class Form2
     ''' the question numbering.
     ''' </summary>
     Sub gettk(ByVal km As String, ByVal tx As Int16)
-        Dim tb As New DataTable
+        Dim tb As DataTable
         Select Case km
             Case "km1"
                 If tx = 1 Then
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 1 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='1'")
                     ShowMsg(tb)
                 Else
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 3 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='3'")
 
                     ShowMsg3(tb)
                 End If
             Case "km4"
                 If tx = 1 Then
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 1 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='1'")
                     ShowMsgkm41(tb)
                 ElseIf tx = 2 Then
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 2 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='2'")
                     ShowMsgkm42(tb)
                 ElseIf tx = 3 Then
-                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='" & 3 & "'")
+                    tb = runsqltb("select * from view_1 where bz='" & km & "' and t_class='3'")
                     ShowMsgkm43(tb)
                 End If
         End Select
     End Sub
     Sub ShowMsgkm41(ByVal tb As DataTable)
 
-        Dim r As New Random
-        Dim randlist As New List(Of Int16)
-        randlist = getrand(0, tb.Rows.Count - 1, 25)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 25)
         ' Row numbers go to addtklist five at a time. The inner loop stays in range only when
         ' randlist has a multiple of five entries.
         For i As Int16 = 0 To randlist.Count - 1 Step 5
@@ -527,11 +519,9 @@ Public Class Form2
         Panel3.Controls.Clear()
         tklist.Clear()
 
-        Dim r As New Random
-        Dim randlist As New List(Of Int16)
         ' Twenty true/false, then twenty-five single-choice and five multiple-choice make the
         ' fifty questions of subject four.
-        randlist = getrand(0, tb.Rows.Count - 1, 20)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 20)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
             For ii As Int16 = 0 To 4
@@ -543,9 +533,7 @@ Public Class Form2
     End Sub
     Sub ShowMsgkm42(ByVal tb As DataTable)
 
-        Dim r As New Random
-        Dim randlist As New List(Of Int16)
-        randlist = getrand(0, tb.Rows.Count - 1, 5)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 5)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
             For ii As Int16 = 0 To 4
@@ -562,11 +550,9 @@ Public Class Form2
         Panel3.Controls.Clear()
         tklist.Clear()
 
-        Dim r As New Random
-        Dim randlist As New List(Of Int16)
         ' Sixty single-choice questions here plus forty true/false from ShowMsg3 make the hundred
         ' that subject one navigation and scoring expect.
-        randlist = getrand(0, tb.Rows.Count - 1, 60)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 60)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
             For ii As Int16 = 0 To 4
@@ -578,9 +564,7 @@ Public Class Form2
     End Sub
     Sub ShowMsg3(ByVal tb As DataTable)
 
-        Dim r As New Random
-        Dim randlist As New List(Of Int16)
-        randlist = getrand(0, tb.Rows.Count - 1, 40)
+        Dim randlist As List(Of Int16) = getrand(0, tb.Rows.Count - 1, 40)
         For i As Int16 = 0 To randlist.Count - 1 Step 5
             Dim tijiao As New List(Of Int16)
             For ii As Int16 = 0 To 4
@@ -589,14 +573,14 @@ Public Class Form2
             addtklist(tijiao)
         Next
     End Sub
-    Sub addtklist(ByVal i As List(Of Int16))
+    Sub addtklist(ByVal bhlist As List(Of Int16))
         Dim strtijiao As String = ""
-        Dim tb As New DataTable
-        For ii As Int16 = 0 To i.Count - 1
-            If ii = i.Count - 1 Then
-                strtijiao += i(ii).ToString
+        Dim tb As DataTable
+        For ii As Int16 = 0 To bhlist.Count - 1
+            If ii = bhlist.Count - 1 Then
+                strtijiao += bhlist(ii).ToString
             Else
-                strtijiao += i(ii).ToString + ","
+                strtijiao += bhlist(ii).ToString + ","
             End If
 
         Next
@@ -685,15 +669,14 @@ Public Class Form2
         randlist = New List(Of Int16)
         Dim isin As Boolean
         Dim maxn As Int16 = r_max
-        Dim num As Int16 = 0
-        isin = False
+        Dim drawn As Int16 = 0
         Do While randlist.Count <= maxn - r_min
-            num = r.Next(r_min, maxn + 1)
+            drawn = r.Next(r_min, maxn + 1)
             For j As Int16 = 0 To randlist.Count - 1
-                If num = randlist(j) Then isin = True
+                If drawn = randlist(j) Then isin = True
             Next
             If Not isin Then
-                randlist.Add(num)
+                randlist.Add(drawn)
             Else
                 isin = False
             End If
@@ -721,7 +704,7 @@ Public Class Form2
         Label8.Text = "100分"
         t_dangqan.Text = 1
     End Sub
-    Public Sub inittestend(ByVal [type] As Int16)
+    Public Sub inittestend(ByVal km As Int16)
         st_bt.Text = "标题栏显示题目"
         st_t1.Text = "答案A"
         st_t2.Text = "答案B"
@@ -733,7 +716,7 @@ Public Class Form2
         testms = 0
         testend = True
         newtime.Enabled = False
-        sumtest([type])
+        sumtest(km)
         Label7.Text = "45分钟"
     End Sub
     Public Sub sumtest(ByVal km As Int16)
@@ -750,9 +733,9 @@ Public Class Form2
         If km = 1 Then
             Label8.Text = score.ToString & "分"
         ElseIf km = 4 Then
-            ' "2" is converted back to a number before multiplying, so 45 correct answers show
+            ' Each correct answer counts two points, so 45 correct answers show
             ' "90分". Fifty questions at two points each give a hundred.
-            Label8.Text = score * (2).ToString & "分"
+            Label8.Text = score * 2 & "分"
         End If
     End Sub
     ''' <summary>
