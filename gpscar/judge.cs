@@ -581,7 +581,7 @@ namespace gpscar
                 }
 
                 buton.Add(nb);
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ss.Rows.Count - 1));
             if (type == 0)
@@ -636,7 +636,7 @@ namespace gpscar
                 }
 
                 buton.Add(nb);
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ds.Rows.Count - 1));
             if (type == 0)
@@ -677,7 +677,7 @@ namespace gpscar
                     // field 1 as judge_id.
                     mylist2.Tag = Strings.Trim(Convert.ToString(ds.Rows[a][0])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][1]));
                     ListView2.Items.Add(mylist2);
-                    a += (short)1;
+                    a += 1;
                 }
                 while (!(a > ds.Rows.Count - 1));
             }
@@ -703,7 +703,7 @@ namespace gpscar
                     // assign.
                     mylist.Tag = Strings.Trim(Convert.ToString(ds.Rows[a][0])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][2])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][3])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][4]));
                     ListView1.Items.Add(mylist);
-                    a += (short)1;
+                    a += 1;
                 }
                 while (!(a > ds.Rows.Count - 1));
             }
@@ -752,7 +752,7 @@ namespace gpscar
                 nb.Height = 40;
                 nb.Click += cy_bn_clik;
                 buton.Add(nb);
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ds.Rows.Count - 1));
             putbuton(Panel1, buton, 120, 40, 5, 10);
@@ -791,7 +791,7 @@ namespace gpscar
                 nb.Height = 30;
                 nb.Click += all_bn_clik;
                 buton.Add(nb);
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ds.Rows.Count - 1));
             putbuton(Panel3, buton, 120, 30, 5, 5);
@@ -886,7 +886,7 @@ namespace gpscar
                     linenum = (short)(linenum + 1);
                 }
 
-                a += (short)1;
+                a += 1;
             }
             while (!(a > buton.Count - 1));
         }
@@ -962,7 +962,7 @@ namespace gpscar
                     newsound.playwav(apppath + "\\psounds\\c" + bb[1].Trim() + ".wav", 1);
                 }
 
-                a += (short)1;
+                a += 1;
             }
             while (!(a > aa.Length - 1));
         }
@@ -997,7 +997,7 @@ namespace gpscar
             do
             {
                 allwav = allwav + Strings.Trim(Convert.ToString(ds.Rows[a][2])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][4])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][3])) + "*";
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ds.Rows.Count - 1));
             if ((Button7.Text == "全部播放"))
@@ -1049,7 +1049,7 @@ namespace gpscar
                         }
                     }
 
-                    a += (short)1;
+                    a += 1;
                 }
                 while (!(a > ListView1.Items.Count - 1));
                 show_sitejudge(Label2.Name.Trim());
@@ -1072,7 +1072,7 @@ namespace gpscar
                     if (ListView2.Items[a].Checked)
                         Form2.Default.runsql("delete from site_judge where site_bh='" + sqltext(Strings.Trim(Convert.ToString(ListView2.Items[a].Tag.ToString().Split('|')[0]))) + "' " + "and  judge_id='" + sqltext(Strings.Trim(Convert.ToString(ListView2.Items[a].Tag.ToString().Split('|')[1]))) + "'");
 
-                    a += (short)1;
+                    a += 1;
                 }
                 while (!(a > ListView2.Items.Count - 1));
                 show_sitejudge(Label2.Name.Trim());
