@@ -843,9 +843,6 @@ namespace gpscar
             short y = 0;
             short linebt = 0;
             short linenum = 0;
-            y = 0;
-            x = 0;
-            linenum = 0;
             // Buttons per row is the panel width divided by one button plus a gap on each side.
             // For Panel1, 787 / (120 + 2*5) gives about 6.05, and the conversion to short rounds
             // that to 6.
