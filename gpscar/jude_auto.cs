@@ -67,12 +67,10 @@ namespace gpscar
 
         public object fill_site(short line01)
         {
-            var dt = new DataTable();
-
             // Sites with no class (b1 null) appear under every class, next to those with the given
             // class.
             string sql = "select sitename as 名称,a0188 as 编号  from site where b1 isnull or b1='" + line01.ToString() + "' order by a0188 ";
-            dt = Form2.Default.runsqltb(sql);
+            var dt = Form2.Default.runsqltb(sql);
 
             if (dt.Rows.Count < 1)
             {
@@ -131,10 +129,8 @@ namespace gpscar
 
         public void showpp(short a0188)
         {
-            var dt = new DataTable();
-
             string sql = "select judge_id,j_wztype,j_wz,j_gs,j_sql2,j_wav,j_type,j_gps1,j_gps2,j_isend,b4,j_gs,b1,j_km from judge_auto where a0188='" + a0188.ToString() + "' ";
-            dt = Form2.Default.runsqltb(sql);
+            var dt = Form2.Default.runsqltb(sql);
 
             // A site with no rules still clears the list, so the previous site's buttons do not
             // remain.

@@ -552,8 +552,7 @@ namespace gpscar
         /// </summary>
         public short fill_fz(short type)
         {
-            DataTable ss = new DataTable();
-            ss = Form2.Default.runsqltb("select xh,name from judge_group order by sx ");
+            DataTable ss = Form2.Default.runsqltb("select xh,name from judge_group order by sx ");
             if (ss.Rows.Count < 1)
             {
                 Module1.zmsg("还没有分组！", "", 0);
@@ -659,8 +658,7 @@ namespace gpscar
 
         public void show_sitejudge(string site)
         {
-            DataTable ds = new DataTable();
-            ds = Form2.Default.runsqltb("select a0188,bh,jname  from v_site_judge where " + "a0188='" + sqltext(site) + "' and isend=1");
+            DataTable ds = Form2.Default.runsqltb("select a0188,bh,jname  from v_site_judge where " + "a0188='" + sqltext(site) + "' and isend=1");
             if (ds.Rows.Count < 1)
             {
                 ListView2.Items.Clear();
@@ -685,8 +683,7 @@ namespace gpscar
 
         private void fz_bn_clik2(object sender, System.EventArgs e)
         {
-            DataTable ds = new DataTable();
-            ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where j_group='" + sqltext(Convert.ToString(((Button)sender).Tag)) + "' and sien=1  order by j_group,j_order ");
+            DataTable ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where j_group='" + sqltext(Convert.ToString(((Button)sender).Tag)) + "' and sien=1  order by j_group,j_order ");
             if (ds.Rows.Count < 1)
             {
                 ListView1.Items.Clear();
@@ -729,8 +726,7 @@ namespace gpscar
 
         public short fill_cangy()
         {
-            DataTable ds = new DataTable();
-            ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where sien=1 and j_default=1 order by j_group,j_order ");
+            DataTable ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where sien=1 and j_default=1 order by j_group,j_order ");
             if (ds.Rows.Count < 1)
             {
                 return 0;
@@ -761,8 +757,7 @@ namespace gpscar
 
         public short fill_all(string fz)
         {
-            DataTable ds = new DataTable();
-            ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where j_group='" + sqltext(fz) + "' and sien=1  order by j_group,j_order ");
+            DataTable ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where j_group='" + sqltext(fz) + "' and sien=1  order by j_group,j_order ");
             if (ds.Rows.Count < 1)
             {
                 Module1.zmsg("没有评判项目", "", 0);
@@ -978,10 +973,9 @@ namespace gpscar
                 return;
             }
 
-            var ds = new DataTable();
             // This selects items with j_default=0, which is the complement of the common-items tab
             // filled by fill_cangy.
-            ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where  sien=1 and j_default=0 order by j_group,j_order ");
+            var ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where  sien=1 and j_default=0 order by j_group,j_order ");
             if (ds.Rows.Count < 1)
             {
                 return;

@@ -47,10 +47,9 @@ namespace gpscar
 			// caller sets it before the form is shown.
 			if ((Label5.Text != "-1"))
 			{
-				DataTable d = new DataTable();
 				// Single quotes are doubled because the key is spliced into the SQL text; a quote
 				// left single would end the string literal early.
-				d = Form2.Default.runsqltb("select * from judge_wav where bh='" + Label5.Text.Trim().Replace("'", "''") + "'");
+				DataTable d = Form2.Default.runsqltb("select * from judge_wav where bh='" + Label5.Text.Trim().Replace("'", "''") + "'");
 				if ((d.Rows.Count > 0))
 				{
 					// Only the first matching row is used; with no match the boxes keep their

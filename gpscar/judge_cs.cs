@@ -21,8 +21,7 @@ namespace gpscar
         public void cs2load()
         {
             int i;
-            DataTable dt = new DataTable();
-            dt = Form2.Default.runsqltb("select * from judge_auto_cs");
+            DataTable dt = Form2.Default.runsqltb("select * from judge_auto_cs");
             for (i = 0; i <= Conversions.ToInteger(Conversion.Int(dt.Rows.Count - 1)); i++)
             {
                 autozt_val t = new autozt_val();
