@@ -83,8 +83,7 @@ namespace gpscar
 
         public void ListBox1_SelectedIndexChanged(object sender, EventArgs e)
         {
-            autozt_val t = new autozt_val();
-            t = ListBox1.SelectedItem as autozt_val;
+            autozt_val t = ListBox1.SelectedItem as autozt_val;
             Label3.Text = t.val_bz;
             Label6.Text = t.val_bh.ToString();
             Label7.Text = t.val_ne;
