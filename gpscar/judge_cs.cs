@@ -22,7 +22,7 @@ namespace gpscar
         {
             int i;
             DataTable dt = Form2.Default.runsqltb("select * from judge_auto_cs");
-            for (i = 0; i <= Conversions.ToInteger(Conversion.Int(dt.Rows.Count - 1)); i++)
+            for (i = 0; i <= dt.Rows.Count - 1; i++)
             {
                 autozt_val t = new autozt_val();
                 t.val_ne = Strings.Trim(Convert.ToString(dt.Rows[i]["cs_name"]));
