@@ -667,7 +667,7 @@ namespace gpscar
         public void Button2_Click_1(object sender, System.EventArgs e)
         {
             // Toggles the on-screen keyboard of the device.
-            if (this.InputPanel1.Enabled == true)
+            if (this.InputPanel1.Enabled)
             {
                 this.InputPanel1.Enabled = false;
             }
@@ -687,7 +687,7 @@ namespace gpscar
         {
             string sql;
             string ert;
-            if (sc == true)
+            if (sc)
             {
                 // The first SelectedIndexChanged, raised while fill_site_c fills the list during
                 // Load, is skipped because Load calls fill_site itself; later selections reload

@@ -329,7 +329,7 @@ namespace gpscar
         public void Button5_Click_1(object sender, EventArgs e)
         {
             // Shows or hides the soft input panel.
-            if (InputPanel1.Enabled == true)
+            if (InputPanel1.Enabled)
             {
                 InputPanel1.Enabled = false;
             }
