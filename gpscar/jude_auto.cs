@@ -251,7 +251,7 @@ namespace gpscar
         {
             // Step buttons act on whichever field last had focus, s. The time or start field moves
             // by 1, the end distance by 5.
-            if (System.Convert.ToString(s.Name) == "TextBox1")
+            if (s.Name == "TextBox1")
             {
                 int wz;
                 // Unparsable text is treated as 0, as for the end distance below.
@@ -260,7 +260,7 @@ namespace gpscar
             }
             else
             {
-                if (System.Convert.ToString(s.Name) == "TextBox3")
+                if (s.Name == "TextBox3")
                 {
                     int km;
                     // Unparsable text is treated as 0, so one press sets the field to 5.
@@ -273,7 +273,7 @@ namespace gpscar
         //减少
         public void Button3_Click(System.Object sender, System.EventArgs e)
         {
-            if (System.Convert.ToString(s.Name) == "TextBox1")
+            if (s.Name == "TextBox1")
             {
                 int wz;
                 // Unparsable text is treated as 0, and the field does not go below zero.
@@ -285,7 +285,7 @@ namespace gpscar
             }
             else
             {
-                if (System.Convert.ToString(s.Name) == "TextBox3")
+                if (s.Name == "TextBox3")
                 {
                     int km;
                     // Unparsable text is treated as 0, and an end value from 1 to 4 stops at zero.
@@ -701,7 +701,7 @@ namespace gpscar
             // statement reports at least one affected row.
             if (Form2.Default.runsql("update site_class set ismen='0'") > 0)
             {
-                sql = "update site_class set ismen='1' where a21='" + sqlText(Strings.Trim(System.Convert.ToString(this.ComboBox3.Text.Split('|')[0]))) + "'";
+                sql = "update site_class set ismen='1' where a21='" + sqlText(Strings.Trim(this.ComboBox3.Text.Split('|')[0])) + "'";
                 ert = System.Convert.ToString(Form2.Default.runsql(sql));
                 if (ert == "1")
                 {

@@ -1029,11 +1029,11 @@ namespace gpscar
                     {
                         // Inserts only when runsql2 finds no existing row, so checking an item
                         // that is already assigned adds no duplicate.
-                        if ((Form2.Default.runsql2("select site_bh from site_judge where site_bh='" + sqltext(Label2.Name.Trim()) + "' " + "and judge_id='" + sqltext(Strings.Trim(Convert.ToString(ListView1.Items[a].Tag.ToString().Split('|')[0]))) + "'") == null))
+                        if ((Form2.Default.runsql2("select site_bh from site_judge where site_bh='" + sqltext(Label2.Name.Trim()) + "' " + "and judge_id='" + sqltext(Strings.Trim(ListView1.Items[a].Tag.ToString().Split('|')[0])) + "'") == null))
                         {
                             // A new row gets a03=0, sx=0 and isend=1. show_sitejudge lists only
                             // rows with isend=1.
-                            if ((Form2.Default.runsql("insert into site_judge(a03,site_bh,judge_id,sx,isend)" + "values(0,'" + sqltext(Label2.Name.Trim()) + "','" + sqltext(Strings.Trim(Convert.ToString(ListView1.Items[a].Tag.ToString().Split('|')[0]))) + "',0,1)") < 1))
+                            if ((Form2.Default.runsql("insert into site_judge(a03,site_bh,judge_id,sx,isend)" + "values(0,'" + sqltext(Label2.Name.Trim()) + "','" + sqltext(Strings.Trim(ListView1.Items[a].Tag.ToString().Split('|')[0])) + "',0,1)") < 1))
                             {
                                 Module1.zmsg("插入失败", "", 0);
                             }
@@ -1061,7 +1061,7 @@ namespace gpscar
                 do
                 {
                     if (ListView2.Items[a].Checked)
-                        Form2.Default.runsql("delete from site_judge where site_bh='" + sqltext(Strings.Trim(Convert.ToString(ListView2.Items[a].Tag.ToString().Split('|')[0]))) + "' " + "and  judge_id='" + sqltext(Strings.Trim(Convert.ToString(ListView2.Items[a].Tag.ToString().Split('|')[1]))) + "'");
+                        Form2.Default.runsql("delete from site_judge where site_bh='" + sqltext(Strings.Trim(ListView2.Items[a].Tag.ToString().Split('|')[0])) + "' " + "and  judge_id='" + sqltext(Strings.Trim(ListView2.Items[a].Tag.ToString().Split('|')[1])) + "'");
 
                     a += 1;
                 }
@@ -1166,7 +1166,7 @@ namespace gpscar
             {
                 // If no group has been chosen, Label4 still reads "分组", and that text is passed on
                 // as the group key.
-                fill_all(Convert.ToString(Label4.Text.Split('|')[0]));
+                fill_all(Label4.Text.Split('|')[0]);
             }
         }
 

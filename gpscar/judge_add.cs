@@ -267,7 +267,7 @@ namespace gpscar
         {
             carname = My.Resources.Resources.carname;
             // The folder holding the running assembly, used to locate psounds.
-            apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
+            apppath = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location);
 
             // This call is required by the Windows Form Designer.
             InitializeComponent();
@@ -351,7 +351,7 @@ namespace gpscar
                 {
                     // Keeps the text before the first '.', so "brake.wav" gives "brake" and
                     // "a.b.wav" gives "a". The result fills both the name and the WAV name.
-                    var myvalue = Convert.ToString(driveselect.Split('.')[0]);
+                    var myvalue = driveselect.Split('.')[0];
                     TextBox6.Text = myvalue;
                     TextBox4.Text = myvalue;
                 }

@@ -85,7 +85,7 @@ namespace gpscar
         {
             autozt_val t = ListBox1.SelectedItem as autozt_val;
             Label3.Text = t.val_bz;
-            Label6.Text = t.val_bh.ToString();
+            Label6.Text = t.val_bh;
             Label7.Text = t.val_ne;
             // Value i goes to TextBox(i+1). Boxes past the end of this list are emptied, so no
             // value of an earlier preset stays.
