@@ -578,19 +578,19 @@ namespace gpscar
             // Index 0 (timed) shows only the seconds field. Index 1 (distance) shows a
             // start-to-end range and resets it to 10–100 m, so any loaded values are lost when the
             // mode is switched.
-            if (System.Convert.ToString(this.ComboBox2.SelectedIndex) == "0")
+            if (this.ComboBox2.SelectedIndex == 0)
             {
                 this.TextBox3.Visible = false;
                 this.Label7.Text = "秒";
                 this.TextBox1.Visible = true;
             }
-            else if (System.Convert.ToString(this.ComboBox2.SelectedIndex) == "1")
+            else if (this.ComboBox2.SelectedIndex == 1)
             {
                 Label7.Text = "米至";
                 this.TextBox1.Visible = true;
-                this.TextBox1.Text = System.Convert.ToString(10);
+                this.TextBox1.Text = "10";
                 this.TextBox3.Visible = true;
-                this.TextBox3.Text = System.Convert.ToString(100);
+                this.TextBox3.Text = "100";
             }
         }
 
