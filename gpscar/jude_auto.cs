@@ -159,7 +159,6 @@ namespace gpscar
                     // shifts them too.
                     withBlock.Tag = Strings.Trim(System.Convert.ToString(dt.Rows[i]["judge_id"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_wztype"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_wz"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_sql2"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_wav"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_gps1"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_gps2"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_isend"]) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["b4"]))) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_gs"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_type"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["b1"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_km"]));
                     withBlock.Width = 75;
-                    withBlock.Width = 75;
                     withBlock.Height = 30;
                     withBlock.Click += ppbu_clik;
                     bu.Add(withBlock);
