@@ -795,22 +795,22 @@ namespace gpscar
 
         private void cy_bn_clik(object sender, System.EventArgs e)
         {
-            object[] fields;
+            string[] fields;
             fields = ((Button)sender).Tag.ToString().Split('|');
             czbh1 = Convert.ToInt16(fields[0]);
-            TextBox1.Text = Convert.ToString(fields[2]);
-            TextBox2.Text = Convert.ToString(fields[3]);
-            kaoshi(Convert.ToString(fields[1]), Convert.ToString(fields[3]), Convert.ToInt16(fields[4]));
+            TextBox1.Text = fields[2];
+            TextBox2.Text = fields[3];
+            kaoshi(fields[1], fields[3], Convert.ToInt16(fields[4]));
         }
 
         private void all_bn_clik(object sender, System.EventArgs e)
         {
-            object[] fields;
+            string[] fields;
             fields = ((Button)sender).Tag.ToString().Split('|');
             czbh2 = Convert.ToInt16(fields[0]);
-            TextBox4.Text = Convert.ToString(fields[2]);
-            TextBox3.Text = Convert.ToString(fields[3]);
-            kaoshi(Convert.ToString(fields[1]), Convert.ToString(fields[3]), Convert.ToInt16(fields[4]));
+            TextBox4.Text = fields[2];
+            TextBox3.Text = fields[3];
+            kaoshi(fields[1], fields[3], Convert.ToInt16(fields[4]));
         }
 
         /// <summary>
