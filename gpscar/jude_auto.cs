@@ -13,7 +13,7 @@ namespace gpscar
     public partial class jude_auto : Form
     {
 
-        private System.Windows.Forms.TextBox s;
+        private System.Windows.Forms.TextBox stepbox;
         private bool sc = false;
         Font newfont = new Font("", 13f, FontStyle.Bold);
 
@@ -231,7 +231,7 @@ namespace gpscar
             this.ComboBox1.SelectedIndex = 0;
             // Defaults the step buttons to the time or start field until another field takes
             // focus.
-            this.s = TextBox1;
+            this.stepbox = TextBox1;
 
             if (Module1.judeauto == 0)
             {
@@ -248,9 +248,9 @@ namespace gpscar
         //增加
         public void Button4_Click(System.Object sender, System.EventArgs e)
         {
-            // Step buttons act on whichever field last had focus, s. The time or start field moves
-            // by 1, the end distance by 5.
-            if (s.Name == "TextBox1")
+            // Step buttons act on whichever field last had focus, stepbox. The time or start field
+            // moves by 1, the end distance by 5.
+            if (stepbox.Name == "TextBox1")
             {
                 int wz;
                 // Unparsable text is treated as 0, as for the end distance below.
@@ -259,7 +259,7 @@ namespace gpscar
             }
             else
             {
-                if (s.Name == "TextBox3")
+                if (stepbox.Name == "TextBox3")
                 {
                     int km;
                     // Unparsable text is treated as 0, so one press sets the field to 5.
@@ -272,7 +272,7 @@ namespace gpscar
         //减少
         public void Button3_Click(System.Object sender, System.EventArgs e)
         {
-            if (s.Name == "TextBox1")
+            if (stepbox.Name == "TextBox1")
             {
                 int wz;
                 // Unparsable text is treated as 0, and the field does not go below zero.
@@ -284,7 +284,7 @@ namespace gpscar
             }
             else
             {
-                if (s.Name == "TextBox3")
+                if (stepbox.Name == "TextBox3")
                 {
                     int km;
                     // Unparsable text is treated as 0, and an end value from 1 to 4 stops at zero.
@@ -644,12 +644,12 @@ namespace gpscar
         }
         public void TextBox1_GotFocus(object sender, System.EventArgs e)
         {
-            this.s = TextBox1;
+            this.stepbox = TextBox1;
 
         }
         public void TextBox3_GotFocus(object sender, System.EventArgs e)
         {
-            this.s = TextBox3;
+            this.stepbox = TextBox3;
         }
         public void TextBox3_TextChanged(object sender, System.EventArgs e)
         {
