@@ -301,15 +301,15 @@ namespace gpscar
         public void Button1_Click(System.Object sender, System.EventArgs e)
         {
 
-            var haha = new judge_cs();
+            var paramform = new judge_cs();
 
-            haha.Label5.Text = TextBox2.Text;
-            haha.ShowDialog();
+            paramform.Label5.Text = TextBox2.Text;
+            paramform.ShowDialog();
             // The parameter and rule name are taken only when the dialog is confirmed.
-            if (haha.DialogResult == DialogResult.OK)
+            if (paramform.DialogResult == DialogResult.OK)
             {
-                TextBox2.Text = haha.Label5.Text;
-                TextBox4.Text = haha.Label7.Text;
+                TextBox2.Text = paramform.Label5.Text;
+                TextBox4.Text = paramform.Label7.Text;
             }
         }
 
