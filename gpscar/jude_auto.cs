@@ -342,18 +342,18 @@ namespace gpscar
             }
             else
             {
-                string temp1 = "";
+                string newid = "";
                 try
                 {
                     // The new judge_id is one more than the largest id in the whole table, not
                     // only this site. If max() gives nothing that converts, the catch starts the
                     // ids at 1.
                     int rrc = System.Convert.ToInt32(Form2.Default.runsql2("select max(judge_id) from judge_auto")) + 1;
-                    temp1 = System.Convert.ToString(rrc);
+                    newid = System.Convert.ToString(rrc);
                 }
                 catch (Exception)
                 {
-                    temp1 = "1";
+                    newid = "1";
                 }
 
                 // A rule counts as a duplicate when the same name (j_gs) already exists at this
@@ -362,7 +362,7 @@ namespace gpscar
                 {
                     string sql;
                     sql = "insert into judge_auto(judge_id,a0188,j_gs,j_wztype,j_wz,j_sql2_is,j_sql2,j_wav,j_type,j_gps1,j_gps2,j_km,j_isend,b4,b6,b1,b2)values";
-                    sql = sql + "('" + temp1 + "','" + sqlText(Label1.Text) + "','" + sqlText(TextBox4.Text) + "','" + sqlText(ComboBox2.Text) + "','" + sqlText(TextBox1.Text) + "',";
+                    sql = sql + "('" + newid + "','" + sqlText(Label1.Text) + "','" + sqlText(TextBox4.Text) + "','" + sqlText(ComboBox2.Text) + "','" + sqlText(TextBox1.Text) + "',";
                     // The fixed values are j_sql2_is '1', j_gps1 '1', j_gps2 '2' and b2 '0'.
                     // j_isend starts at 1, so a new rule is active. j_km and b4 both take the
                     // TextBox3 end distance, and b1 takes TextBox5.
@@ -630,15 +630,15 @@ namespace gpscar
 
         private void Button7_Click(System.Object sender, System.EventArgs e)
         {
-            string temp1 = "0";
+            string newid = "0";
             try
             {
                 int rrc = System.Convert.ToInt32(Form2.Default.runsql2("select max(judge_id) from judge_auto")) + 1;
-                temp1 = System.Convert.ToString(rrc);
+                newid = System.Convert.ToString(rrc);
             }
             catch (Exception)
             {
-                temp1 = "1";
+                newid = "1";
             }
 
         }
