@@ -460,10 +460,10 @@ namespace gpscar
                     // identical values. j_default holds the spoken-mode flag. The group is the
                     // part of Label3 before the first '|'.
                     var sql = "insert into judge_wav(bh,name,wav,text,text2,coufen,coufen2,j_default,j_order,j_group,sien)values('" + Microsoft.VisualBasic.Strings.Trim(Convert.ToString(j)) + "','" + SqlText(TextBox6.Text.Trim()) + "'," + "'" + SqlText(TextBox4.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "'," + "'" + myif.ToString() + "','" + Microsoft.VisualBasic.Strings.Trim(Convert.ToString(j)) + "','" + SqlText(Label3.Text.Split('|')[0].Trim()) + "','1')";
-                    var tempxx = Convert.ToString(Form2.Default.runsql(sql));
+                    var result = Convert.ToString(Form2.Default.runsql(sql));
                     // runsql returns "1" on success; any other result is shown to the user as the
                     // message.
-                    if (tempxx == "1")
+                    if (result == "1")
                     {
                         Module1.zmsg("成功", "", 0);
                         // TextBox6 keeps its name, but the empty check needs TextBox4 and TextBox2
@@ -474,7 +474,7 @@ namespace gpscar
                     }
                     else
                     {
-                        Module1.zmsg(tempxx, "", 0);
+                        Module1.zmsg(result, "", 0);
                     }
                 }
             }
