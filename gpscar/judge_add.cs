@@ -346,12 +346,12 @@ namespace gpscar
             newform.ShowDialog();
             if (newform.DialogResult == System.Windows.Forms.DialogResult.OK)
             {
-                var driveselect = newform.Label1.Text;
-                if (!string.IsNullOrEmpty(driveselect))
+                var wavfile = newform.Label1.Text;
+                if (!string.IsNullOrEmpty(wavfile))
                 {
                     // Keeps the text before the first '.', so "brake.wav" gives "brake" and
                     // "a.b.wav" gives "a". The result fills both the name and the WAV name.
-                    var myvalue = driveselect.Split('.')[0];
+                    var myvalue = wavfile.Split('.')[0];
                     TextBox6.Text = myvalue;
                     TextBox4.Text = myvalue;
                 }
