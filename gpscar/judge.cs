@@ -948,7 +948,7 @@ namespace gpscar
                 if ((aa[a] != ""))
                 {
                     bb = aa[a].Split('|');
-                    var myDelegate = new myDelegate(SetWindowText);
+                    var myDelegate = new myDelegate(ShowItemText);
                     Invoke(myDelegate, new object[] { bb[2], bb[1] });
                     newsound.playwav(apppath + "\\psounds\\" + bb[0].Trim() + ".wav", 1);
                     newsound.playwav(apppath + "\\psounds\\c" + bb[1].Trim() + ".wav", 1);
@@ -959,10 +959,10 @@ namespace gpscar
             while (!(a > aa.Length - 1));
         }
 
-        private void SetWindowText(string myString, string myString2)
+        private void ShowItemText(string text, string deduction)
         {
-            TextBox4.Text = myString;
-            TextBox3.Text = myString2;
+            TextBox4.Text = text;
+            TextBox3.Text = deduction;
         }
 
         public void Button7_Click(object sender, System.EventArgs e)
