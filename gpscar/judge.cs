@@ -940,23 +940,23 @@ namespace gpscar
         /// </summary>
         public void playallwav()
         {
-            string[] aa = allwav.Split('*');
-            string[] bb = null;
+            string[] records = allwav.Split('*');
+            string[] fields = null;
             short a = 0;
             do
             {
-                if ((aa[a] != ""))
+                if ((records[a] != ""))
                 {
-                    bb = aa[a].Split('|');
+                    fields = records[a].Split('|');
                     var myDelegate = new myDelegate(ShowItemText);
-                    Invoke(myDelegate, new object[] { bb[2], bb[1] });
-                    newsound.playwav(apppath + "\\psounds\\" + bb[0].Trim() + ".wav", 1);
-                    newsound.playwav(apppath + "\\psounds\\c" + bb[1].Trim() + ".wav", 1);
+                    Invoke(myDelegate, new object[] { fields[2], fields[1] });
+                    newsound.playwav(apppath + "\\psounds\\" + fields[0].Trim() + ".wav", 1);
+                    newsound.playwav(apppath + "\\psounds\\c" + fields[1].Trim() + ".wav", 1);
                 }
 
                 a += 1;
             }
-            while (!(a > aa.Length - 1));
+            while (!(a > records.Length - 1));
         }
 
         private void ShowItemText(string text, string deduction)
