@@ -7,7 +7,7 @@ using Xunit;
 
 namespace gpscar.Tests;
 
-/// <summary>Issue 4, jobs 7 and 8: judging items (judge) and auxiliary judging (jude_auto).</summary>
+/// <summary>Judging items (judge) and auxiliary judging (jude_auto).</summary>
 public class JudgingTests
 {
     private static void Wavs(params string[] names)
@@ -35,7 +35,7 @@ public class JudgingTests
     }
 
     [Fact]
-    public void Job7_JudgeGroupsItemsPlayAndSites()
+    public void JudgeGroupsItemsPlayAndSites()
     {
         Form2 main = TestEnv.FreshMain();
         Wavs("yx", "c100", "c105");
@@ -96,7 +96,7 @@ public class JudgingTests
     }
 
     [Fact]
-    public void Job7_CommonItemsSpeak_GroupWithItemsStays_PlayingWaitsForTheExam()
+    public void CommonItemsSpeak_GroupWithItemsStays_PlayingWaitsForTheExam()
     {
         Form2 main = TestEnv.FreshMain();
         Wavs("yx", "c100");
@@ -131,7 +131,7 @@ public class JudgingTests
     }
 
     [Fact]
-    public void Job8_AuxiliaryJudgingRulesVoiceParametersAndSwitch()
+    public void AuxiliaryJudgingRulesVoiceParametersAndSwitch()
     {
         Form2 main = TestEnv.FreshMain();
         main.runsql("insert into site(a0188,sitename,b1) values(5,'路口','2')");
@@ -228,7 +228,7 @@ public class JudgingTests
     }
 
     [Fact]
-    public void Job8_ParametersKeepTheirPreset()
+    public void ParametersKeepTheirPreset()
     {
         Form2 main = TestEnv.FreshMain();
         main.runsql("insert into site(a0188,sitename,b1) values(5,'路口','2')");
