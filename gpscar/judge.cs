@@ -1107,7 +1107,7 @@ namespace gpscar
                     nh = nh + 1;
                 }
 
-                string mss = Convert.ToString(Form2.Default.runsql("insert into judge_group(xh,name,sx)values('" + Strings.Trim(Convert.ToString(nh)) + "','" + sqltext(newin.TextBox1.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(nh)) + "')"));
+                string mss = Convert.ToString(Form2.Default.runsql("insert into judge_group(xh,name,sx)values('" + nh.ToString() + "','" + sqltext(newin.TextBox1.Text.Trim()) + "','" + nh.ToString() + "')"));
                 // runsql's result is compared as text, and "1" counts as success.
                 if ((mss == "1"))
                 {
@@ -1183,7 +1183,7 @@ namespace gpscar
             {
                 // Only the judge_wav row is deleted. The prompt asks the user to make sure the
                 // item was never assigned to a station.
-                mss = Convert.ToString(Form2.Default.runsql("delete from  judge_wav where bh='" + czbh2.ToString().Trim() + "'"));
+                mss = Convert.ToString(Form2.Default.runsql("delete from  judge_wav where bh='" + czbh2.ToString() + "'"));
                 if ((mss == "-1"))
                 {
                     Module1.zmsg("删除失败", "", 0);

@@ -459,7 +459,7 @@ namespace gpscar
                     // The same j fills both bh and j_order. text/text2 and coufen/coufen2 get
                     // identical values. j_default holds the spoken-mode flag. The group is the
                     // part of Label3 before the first '|'.
-                    var sql = "insert into judge_wav(bh,name,wav,text,text2,coufen,coufen2,j_default,j_order,j_group,sien)values('" + Microsoft.VisualBasic.Strings.Trim(Convert.ToString(j)) + "','" + SqlText(TextBox6.Text.Trim()) + "'," + "'" + SqlText(TextBox4.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "'," + "'" + speaktext.ToString() + "','" + Microsoft.VisualBasic.Strings.Trim(Convert.ToString(j)) + "','" + SqlText(Label3.Text.Split('|')[0].Trim()) + "','1')";
+                    var sql = "insert into judge_wav(bh,name,wav,text,text2,coufen,coufen2,j_default,j_order,j_group,sien)values('" + j.ToString() + "','" + SqlText(TextBox6.Text.Trim()) + "'," + "'" + SqlText(TextBox4.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "'," + "'" + speaktext.ToString() + "','" + j.ToString() + "','" + SqlText(Label3.Text.Split('|')[0].Trim()) + "','1')";
                     var result = Convert.ToString(Form2.Default.runsql(sql));
                     // runsql returns "1" on success; any other result is shown to the user as the
                     // message.
