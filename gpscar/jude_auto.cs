@@ -172,18 +172,18 @@ namespace gpscar
 
         public void ppbu_clik(System.Object sender, System.EventArgs e)
         {
-            string a = ((Button)sender).Tag.ToString();
+            string tag = ((Button)sender).Tag.ToString();
             // Indexes below follow the order built in showpp; the tag always has thirteen fields,
-            // so b[12] is the last one.
-            string[] b = a.Split('|');
+            // so fields[12] is the last one.
+            string[] fields = tag.Split('|');
 
-            Label12.Text = b[0];
+            Label12.Text = fields[0];
             // Edit, delete and enable/disable only become usable once a rule is picked.
             Button11.Enabled = this.Enabled;
             Button10.Enabled = this.Enabled;
             Button12.Enabled = this.Enabled;
 
-            if (b[1] == "按时")
+            if (fields[1] == "按时")
             {
                 ComboBox2.SelectedIndex = 0;
             }
@@ -192,9 +192,9 @@ namespace gpscar
                 ComboBox2.SelectedIndex = 1;
             }
 
-            TextBox1.Text = b[2];
+            TextBox1.Text = fields[2];
 
-            if (b[10] == "连续")
+            if (fields[10] == "连续")
             {
                 ComboBox1.SelectedIndex = 1;
             }
@@ -203,19 +203,19 @@ namespace gpscar
                 ComboBox1.SelectedIndex = 0;
             }
 
-            TextBox2.Text = b[3];
-            TextBox3.Text = b[12].Trim ();
-            TextBox4.Text = b[9].Trim ();
-            TextBox5.Text = b[11].Trim ();
+            TextBox2.Text = fields[3];
+            TextBox3.Text = fields[12].Trim ();
+            TextBox4.Text = fields[9].Trim ();
+            TextBox5.Text = fields[11].Trim ();
 
 
             // Label6 keeps the "code|name" form from the wav picker, and the add and edit handlers
             // save only the part before the first '|'.
-            Label6.Text = b[4] + "|" + Strings.Trim(System.Convert.ToString(Form2.Default.runsql2("select name from judge_wav where bh='" + sqlText(b[4].Trim()) + "'")));
+            Label6.Text = fields[4] + "|" + Strings.Trim(System.Convert.ToString(Form2.Default.runsql2("select name from judge_wav where bh='" + sqlText(fields[4].Trim()) + "'")));
 
             // j_isend is shown as "True" when the rule is active, and the button then offers to
             // stop it. Any other text makes the button offer to start it.
-            if (b[7].Trim() == "True")
+            if (fields[7].Trim() == "True")
             {
                 Button12.Text = "停用评判";
             }
