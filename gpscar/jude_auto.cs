@@ -685,7 +685,7 @@ namespace gpscar
         private void ComboBox3_SelectedIndexChanged_1(object sender, System.EventArgs e)
         {
             string sql;
-            string ert;
+            string rsl;
             if (sc)
             {
                 // The first SelectedIndexChanged, raised while fill_site_c fills the list during
@@ -701,8 +701,8 @@ namespace gpscar
             if (Form2.Default.runsql("update site_class set ismen='0'") > 0)
             {
                 sql = "update site_class set ismen='1' where a21='" + sqlText(Strings.Trim(this.ComboBox3.Text.Split('|')[0])) + "'";
-                ert = System.Convert.ToString(Form2.Default.runsql(sql));
-                if (ert == "1")
+                rsl = System.Convert.ToString(Form2.Default.runsql(sql));
+                if (rsl == "1")
                 {
                 }
                 else
