@@ -13,7 +13,7 @@ namespace gpscar
     public partial class jude_auto : Form
     {
 
-        private System.Windows.Forms.TextBox s;
+        private System.Windows.Forms.TextBox stepbox;
         private bool sc = false;
         Font newfont = new Font("", 13f, FontStyle.Bold);
 
@@ -67,12 +67,10 @@ namespace gpscar
 
         public object fill_site(short line01)
         {
-            var dt = new DataTable();
-
             // Sites with no class (b1 null) appear under every class, next to those with the given
             // class.
             string sql = "select sitename as 名称,a0188 as 编号  from site where b1 isnull or b1='" + line01.ToString() + "' order by a0188 ";
-            dt = Form2.Default.runsqltb(sql);
+            var dt = Form2.Default.runsqltb(sql);
 
             if (dt.Rows.Count < 1)
             {
@@ -131,10 +129,8 @@ namespace gpscar
 
         public void showpp(short a0188)
         {
-            var dt = new DataTable();
-
             string sql = "select judge_id,j_wztype,j_wz,j_gs,j_sql2,j_wav,j_type,j_gps1,j_gps2,j_isend,b4,j_gs,b1,j_km from judge_auto where a0188='" + a0188.ToString() + "' ";
-            dt = Form2.Default.runsqltb(sql);
+            var dt = Form2.Default.runsqltb(sql);
 
             // A site with no rules still clears the list, so the previous site's buttons do not
             // remain.
@@ -163,7 +159,6 @@ namespace gpscar
                     // shifts them too.
                     withBlock.Tag = Strings.Trim(System.Convert.ToString(dt.Rows[i]["judge_id"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_wztype"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_wz"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_sql2"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_wav"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_gps1"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_gps2"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_isend"]) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["b4"]))) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_gs"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_type"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["b1"])) + "|" + Strings.Trim(System.Convert.ToString(dt.Rows[i]["j_km"]));
                     withBlock.Width = 75;
-                    withBlock.Width = 75;
                     withBlock.Height = 30;
                     withBlock.Click += ppbu_clik;
                     bu.Add(withBlock);
@@ -177,18 +172,18 @@ namespace gpscar
 
         public void ppbu_clik(System.Object sender, System.EventArgs e)
         {
-            string a = ((Button)sender).Tag.ToString();
+            string tag = ((Button)sender).Tag.ToString();
             // Indexes below follow the order built in showpp; the tag always has thirteen fields,
-            // so b[12] is the last one.
-            string[] b = a.Split('|');
+            // so fields[12] is the last one.
+            string[] fields = tag.Split('|');
 
-            Label12.Text = b[0];
+            Label12.Text = fields[0];
             // Edit, delete and enable/disable only become usable once a rule is picked.
             Button11.Enabled = this.Enabled;
             Button10.Enabled = this.Enabled;
             Button12.Enabled = this.Enabled;
 
-            if (b[1] == "按时")
+            if (fields[1] == "按时")
             {
                 ComboBox2.SelectedIndex = 0;
             }
@@ -197,9 +192,9 @@ namespace gpscar
                 ComboBox2.SelectedIndex = 1;
             }
 
-            TextBox1.Text = b[2];
+            TextBox1.Text = fields[2];
 
-            if (b[10] == "连续")
+            if (fields[10] == "连续")
             {
                 ComboBox1.SelectedIndex = 1;
             }
@@ -208,19 +203,19 @@ namespace gpscar
                 ComboBox1.SelectedIndex = 0;
             }
 
-            TextBox2.Text = b[3];
-            TextBox3.Text = b[12].Trim ();
-            TextBox4.Text = b[9].Trim ();
-            TextBox5.Text = b[11].Trim ();
+            TextBox2.Text = fields[3];
+            TextBox3.Text = fields[12].Trim ();
+            TextBox4.Text = fields[9].Trim ();
+            TextBox5.Text = fields[11].Trim ();
 
 
             // Label6 keeps the "code|name" form from the wav picker, and the add and edit handlers
             // save only the part before the first '|'.
-            Label6.Text = b[4] + "|" + Strings.Trim(System.Convert.ToString(Form2.Default.runsql2("select name from judge_wav where bh='" + sqlText(b[4].Trim()) + "'")));
+            Label6.Text = fields[4] + "|" + Strings.Trim(System.Convert.ToString(Form2.Default.runsql2("select name from judge_wav where bh='" + sqlText(fields[4].Trim()) + "'")));
 
             // j_isend is shown as "True" when the rule is active, and the button then offers to
             // stop it. Any other text makes the button offer to start it.
-            if (b[7].Trim() == "True")
+            if (fields[7].Trim() == "True")
             {
                 Button12.Text = "停用评判";
             }
@@ -236,7 +231,7 @@ namespace gpscar
             this.ComboBox1.SelectedIndex = 0;
             // Defaults the step buttons to the time or start field until another field takes
             // focus.
-            this.s = TextBox1;
+            this.stepbox = TextBox1;
 
             if (Module1.judeauto == 0)
             {
@@ -253,9 +248,9 @@ namespace gpscar
         //增加
         public void Button4_Click(System.Object sender, System.EventArgs e)
         {
-            // Step buttons act on whichever field last had focus, s. The time or start field moves
-            // by 1, the end distance by 5.
-            if (System.Convert.ToString(s.Name) == "TextBox1")
+            // Step buttons act on whichever field last had focus, stepbox. The time or start field
+            // moves by 1, the end distance by 5.
+            if (stepbox.Name == "TextBox1")
             {
                 int wz;
                 // Unparsable text is treated as 0, as for the end distance below.
@@ -264,7 +259,7 @@ namespace gpscar
             }
             else
             {
-                if (System.Convert.ToString(s.Name) == "TextBox3")
+                if (stepbox.Name == "TextBox3")
                 {
                     int km;
                     // Unparsable text is treated as 0, so one press sets the field to 5.
@@ -277,7 +272,7 @@ namespace gpscar
         //减少
         public void Button3_Click(System.Object sender, System.EventArgs e)
         {
-            if (System.Convert.ToString(s.Name) == "TextBox1")
+            if (stepbox.Name == "TextBox1")
             {
                 int wz;
                 // Unparsable text is treated as 0, and the field does not go below zero.
@@ -289,7 +284,7 @@ namespace gpscar
             }
             else
             {
-                if (System.Convert.ToString(s.Name) == "TextBox3")
+                if (stepbox.Name == "TextBox3")
                 {
                     int km;
                     // Unparsable text is treated as 0, and an end value from 1 to 4 stops at zero.
@@ -306,15 +301,15 @@ namespace gpscar
         public void Button1_Click(System.Object sender, System.EventArgs e)
         {
 
-            var haha = new judge_cs();
+            var paramform = new judge_cs();
 
-            haha.Label5.Text = TextBox2.Text;
-            haha.ShowDialog();
+            paramform.Label5.Text = TextBox2.Text;
+            paramform.ShowDialog();
             // The parameter and rule name are taken only when the dialog is confirmed.
-            if (haha.DialogResult == DialogResult.OK)
+            if (paramform.DialogResult == DialogResult.OK)
             {
-                TextBox2.Text = haha.Label5.Text;
-                TextBox4.Text = haha.Label7.Text;
+                TextBox2.Text = paramform.Label5.Text;
+                TextBox4.Text = paramform.Label7.Text;
             }
         }
 
@@ -347,18 +342,18 @@ namespace gpscar
             }
             else
             {
-                string temp1 = "";
+                string newid = "";
                 try
                 {
                     // The new judge_id is one more than the largest id in the whole table, not
                     // only this site. If max() gives nothing that converts, the catch starts the
                     // ids at 1.
                     int rrc = System.Convert.ToInt32(Form2.Default.runsql2("select max(judge_id) from judge_auto")) + 1;
-                    temp1 = System.Convert.ToString(rrc);
+                    newid = System.Convert.ToString(rrc);
                 }
                 catch (Exception)
                 {
-                    temp1 = "1";
+                    newid = "1";
                 }
 
                 // A rule counts as a duplicate when the same name (j_gs) already exists at this
@@ -367,7 +362,7 @@ namespace gpscar
                 {
                     string sql;
                     sql = "insert into judge_auto(judge_id,a0188,j_gs,j_wztype,j_wz,j_sql2_is,j_sql2,j_wav,j_type,j_gps1,j_gps2,j_km,j_isend,b4,b6,b1,b2)values";
-                    sql = sql + "('" + temp1 + "','" + sqlText(Label1.Text) + "','" + sqlText(TextBox4.Text) + "','" + sqlText(ComboBox2.Text) + "','" + sqlText(TextBox1.Text) + "',";
+                    sql = sql + "('" + newid + "','" + sqlText(Label1.Text) + "','" + sqlText(TextBox4.Text) + "','" + sqlText(ComboBox2.Text) + "','" + sqlText(TextBox1.Text) + "',";
                     // The fixed values are j_sql2_is '1', j_gps1 '1', j_gps2 '2' and b2 '0'.
                     // j_isend starts at 1, so a new rule is active. j_km and b4 both take the
                     // TextBox3 end distance, and b1 takes TextBox5.
@@ -582,19 +577,19 @@ namespace gpscar
             // Index 0 (timed) shows only the seconds field. Index 1 (distance) shows a
             // start-to-end range and resets it to 10–100 m, so any loaded values are lost when the
             // mode is switched.
-            if (System.Convert.ToString(this.ComboBox2.SelectedIndex) == "0")
+            if (this.ComboBox2.SelectedIndex == 0)
             {
                 this.TextBox3.Visible = false;
                 this.Label7.Text = "秒";
                 this.TextBox1.Visible = true;
             }
-            else if (System.Convert.ToString(this.ComboBox2.SelectedIndex) == "1")
+            else if (this.ComboBox2.SelectedIndex == 1)
             {
                 Label7.Text = "米至";
                 this.TextBox1.Visible = true;
-                this.TextBox1.Text = System.Convert.ToString(10);
+                this.TextBox1.Text = "10";
                 this.TextBox3.Visible = true;
-                this.TextBox3.Text = System.Convert.ToString(100);
+                this.TextBox3.Text = "100";
             }
         }
 
@@ -635,26 +630,26 @@ namespace gpscar
 
         private void Button7_Click(System.Object sender, System.EventArgs e)
         {
-            string temp1 = "0";
+            string newid = "0";
             try
             {
                 int rrc = System.Convert.ToInt32(Form2.Default.runsql2("select max(judge_id) from judge_auto")) + 1;
-                temp1 = System.Convert.ToString(rrc);
+                newid = System.Convert.ToString(rrc);
             }
             catch (Exception)
             {
-                temp1 = "1";
+                newid = "1";
             }
 
         }
         public void TextBox1_GotFocus(object sender, System.EventArgs e)
         {
-            this.s = TextBox1;
+            this.stepbox = TextBox1;
 
         }
         public void TextBox3_GotFocus(object sender, System.EventArgs e)
         {
-            this.s = TextBox3;
+            this.stepbox = TextBox3;
         }
         public void TextBox3_TextChanged(object sender, System.EventArgs e)
         {
@@ -671,7 +666,7 @@ namespace gpscar
         public void Button2_Click_1(object sender, System.EventArgs e)
         {
             // Toggles the on-screen keyboard of the device.
-            if (this.InputPanel1.Enabled == true)
+            if (this.InputPanel1.Enabled)
             {
                 this.InputPanel1.Enabled = false;
             }
@@ -690,8 +685,8 @@ namespace gpscar
         private void ComboBox3_SelectedIndexChanged_1(object sender, System.EventArgs e)
         {
             string sql;
-            string ert;
-            if (sc == true)
+            string rsl;
+            if (sc)
             {
                 // The first SelectedIndexChanged, raised while fill_site_c fills the list during
                 // Load, is skipped because Load calls fill_site itself; later selections reload
@@ -705,9 +700,9 @@ namespace gpscar
             // statement reports at least one affected row.
             if (Form2.Default.runsql("update site_class set ismen='0'") > 0)
             {
-                sql = "update site_class set ismen='1' where a21='" + sqlText(Strings.Trim(System.Convert.ToString(this.ComboBox3.Text.Split('|')[0]))) + "'";
-                ert = System.Convert.ToString(Form2.Default.runsql(sql));
-                if (ert == "1")
+                sql = "update site_class set ismen='1' where a21='" + sqlText(Strings.Trim(this.ComboBox3.Text.Split('|')[0])) + "'";
+                rsl = System.Convert.ToString(Form2.Default.runsql(sql));
+                if (rsl == "1")
                 {
                 }
                 else

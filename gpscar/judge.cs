@@ -552,8 +552,7 @@ namespace gpscar
         /// </summary>
         public short fill_fz(short type)
         {
-            DataTable ss = new DataTable();
-            ss = Form2.Default.runsqltb("select xh,name from judge_group order by sx ");
+            DataTable ss = Form2.Default.runsqltb("select xh,name from judge_group order by sx ");
             if (ss.Rows.Count < 1)
             {
                 Module1.zmsg("还没有分组！", "", 0);
@@ -581,7 +580,7 @@ namespace gpscar
                 }
 
                 buton.Add(nb);
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ss.Rows.Count - 1));
             if (type == 0)
@@ -636,7 +635,7 @@ namespace gpscar
                 }
 
                 buton.Add(nb);
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ds.Rows.Count - 1));
             if (type == 0)
@@ -659,8 +658,7 @@ namespace gpscar
 
         public void show_sitejudge(string site)
         {
-            DataTable ds = new DataTable();
-            ds = Form2.Default.runsqltb("select a0188,bh,jname  from v_site_judge where " + "a0188='" + sqltext(site) + "' and isend=1");
+            DataTable ds = Form2.Default.runsqltb("select a0188,bh,jname  from v_site_judge where " + "a0188='" + sqltext(site) + "' and isend=1");
             if (ds.Rows.Count < 1)
             {
                 ListView2.Items.Clear();
@@ -677,7 +675,7 @@ namespace gpscar
                     // field 1 as judge_id.
                     mylist2.Tag = Strings.Trim(Convert.ToString(ds.Rows[a][0])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][1]));
                     ListView2.Items.Add(mylist2);
-                    a += (short)1;
+                    a += 1;
                 }
                 while (!(a > ds.Rows.Count - 1));
             }
@@ -685,8 +683,7 @@ namespace gpscar
 
         private void fz_bn_clik2(object sender, System.EventArgs e)
         {
-            DataTable ds = new DataTable();
-            ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where j_group='" + sqltext(Convert.ToString(((Button)sender).Tag)) + "' and sien=1  order by j_group,j_order ");
+            DataTable ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where j_group='" + sqltext(Convert.ToString(((Button)sender).Tag)) + "' and sien=1  order by j_group,j_order ");
             if (ds.Rows.Count < 1)
             {
                 ListView1.Items.Clear();
@@ -703,7 +700,7 @@ namespace gpscar
                     // assign.
                     mylist.Tag = Strings.Trim(Convert.ToString(ds.Rows[a][0])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][2])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][3])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][4]));
                     ListView1.Items.Add(mylist);
-                    a += (short)1;
+                    a += 1;
                 }
                 while (!(a > ds.Rows.Count - 1));
             }
@@ -729,8 +726,7 @@ namespace gpscar
 
         public short fill_cangy()
         {
-            DataTable ds = new DataTable();
-            ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where sien=1 and j_default=1 order by j_group,j_order ");
+            DataTable ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where sien=1 and j_default=1 order by j_group,j_order ");
             if (ds.Rows.Count < 1)
             {
                 return 0;
@@ -752,7 +748,7 @@ namespace gpscar
                 nb.Height = 40;
                 nb.Click += cy_bn_clik;
                 buton.Add(nb);
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ds.Rows.Count - 1));
             putbuton(Panel1, buton, 120, 40, 5, 10);
@@ -761,8 +757,7 @@ namespace gpscar
 
         public short fill_all(string fz)
         {
-            DataTable ds = new DataTable();
-            ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where j_group='" + sqltext(fz) + "' and sien=1  order by j_group,j_order ");
+            DataTable ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where j_group='" + sqltext(fz) + "' and sien=1  order by j_group,j_order ");
             if (ds.Rows.Count < 1)
             {
                 Module1.zmsg("没有评判项目", "", 0);
@@ -791,7 +786,7 @@ namespace gpscar
                 nb.Height = 30;
                 nb.Click += all_bn_clik;
                 buton.Add(nb);
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ds.Rows.Count - 1));
             putbuton(Panel3, buton, 120, 30, 5, 5);
@@ -800,22 +795,22 @@ namespace gpscar
 
         private void cy_bn_clik(object sender, System.EventArgs e)
         {
-            object[] abc;
-            abc = ((Button)sender).Tag.ToString().Split('|');
-            czbh1 = Convert.ToInt16(abc[0]);
-            TextBox1.Text = Convert.ToString(abc[2]);
-            TextBox2.Text = Convert.ToString(abc[3]);
-            kaoshi(Convert.ToString(abc[1]), Convert.ToString(abc[3]), Convert.ToInt16(abc[4]));
+            string[] fields;
+            fields = ((Button)sender).Tag.ToString().Split('|');
+            czbh1 = Convert.ToInt16(fields[0]);
+            TextBox1.Text = fields[2];
+            TextBox2.Text = fields[3];
+            kaoshi(fields[1], fields[3], Convert.ToInt16(fields[4]));
         }
 
         private void all_bn_clik(object sender, System.EventArgs e)
         {
-            object[] abc;
-            abc = ((Button)sender).Tag.ToString().Split('|');
-            czbh2 = Convert.ToInt16(abc[0]);
-            TextBox4.Text = Convert.ToString(abc[2]);
-            TextBox3.Text = Convert.ToString(abc[3]);
-            kaoshi(Convert.ToString(abc[1]), Convert.ToString(abc[3]), Convert.ToInt16(abc[4]));
+            string[] fields;
+            fields = ((Button)sender).Tag.ToString().Split('|');
+            czbh2 = Convert.ToInt16(fields[0]);
+            TextBox4.Text = fields[2];
+            TextBox3.Text = fields[3];
+            kaoshi(fields[1], fields[3], Convert.ToInt16(fields[4]));
         }
 
         /// <summary>
@@ -843,9 +838,6 @@ namespace gpscar
             short y = 0;
             short linebt = 0;
             short linenum = 0;
-            y = 0;
-            x = 0;
-            linenum = 0;
             // Buttons per row is the panel width divided by one button plus a gap on each side.
             // For Panel1, 787 / (120 + 2*5) gives about 6.05, and the conversion to short rounds
             // that to 6.
@@ -886,7 +878,7 @@ namespace gpscar
                     linenum = (short)(linenum + 1);
                 }
 
-                a += (short)1;
+                a += 1;
             }
             while (!(a > buton.Count - 1));
         }
@@ -948,29 +940,29 @@ namespace gpscar
         /// </summary>
         public void playallwav()
         {
-            string[] aa = allwav.Split('*');
-            string[] bb = null;
+            string[] records = allwav.Split('*');
+            string[] fields = null;
             short a = 0;
             do
             {
-                if ((aa[a] != ""))
+                if ((records[a] != ""))
                 {
-                    bb = aa[a].Split('|');
-                    var myDelegate = new myDelegate(SetWindowText);
-                    Invoke(myDelegate, new object[] { bb[2], bb[1] });
-                    newsound.playwav(apppath + "\\psounds\\" + bb[0].Trim() + ".wav", 1);
-                    newsound.playwav(apppath + "\\psounds\\c" + bb[1].Trim() + ".wav", 1);
+                    fields = records[a].Split('|');
+                    var myDelegate = new myDelegate(ShowItemText);
+                    Invoke(myDelegate, new object[] { fields[2], fields[1] });
+                    newsound.playwav(apppath + "\\psounds\\" + fields[0].Trim() + ".wav", 1);
+                    newsound.playwav(apppath + "\\psounds\\c" + fields[1].Trim() + ".wav", 1);
                 }
 
-                a += (short)1;
+                a += 1;
             }
-            while (!(a > aa.Length - 1));
+            while (!(a > records.Length - 1));
         }
 
-        private void SetWindowText(string myString, string myString2)
+        private void ShowItemText(string text, string deduction)
         {
-            TextBox4.Text = myString;
-            TextBox3.Text = myString2;
+            TextBox4.Text = text;
+            TextBox3.Text = deduction;
         }
 
         public void Button7_Click(object sender, System.EventArgs e)
@@ -981,10 +973,9 @@ namespace gpscar
                 return;
             }
 
-            var ds = new DataTable();
             // This selects items with j_default=0, which is the complement of the common-items tab
             // filled by fill_cangy.
-            ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where  sien=1 and j_default=0 order by j_group,j_order ");
+            var ds = Form2.Default.runsqltb("select bh,name,wav,text2,coufen2,j_default,j_order,j_group  from judge_wav where  sien=1 and j_default=0 order by j_group,j_order ");
             if (ds.Rows.Count < 1)
             {
                 return;
@@ -997,7 +988,7 @@ namespace gpscar
             do
             {
                 allwav = allwav + Strings.Trim(Convert.ToString(ds.Rows[a][2])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][4])) + "|" + Strings.Trim(Convert.ToString(ds.Rows[a][3])) + "*";
-                a += (short)1;
+                a += 1;
             }
             while (!(a > ds.Rows.Count - 1));
             if ((Button7.Text == "全部播放"))
@@ -1038,18 +1029,18 @@ namespace gpscar
                     {
                         // Inserts only when runsql2 finds no existing row, so checking an item
                         // that is already assigned adds no duplicate.
-                        if ((Form2.Default.runsql2("select site_bh from site_judge where site_bh='" + sqltext(Label2.Name.Trim()) + "' " + "and judge_id='" + sqltext(Strings.Trim(Convert.ToString(ListView1.Items[a].Tag.ToString().Split('|')[0]))) + "'") == null))
+                        if ((Form2.Default.runsql2("select site_bh from site_judge where site_bh='" + sqltext(Label2.Name.Trim()) + "' " + "and judge_id='" + sqltext(Strings.Trim(ListView1.Items[a].Tag.ToString().Split('|')[0])) + "'") == null))
                         {
                             // A new row gets a03=0, sx=0 and isend=1. show_sitejudge lists only
                             // rows with isend=1.
-                            if ((Form2.Default.runsql("insert into site_judge(a03,site_bh,judge_id,sx,isend)" + "values(0,'" + sqltext(Label2.Name.Trim()) + "','" + sqltext(Strings.Trim(Convert.ToString(ListView1.Items[a].Tag.ToString().Split('|')[0]))) + "',0,1)") < 1))
+                            if ((Form2.Default.runsql("insert into site_judge(a03,site_bh,judge_id,sx,isend)" + "values(0,'" + sqltext(Label2.Name.Trim()) + "','" + sqltext(Strings.Trim(ListView1.Items[a].Tag.ToString().Split('|')[0])) + "',0,1)") < 1))
                             {
                                 Module1.zmsg("插入失败", "", 0);
                             }
                         }
                     }
 
-                    a += (short)1;
+                    a += 1;
                 }
                 while (!(a > ListView1.Items.Count - 1));
                 show_sitejudge(Label2.Name.Trim());
@@ -1070,9 +1061,9 @@ namespace gpscar
                 do
                 {
                     if (ListView2.Items[a].Checked)
-                        Form2.Default.runsql("delete from site_judge where site_bh='" + sqltext(Strings.Trim(Convert.ToString(ListView2.Items[a].Tag.ToString().Split('|')[0]))) + "' " + "and  judge_id='" + sqltext(Strings.Trim(Convert.ToString(ListView2.Items[a].Tag.ToString().Split('|')[1]))) + "'");
+                        Form2.Default.runsql("delete from site_judge where site_bh='" + sqltext(Strings.Trim(ListView2.Items[a].Tag.ToString().Split('|')[0])) + "' " + "and  judge_id='" + sqltext(Strings.Trim(ListView2.Items[a].Tag.ToString().Split('|')[1])) + "'");
 
-                    a += (short)1;
+                    a += 1;
                 }
                 while (!(a > ListView2.Items.Count - 1));
                 show_sitejudge(Label2.Name.Trim());
@@ -1116,7 +1107,7 @@ namespace gpscar
                     nh = nh + 1;
                 }
 
-                string mss = Convert.ToString(Form2.Default.runsql("insert into judge_group(xh,name,sx)values('" + Strings.Trim(Convert.ToString(nh)) + "','" + sqltext(newin.TextBox1.Text.Trim()) + "','" + Strings.Trim(Convert.ToString(nh)) + "')"));
+                string mss = Convert.ToString(Form2.Default.runsql("insert into judge_group(xh,name,sx)values('" + nh.ToString() + "','" + sqltext(newin.TextBox1.Text.Trim()) + "','" + nh.ToString() + "')"));
                 // runsql's result is compared as text, and "1" counts as success.
                 if ((mss == "1"))
                 {
@@ -1175,7 +1166,7 @@ namespace gpscar
             {
                 // If no group has been chosen, Label4 still reads "分组", and that text is passed on
                 // as the group key.
-                fill_all(Convert.ToString(Label4.Text.Split('|')[0]));
+                fill_all(Label4.Text.Split('|')[0]);
             }
         }
 
@@ -1192,7 +1183,7 @@ namespace gpscar
             {
                 // Only the judge_wav row is deleted. The prompt asks the user to make sure the
                 // item was never assigned to a station.
-                mss = Convert.ToString(Form2.Default.runsql("delete from  judge_wav where bh='" + czbh2.ToString().Trim() + "'"));
+                mss = Convert.ToString(Form2.Default.runsql("delete from  judge_wav where bh='" + czbh2.ToString() + "'"));
                 if ((mss == "-1"))
                 {
                     Module1.zmsg("删除失败", "", 0);

@@ -267,7 +267,7 @@ namespace gpscar
         {
             carname = My.Resources.Resources.carname;
             // The folder holding the running assembly, used to locate psounds.
-            apppath = Convert.ToString(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
+            apppath = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location);
 
             // This call is required by the Windows Form Designer.
             InitializeComponent();
@@ -329,7 +329,7 @@ namespace gpscar
         public void Button5_Click_1(object sender, EventArgs e)
         {
             // Shows or hides the soft input panel.
-            if (InputPanel1.Enabled == true)
+            if (InputPanel1.Enabled)
             {
                 InputPanel1.Enabled = false;
             }
@@ -346,12 +346,12 @@ namespace gpscar
             newform.ShowDialog();
             if (newform.DialogResult == System.Windows.Forms.DialogResult.OK)
             {
-                var driveselect = newform.Label1.Text;
-                if (!string.IsNullOrEmpty(driveselect))
+                var wavfile = newform.Label1.Text;
+                if (!string.IsNullOrEmpty(wavfile))
                 {
                     // Keeps the text before the first '.', so "brake.wav" gives "brake" and
                     // "a.b.wav" gives "a". The result fills both the name and the WAV name.
-                    var myvalue = Convert.ToString(driveselect.Split('.')[0]);
+                    var myvalue = wavfile.Split('.')[0];
                     TextBox6.Text = myvalue;
                     TextBox4.Text = myvalue;
                 }
@@ -425,14 +425,14 @@ namespace gpscar
             }
             else
             {
-                byte myif = 0;
+                byte speaktext = 0;
                 if (Button9.Text == "按文字播报")
                 {
-                    myif = 1;
+                    speaktext = 1;
                 }
                 else
                 {
-                    myif = 0;
+                    speaktext = 0;
                 }
 
                 var chk0 = Convert.ToString(Form2.Default.runsql2("select name from judge_wav  where name='" + SqlText(TextBox6.Text.Trim()) + "'"));
@@ -459,11 +459,11 @@ namespace gpscar
                     // The same j fills both bh and j_order. text/text2 and coufen/coufen2 get
                     // identical values. j_default holds the spoken-mode flag. The group is the
                     // part of Label3 before the first '|'.
-                    var sql = "insert into judge_wav(bh,name,wav,text,text2,coufen,coufen2,j_default,j_order,j_group,sien)values('" + Microsoft.VisualBasic.Strings.Trim(Convert.ToString(j)) + "','" + SqlText(TextBox6.Text.Trim()) + "'," + "'" + SqlText(TextBox4.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "'," + "'" + myif.ToString() + "','" + Microsoft.VisualBasic.Strings.Trim(Convert.ToString(j)) + "','" + SqlText(Label3.Text.Split('|')[0].Trim()) + "','1')";
-                    var tempxx = Convert.ToString(Form2.Default.runsql(sql));
+                    var sql = "insert into judge_wav(bh,name,wav,text,text2,coufen,coufen2,j_default,j_order,j_group,sien)values('" + j.ToString() + "','" + SqlText(TextBox6.Text.Trim()) + "'," + "'" + SqlText(TextBox4.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox2.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "', '" + SqlText(TextBox5.Text.Trim()) + "'," + "'" + speaktext.ToString() + "','" + j.ToString() + "','" + SqlText(Label3.Text.Split('|')[0].Trim()) + "','1')";
+                    var result = Convert.ToString(Form2.Default.runsql(sql));
                     // runsql returns "1" on success; any other result is shown to the user as the
                     // message.
-                    if (tempxx == "1")
+                    if (result == "1")
                     {
                         Module1.zmsg("成功", "", 0);
                         // TextBox6 keeps its name, but the empty check needs TextBox4 and TextBox2
@@ -474,7 +474,7 @@ namespace gpscar
                     }
                     else
                     {
-                        Module1.zmsg(tempxx, "", 0);
+                        Module1.zmsg(result, "", 0);
                     }
                 }
             }

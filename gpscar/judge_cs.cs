@@ -21,9 +21,8 @@ namespace gpscar
         public void cs2load()
         {
             int i;
-            DataTable dt = new DataTable();
-            dt = Form2.Default.runsqltb("select * from judge_auto_cs");
-            for (i = 0; i <= Conversions.ToInteger(Conversion.Int(dt.Rows.Count - 1)); i++)
+            DataTable dt = Form2.Default.runsqltb("select * from judge_auto_cs");
+            for (i = 0; i <= dt.Rows.Count - 1; i++)
             {
                 autozt_val t = new autozt_val();
                 t.val_ne = Strings.Trim(Convert.ToString(dt.Rows[i]["cs_name"]));
@@ -84,10 +83,9 @@ namespace gpscar
 
         public void ListBox1_SelectedIndexChanged(object sender, EventArgs e)
         {
-            autozt_val t = new autozt_val();
-            t = ListBox1.SelectedItem as autozt_val;
+            autozt_val t = ListBox1.SelectedItem as autozt_val;
             Label3.Text = t.val_bz;
-            Label6.Text = t.val_bh.ToString();
+            Label6.Text = t.val_bh;
             Label7.Text = t.val_ne;
             // Value i goes to TextBox(i+1). Boxes past the end of this list are emptied, so no
             // value of an earlier preset stays.
