@@ -287,15 +287,15 @@ public class Form2 : Form
 
     /// <summary>The stops of the routes that the condition picks, in the columns of
     /// setting.fill_site_mx and then those that setting.changlindeshow reads by name.</summary>
-    public DataTable fill_site_mx(string a01)
+    public DataTable fill_site_mx(string condition)
     {
         string strsql = "SELECT line.a01, line.linename, line.mood, site.sitename, site.sitewav, line_mx.gps1, line_mx.gps2, "
             + "line_mx.mood AS mx_mood, line_mx.type, line_mx.l_index, site.a0188, line_mx.gps3, "
             + "line_mx.stgps, line_mx.endgps, line_mx.bz1, line_mx.bz2, line_mx.bz4, line_mx.bz5 "
             + "FROM line_mx INNER JOIN line ON line_mx.a01 = line.a01 INNER JOIN site ON line_mx.a0188 = site.a0188 ";
-        if (a01 != "")
+        if (condition != "")
         {
-            strsql = strsql + "where " + a01;
+            strsql = strsql + "where " + condition;
         }
         return runsqltb(strsql + " order by line_mx.l_index");
     }
