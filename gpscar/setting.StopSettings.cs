@@ -97,8 +97,7 @@ namespace gpscar
 				Module1.zmsg("未定位或车速小于0！！请在室外并保持一定的速度使用！", "", 0);
 				return;
 			}
-			Module1.c_gpssite C = new Module1.c_gpssite();
-			C = this.ListBox1.SelectedItem as Module1.c_gpssite;
+			Module1.c_gpssite C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 			// A stop row is keyed by route code (a01), l_index and a0188. A result below 1 means
 			// no row matched, and the text box keeps its old value.
 			if (Form2.Default.runsql("update  line_mx set stgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
@@ -130,8 +129,7 @@ namespace gpscar
 				Module1.zmsg("未定位或车速小于0！！请在室外并保持一定的速度使用！", "", 0);
 				return;
 			}
-			Module1.c_gpssite C = new Module1.c_gpssite();
-			C = this.ListBox1.SelectedItem as Module1.c_gpssite;
+			Module1.c_gpssite C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 			if (Form2.Default.runsql("update  line_mx set endgps='" + Module1.newgps.g1 + "/" + Module1.newgps.g2 + "/" + Module1.newgps.g3.ToString().Trim() + "'" + "   where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 			{
 				Module1.zmsg(C.sitename + "失败", "", 0);
@@ -217,8 +215,7 @@ namespace gpscar
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
 					}
-					Module1.c_gpssite C = new Module1.c_gpssite();
-					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
+					Module1.c_gpssite C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
 					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
@@ -257,8 +254,7 @@ namespace gpscar
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
 					}
-					Module1.c_gpssite C = new Module1.c_gpssite();
-					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
+					Module1.c_gpssite C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
 					if (Form2.Default.runsql("update line_mx set bz2='" + SqlText(TextBox7.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 					{
@@ -310,8 +306,7 @@ namespace gpscar
 					this.Button42.Text = "按点";
 				}
 
-				Module1.c_gpssite C = new Module1.c_gpssite();
-				C = this.ListBox1.SelectedItem as Module1.c_gpssite;
+				Module1.c_gpssite C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
 				if (Form2.Default.runsql("update line_mx set bz5='" + yz_smood + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 				{
@@ -435,8 +430,7 @@ namespace gpscar
 					this.Button46.Text = "有方向";
 				}
 
-				Module1.c_gpssite C = new Module1.c_gpssite();
-				C = this.ListBox1.SelectedItem as Module1.c_gpssite;
+				Module1.c_gpssite C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 				if (Form2.Default.runsql("update line_mx set bz4='" + yz_fx + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
 				{
 					Module1.zmsg(C.sitename + "更新失败", "", 0);
@@ -507,8 +501,7 @@ namespace gpscar
 						Module1.zmsg("路线未选中！", "", 0);
 						return;
 					}
-					Module1.c_gpssite C = new Module1.c_gpssite();
-					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
+					Module1.c_gpssite C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 					// bz1 is saved as the text box holds it. Parsing into s1 happens only after a
 					// successful update; if it throws, the catch leaves s1 unchanged.
 					if (Form2.Default.runsql("update line_mx set bz1='" + SqlText(TextBox6.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
@@ -564,8 +557,7 @@ namespace gpscar
 					catch (Exception ex)
 					{
 					}
-					Module1.c_gpssite C = new Module1.c_gpssite();
-					C = this.ListBox1.SelectedItem as Module1.c_gpssite;
+					Module1.c_gpssite C = this.ListBox1.SelectedItem as Module1.c_gpssite;
 					// a0188 is part of the row key and is changed here, so the list is rebuilt
 					// from the route to pick up the new value.
 					if (Form2.Default.runsql("update line_mx set a0188='" + SqlText(site.Label1.Text.Trim()) + "' where a01='" + SqlText(RouteCode.Trim()) + "' and l_index='" + C.sitesx + "' and a0188='" + SqlText(C.sitebh.Trim()) + "'") < 1)
