@@ -162,7 +162,7 @@ namespace gpscar
         {
 
             // Buttons 3 and 4 both just flip the input panel, whatever their captions say.
-            if( InputPanel1.Enabled== true)
+            if( InputPanel1.Enabled)
             {
                 InputPanel1.Enabled = false;
             }else
@@ -173,7 +173,7 @@ namespace gpscar
 
         public void Button4_Click(System.Object sender, System.EventArgs e)
         {
-            if( InputPanel1.Enabled== true)
+            if( InputPanel1.Enabled)
             {
                 InputPanel1.Enabled = false;
             }else

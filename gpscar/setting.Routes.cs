@@ -39,7 +39,7 @@ namespace gpscar
             }
 
 
-            if ((lhname == "") == true) { Module1.zmsg("灯光不能为空！"); return; }
+            if (lhname == "") { Module1.zmsg("灯光不能为空！"); return; }
             // l_index is the one after the highest listed, so the new light takes the next slot at
             // the end of the list even when a light taken out left a gap. The same value is
             // stored in lhsx below, so the list item matches its row.
@@ -234,11 +234,11 @@ namespace gpscar
                 Module1.zmsg("未选中！");
                 return;
             }
-            if ((string.IsNullOrEmpty(linestr) == false))
+            if (!string.IsNullOrEmpty(linestr))
             {
 
                 DataTable mdt = Form2.Default.fill_site_mx(" line.a01='" + sqlq(linestr) + "' ");
-                if ((mdt.Rows.Count < 1) == true)
+                if (mdt.Rows.Count < 1)
                 {
                     Module1.zmsg("此路线无项目信息！请添加！");
                     // The route is still recorded in Label11 when it has no stops, so update_site
@@ -288,7 +288,7 @@ namespace gpscar
 
             // The row is matched by route, order index and site together, because the same site
             // may appear more than once on a route.
-            if ((Form2.Default.runsql("update line_mx set gps1='" + Strings.Trim(Convert.ToString(Module1.newgps.g1)) + "',gps2='" + Strings.Trim(Convert.ToString(Module1.newgps.g2)) + "',gps3='" + Module1.newgps.g3 + "'  where a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + sqlq(gpsdata[1].Trim()) + "' and a0188='" + sqlq(gpsdata[0].Trim()) + "'") >= 1) == false)
+            if (Form2.Default.runsql("update line_mx set gps1='" + Strings.Trim(Convert.ToString(Module1.newgps.g1)) + "',gps2='" + Strings.Trim(Convert.ToString(Module1.newgps.g2)) + "',gps3='" + Module1.newgps.g3 + "'  where a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + sqlq(gpsdata[1].Trim()) + "' and a0188='" + sqlq(gpsdata[0].Trim()) + "'") < 1)
             {
                 this.Label13.Text = ((Button)sender).Text + "失败";
                 return;
@@ -352,15 +352,14 @@ namespace gpscar
         public void Button13_Click(System.Object sender, System.EventArgs e)
         {
             //线路项目删除
-            if ((this.ListBox1.SelectedIndex >= 0) == false) { Module1.zmsg("未选中！"); return; }
+            if (this.ListBox1.SelectedIndex < 0) { Module1.zmsg("未选中！"); return; }
             string linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
-            if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
-            Module1.c_gpssite gpsite = new Module1.c_gpssite();
-            gpsite =this.ListBox1.SelectedItem as Module1.c_gpssite;
+            if (string.IsNullOrEmpty(linestr2)) { Module1.zmsg("路线未选中！"); return; }
+            Module1.c_gpssite gpsite = this.ListBox1.SelectedItem as Module1.c_gpssite;
 
             // The delete matches the same three keys as the update. Other stops keep their l_index
             // values, and the list is reloaded from the database afterwards.
-            if ((Form2.Default.runsql("delete from line_mx where a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "' and a0188='" + sqlq(gpsite.sitebh.Trim()) + "'") >= 1) == false)
+            if (Form2.Default.runsql("delete from line_mx where a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "' and a0188='" + sqlq(gpsite.sitebh.Trim()) + "'") < 1)
             {
                 Module1.zmsg(gpsite.sitename + "失败");
                 return;
@@ -384,8 +383,8 @@ namespace gpscar
             //线路项目上移
             int selectdex = 0;
             selectdex = this.ListBox1.SelectedIndex;
-            if ((selectdex == -1) == true) { return; }
-            if ((selectdex > 0) == true)
+            if (selectdex == -1) { return; }
+            if (selectdex > 0)
             {
                 Object b = null;
                 b = this.ListBox1.SelectedItem;
@@ -406,8 +405,8 @@ namespace gpscar
             //项目下移
             int selectdex = 0;
             selectdex = ListBox1.SelectedIndex;
-            if ((selectdex == -1) == true) { return; }
-            if ((selectdex < ListBox1.Items.Count - 1) == true)
+            if (selectdex == -1) { return; }
+            if (selectdex < ListBox1.Items.Count - 1)
             {
                 Object b = null;
                 b = this.ListBox1.SelectedItem;
@@ -422,26 +421,25 @@ namespace gpscar
         public void Button10_Click(System.Object sender, System.EventArgs e)
         {
             //线路站点项目排序
-            if ((Module1.zmsg("更新将覆盖原有数据！是否继续", "提示", 1) == DialogResult.OK) == true)
+            if (Module1.zmsg("更新将覆盖原有数据！是否继续", "提示", 1) == DialogResult.OK)
             {
                 string linestr2 = "";
                 try
                 {
                     linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
-                    if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
+                    if (string.IsNullOrEmpty(linestr2)) { Module1.zmsg("路线未选中！"); return; }
                 }
                 catch (Exception )
                 {
                 }
 
-                if ((ListBox1.Items.Count >= 1) == false) { Module1.zmsg("项目小于1！"); return; }
+                if (ListBox1.Items.Count < 1) { Module1.zmsg("项目小于1！"); return; }
                 for (Int16 i = 0; i <= (ListBox1.Items.Count - 1); i++)
                 {
-                    Module1.c_gpssite gpsite = new Module1.c_gpssite();
-                    gpsite = ListBox1.Items[i] as Module1.c_gpssite;
+                    Module1.c_gpssite gpsite = ListBox1.Items[i] as Module1.c_gpssite;
 
                     // Entries with a negative sitesx are skipped.
-                    if ((gpsite.sitesx > -1) == true)
+                    if (gpsite.sitesx > -1)
                     {
                         // Each row is found by its old l_index and parked at -1-i, which no row
                         // still to be found holds, even when the same site is listed twice. Only a
@@ -494,7 +492,7 @@ namespace gpscar
                 // Without a valid fix the row is still inserted with the current newgps values,
                 // and the user is told to update the coordinates later. The single | evaluates
                 // both sides.
-                if ((Module1.newgps.gA != "A" | Module1.newgps.g3 == 0) == true)
+                if (Module1.newgps.gA != "A" | Module1.newgps.g3 == 0)
                 {
                     Module1.zmsg("未定位或车速小于0！更新完成后《更新》界面中更新GPS坐标！！");
                 }
@@ -528,9 +526,9 @@ namespace gpscar
         public void Button15_Click(object sender, System.EventArgs e)
         {
             //线路项目修改
-            if ((this.ListBox1.SelectedIndex >= 0) == false) { Module1.zmsg("未选中！"); return; }
+            if (this.ListBox1.SelectedIndex < 0) { Module1.zmsg("未选中！"); return; }
             string linestr2 = this.Label14.Text.Split(new[] { '|' })[0];
-            if ((string.IsNullOrEmpty(linestr2) == true)) { Module1.zmsg("路线未选中！"); return; }
+            if (string.IsNullOrEmpty(linestr2)) { Module1.zmsg("路线未选中！"); return; }
             // All three values are parsed before anything is written, so bad input leaves both the
             // row and the list item unchanged.
             Decimal[] gvalues = new Decimal[3];
@@ -545,9 +543,8 @@ namespace gpscar
                 System.Windows.Forms.MessageBox.Show(" 输入错误!");
                 return;
             }
-            Module1.c_gpssite gpsite = new Module1.c_gpssite();
-            gpsite = this.ListBox1.SelectedItem as Module1.c_gpssite;
-            if ((Form2.Default.runsql("update line_mx set gps1='" + Strings.Trim(Convert.ToString(gvalues[0])) + "',gps2='" + Strings.Trim(Convert.ToString(gvalues[1])) + "',gps3='" + Strings.Trim(Convert.ToString(gvalues[2])) + "'  where a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "' and a0188='" + sqlq(gpsite.sitebh.Trim()) + "'") >= 1) == false)
+            Module1.c_gpssite gpsite = this.ListBox1.SelectedItem as Module1.c_gpssite;
+            if (Form2.Default.runsql("update line_mx set gps1='" + Strings.Trim(Convert.ToString(gvalues[0])) + "',gps2='" + Strings.Trim(Convert.ToString(gvalues[1])) + "',gps3='" + Strings.Trim(Convert.ToString(gvalues[2])) + "'  where a01='" + sqlq(linestr2.Trim()) + "' and l_index='" + gpsite.sitesx + "' and a0188='" + sqlq(gpsite.sitebh.Trim()) + "'") < 1)
             {
                 Module1.zmsg( gpsite.sitename + "失败");
                 return;
@@ -561,7 +558,7 @@ namespace gpscar
 
         public void Button16_Click(object sender, System.EventArgs e)
         {
-            if (InputPanel1.Enabled == true) { this.InputPanel1.Enabled = false; }
+            if (InputPanel1.Enabled) { this.InputPanel1.Enabled = false; }
             else { this.InputPanel1.Enabled = true; }
         }
 
@@ -575,7 +572,7 @@ namespace gpscar
             //线路名称修改
 
 
-            if ((this.Label14.Text == "路线") == true){ Module1.zmsg("未选中");return;}
+            if (this.Label14.Text == "路线"){ Module1.zmsg("未选中");return;}
             f_text fft = new f_text();
             fft.Text = "请输入新的路线名称";
             string linestr = this.Label14.Text.Split(new[] { '|' })[0];
@@ -583,8 +580,8 @@ namespace gpscar
             fft.ShowDialog();
 
             // An empty name or a cancelled dialog leaves the route unchanged.
-            if ((fft.TextBox1.Text == "" | fft.DialogResult == DialogResult.Cancel) == true) { return; }
-            if ((Form2.Default.runsql("update line set linename='" + sqlq(fft.TextBox1.Text.Trim()) + "' where a01='" + sqlq(linestr.Trim()) + "'") >= 1) == false)
+            if (fft.TextBox1.Text == "" | fft.DialogResult == DialogResult.Cancel) { return; }
+            if (Form2.Default.runsql("update line set linename='" + sqlq(fft.TextBox1.Text.Trim()) + "' where a01='" + sqlq(linestr.Trim()) + "'") < 1)
             {
                 Module1.zmsg("更新失败");
                 return;
@@ -602,7 +599,7 @@ namespace gpscar
         public void Button18_Click(object sender, EventArgs e)
         {
             //光组列表
-            if ((Module1.lh_pbclass > 0) == true)
+            if (Module1.lh_pbclass > 0)
             {
                 newlh_set b = new newlh_set();
                 b.ShowDialog();
@@ -641,13 +638,12 @@ namespace gpscar
                 Module1.zmsg("灯光组未选中！" + e1.Message);
                 return;
             }
-            if ((this.ListBox2.SelectedIndex >= 0) == false) { Module1.zmsg("未选中！"); return; }
-            Module1.n_lh lh = new Module1.n_lh();
-            lh = this.ListBox2.SelectedItem as Module1.n_lh;
+            if (this.ListBox2.SelectedIndex < 0) { Module1.zmsg("未选中！"); return; }
+            Module1.n_lh lh = this.ListBox2.SelectedItem as Module1.n_lh;
 
             // The light row is matched by group, light and index. This fits because add_lhz stores
             // the same three values in the list item.
-            if ((Form2.Default.runsql("delete from  n_light_mx2 where bh='" + sqlq(lh.lhbh) + "' and a02='" + sqlq(lh.lha02) + "' and l_index='" + lh.lhsx + "'") >= 1) == false) { Module1.zmsg("失败" + lh.lhname.Trim()); return; }
+            if (Form2.Default.runsql("delete from  n_light_mx2 where bh='" + sqlq(lh.lhbh) + "' and a02='" + sqlq(lh.lha02) + "' and l_index='" + lh.lhsx + "'") < 1) { Module1.zmsg("失败" + lh.lhname.Trim()); return; }
             this.ListBox2.Items.RemoveAt(this.ListBox2.SelectedIndex);
         }
     }
