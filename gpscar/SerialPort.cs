@@ -326,7 +326,7 @@ namespace gpscar
 
 		#endregion
 
-		private int ComNime = 1;
+		private int ComPort = 1;
 		private int ComTimeout = 1500;
 		private int ComBaudRate = 9600;
 		private DataParity ComParity = DataParity.无校验;
@@ -490,7 +490,7 @@ namespace gpscar
 			iAttrs = (ComMode == Mode.Overlapped) ? FILE_FLAG_OVERLAPPED : 0;
 
 
-			if (this.ComNime > 0)
+			if (this.ComPort > 0)
 			{
 				try
 				{
@@ -498,7 +498,7 @@ namespace gpscar
 					Close();
 					//Attempt to open the seriel port
 					hCom = CreateFile(
-						"COM" + Convert.ToString(this.ComNime) + ":",
+						"COM" + Convert.ToString(this.ComPort) + ":",
 						GENERIC_READ | GENERIC_WRITE,
 						0,
 						0,
@@ -594,7 +594,7 @@ namespace gpscar
 			DataStopBit StopBit,
 			int BufferSize)
 		{
-			ComNime = Port;
+			ComPort = Port;
 			this.BaudRate = BaudRate;
 			this.ComDataBit = DataBit;
 			this.Parity = Parity;
@@ -1397,7 +1397,7 @@ namespace gpscar
 			get
 			{
 				// No colon is added here. Open adds it when building the device name.
-				return "COM" + this.ComNime.ToString();
+				return "COM" + this.ComPort.ToString();
 			}
 			set
 			{
@@ -1416,7 +1416,7 @@ namespace gpscar
 					}
 				}
 
-				this.ComNime = int.Parse(value.Substring(3));
+				this.ComPort = int.Parse(value.Substring(3));
 			}
 		}
 
